@@ -1,0 +1,258 @@
+Partial Class frmAboutEvvaDor_DallaFen
+    Inherits SharedLibrary.eForm
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmAboutEvvaDor_DallaFen))
+        Me.btnOK = New MRButton
+        Me.Label1 = New SharedLibrary.eControlLabel
+        Me.Label2 = New SharedLibrary.eControlLabel
+        Me.Label3 = New SharedLibrary.eControlLabel
+        Me.Label4 = New SharedLibrary.eControlLabel
+        Me.Label6 = New SharedLibrary.eControlLabel
+        Me.lblMobNum = New SharedLibrary.eControlLabel
+        Me.Label8 = New SharedLibrary.eControlLabel
+        Me.Label9 = New SharedLibrary.eControlLabel
+        Me.Label10 = New SharedLibrary.eControlLabel
+        Me.Label11 = New SharedLibrary.eControlLabel
+        Me.Label12 = New SharedLibrary.eControlLabel
+        Me.Label13 = New SharedLibrary.eControlLabel
+        Me.lblMobName = New SharedLibrary.eControlLabel
+        Me.Label15 = New SharedLibrary.eControlLabel
+        Me.Label16 = New SharedLibrary.eControlLabel
+        Me.Label17 = New SharedLibrary.eControlLabel
+        Me.lblDatabaseVersion = New System.Windows.Forms.Label
+        Me.lblApplicationVersion = New System.Windows.Forms.Label
+        Me.EControlLabel1 = New SharedLibrary.eControlLabel
+        Me.EControlLabel2 = New SharedLibrary.eControlLabel
+        Me.SuspendLayout()
+        '
+        'btnOK
+        '
+        Me.btnOK.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left
+        Me.btnOK.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("موافق", "OK")
+        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnOK.Location = New System.Drawing.Point(13, 294)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.TabIndex = 0
+        '
+        'Label1
+        '
+        Me.Label1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("تطوير: ", "Developed by:")
+        Me.Label1.Location = New System.Drawing.Point(312, 78)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(80, 14)
+        Me.Label1.TabIndex = 2
+        '
+        'Label2
+        '
+        Me.Label2.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("مؤسسة النموذج للبرمجيات", "Sample Software Ltd.")
+        Me.Label2.Location = New System.Drawing.Point(16, 102)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(376, 14)
+        Me.Label2.TabIndex = 2
+        '
+        'Label3
+        '
+        Me.Label3.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("توزيع: ", "Distributed by:")
+        Me.Label3.Location = New System.Drawing.Point(264, 137)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(128, 14)
+        Me.Label3.TabIndex = 2
+        '
+        'Label4
+        '
+        Me.Label4.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("مدينة المثال - ص.ب: 1234", "Sample City - P.O.Box: 1234")
+        Me.Label4.Location = New System.Drawing.Point(146, 183)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(246, 14)
+        Me.Label4.TabIndex = 2
+        '
+        'Label6
+        '
+        Me.Label6.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("00000000001 - 00000000002 - 00000000003", "00000000001 - 00000000002 - 00000000003")
+        Me.Label6.Location = New System.Drawing.Point(24, 232)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(304, 14)
+        Me.Label6.TabIndex = 2
+        '
+        'lblMobNum
+        '
+        Me.lblMobNum.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("00000000004", "00000000004")
+        Me.lblMobNum.Location = New System.Drawing.Point(152, 208)
+        Me.lblMobNum.Name = "lblMobNum"
+        Me.lblMobNum.Size = New System.Drawing.Size(176, 14)
+        Me.lblMobNum.TabIndex = 2
+        '
+        'Label8
+        '
+        Me.Label8.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("شركة التوزيع النموذجية", "SAMPLE DISTRIBUTION COMPANY")
+        Me.Label8.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Label8.Location = New System.Drawing.Point(24, 159)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(368, 14)
+        Me.Label8.TabIndex = 2
+        '
+        'Label9
+        '
+        Me.Label9.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label9.Caption = New SharedLibrary.SharedLibraryShared.DualStrings(Nothing, Nothing)
+        Me.Label9.Location = New System.Drawing.Point(12, 127)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(380, 2)
+        Me.Label9.TabIndex = 3
+        '
+        'Label10
+        '
+        Me.Label10.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للعقارات", "EvvaDor")
+        Me.Label10.Location = New System.Drawing.Point(306, 14)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(86, 14)
+        Me.Label10.TabIndex = 2
+        '
+        'Label11
+        '
+        Me.Label11.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("الإصدار ", "Version")
+        Me.Label11.Location = New System.Drawing.Point(250, 14)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(46, 14)
+        Me.Label11.TabIndex = 2
+        '
+        'Label12
+        '
+        Me.Label12.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label12.Caption = New SharedLibrary.SharedLibraryShared.DualStrings(Nothing, Nothing)
+        Me.Label12.Location = New System.Drawing.Point(11, 67)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(380, 2)
+        Me.Label12.TabIndex = 3
+        '
+        'Label13
+        '
+        Me.Label13.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("إصدار قاعدة البيانات ", "DataBase Version")
+        Me.Label13.Location = New System.Drawing.Point(70, 14)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(95, 14)
+        Me.Label13.TabIndex = 2
+        '
+        'lblMobName
+        '
+        Me.lblMobName.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("موبايل:", "Mobile:")
+        Me.lblMobName.Location = New System.Drawing.Point(328, 208)
+        Me.lblMobName.Name = "lblMobName"
+        Me.lblMobName.Size = New System.Drawing.Size(66, 14)
+        Me.lblMobName.TabIndex = 4
+        '
+        'Label15
+        '
+        Me.Label15.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("تلفون :", "Tel:")
+        Me.Label15.Location = New System.Drawing.Point(336, 232)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(56, 16)
+        Me.Label15.TabIndex = 5
+        '
+        'Label16
+        '
+        Me.Label16.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label16.Caption = New SharedLibrary.SharedLibraryShared.DualStrings(Nothing, Nothing)
+        Me.Label16.Location = New System.Drawing.Point(13, 281)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(380, 2)
+        Me.Label16.TabIndex = 3
+        '
+        'Label17
+        '
+        Me.Label17.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("جميع الحقوق محفوظة ©", "© All rights reserved.")
+        Me.Label17.Location = New System.Drawing.Point(202, 38)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(192, 16)
+        Me.Label17.TabIndex = 6
+        '
+        'lblDatabaseVersion
+        '
+        Me.lblDatabaseVersion.Location = New System.Drawing.Point(8, 14)
+        Me.lblDatabaseVersion.Name = "lblDatabaseVersion"
+        Me.lblDatabaseVersion.Size = New System.Drawing.Size(56, 15)
+        Me.lblDatabaseVersion.TabIndex = 7
+        '
+        'lblApplicationVersion
+        '
+        Me.lblApplicationVersion.Location = New System.Drawing.Point(184, 15)
+        Me.lblApplicationVersion.Name = "lblApplicationVersion"
+        Me.lblApplicationVersion.Size = New System.Drawing.Size(56, 15)
+        Me.lblApplicationVersion.TabIndex = 8
+        '
+        'EControlLabel1
+        '
+        Me.EControlLabel1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("فاكس:", "Fax:")
+        Me.EControlLabel1.Location = New System.Drawing.Point(336, 256)
+        Me.EControlLabel1.Name = "EControlLabel1"
+        Me.EControlLabel1.Size = New System.Drawing.Size(56, 16)
+        Me.EControlLabel1.TabIndex = 5
+        '
+        'EControlLabel2
+        '
+        Me.EControlLabel2.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("00000000005", "00000000005")
+        Me.EControlLabel2.Location = New System.Drawing.Point(152, 256)
+        Me.EControlLabel2.Name = "EControlLabel2"
+        Me.EControlLabel2.Size = New System.Drawing.Size(176, 14)
+        Me.EControlLabel2.TabIndex = 2
+        '
+        'frmAboutEvvaDor_DallaFen
+        '
+        Me.AcceptButton = Me.btnOK
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 14)
+        Me.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حول الميزان للعقارات", "About EvvaDor")
+        Me.ClientSize = New System.Drawing.Size(406, 327)
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblApplicationVersion, Me.lblDatabaseVersion, Me.Label17, Me.Label15, Me.lblMobName, Me.Label9, Me.Label1, Me.btnOK, Me.Label2, Me.Label3, Me.Label4, Me.Label6, Me.lblMobNum, Me.Label8, Me.Label10, Me.Label11, Me.Label12, Me.Label13, Me.Label16, Me.EControlLabel1, Me.EControlLabel2})
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmAboutEvvaDor_DallaFen"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Tag = ""
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents btnOK As MRButton
+    Friend WithEvents Label1 As SharedLibrary.eControlLabel
+    Friend WithEvents Label2 As SharedLibrary.eControlLabel
+    Friend WithEvents Label3 As SharedLibrary.eControlLabel
+    Friend WithEvents Label6 As SharedLibrary.eControlLabel
+    Friend WithEvents Label4 As SharedLibrary.eControlLabel
+    Friend WithEvents Label8 As SharedLibrary.eControlLabel
+    Friend WithEvents lblMobName As SharedLibrary.eControlLabel
+    Friend WithEvents Label9 As SharedLibrary.eControlLabel
+    Friend WithEvents Label10 As SharedLibrary.eControlLabel
+    Friend WithEvents Label11 As SharedLibrary.eControlLabel
+    Friend WithEvents lblMobNum As SharedLibrary.eControlLabel
+    Friend WithEvents Label12 As SharedLibrary.eControlLabel
+    Friend WithEvents Label13 As SharedLibrary.eControlLabel
+    Friend WithEvents Label15 As SharedLibrary.eControlLabel
+    Friend WithEvents Label16 As SharedLibrary.eControlLabel
+    Friend WithEvents Label17 As SharedLibrary.eControlLabel
+    Friend WithEvents lblDatabaseVersion As System.Windows.Forms.Label
+    Friend WithEvents lblApplicationVersion As System.Windows.Forms.Label
+    Friend WithEvents EControlLabel1 As SharedLibrary.eControlLabel
+    Friend WithEvents EControlLabel2 As SharedLibrary.eControlLabel
+End Class
