@@ -18,175 +18,175 @@ Public Class ReportDataSets
 
     'NOTE: The following procedure is required by the Component Designer
     'It can be modified using the Component Designer.  Do not modify it using the code editor.
-    Friend WithEvents daBuildings As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbCommand2 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daBuildings As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbCommand2 As OleDb.OleDbCommand
     ''' <summary>
     ''' Every adapter's select command shares this one connection, which uses the Jet OLE DB
     ''' provider and so needs a 32-bit process.
     ''' </summary>
-    Friend WithEvents cnnEvvaDor As System.Data.OleDb.OleDbConnection
+    Friend WithEvents cnnEvvaDor As OleDb.OleDbConnection
     Friend WithEvents DsWarningCard1 As EvvaDor.dsWarningCard
-    Friend WithEvents daShops As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents daReceiveCard As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents daOffices As System.Data.OleDb.OleDbDataAdapter
+    Friend WithEvents daShops As OleDb.OleDbDataAdapter
+    Friend WithEvents daReceiveCard As OleDb.OleDbDataAdapter
+    Friend WithEvents daOffices As OleDb.OleDbDataAdapter
     ''' <summary>
     ''' The buildings and agents datasets use en-US while the rest use Arabic cultures, which
     ''' changes string sorting and comparison inside each dataset.
     ''' </summary>
     Friend WithEvents DsBuildings1 As EvvaDor.dsBuildings
-    Friend WithEvents daWarningCard As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand2 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daWarningCard As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand2 As OleDb.OleDbCommand
     Friend WithEvents DsContracts1 As EvvaDor.dsContracts
-    Friend WithEvents daOwners As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand7 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents daContracts As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand4 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents daFlats As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbCommand3 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents daReceive As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand11 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daOwners As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand7 As OleDb.OleDbCommand
+    Friend WithEvents daContracts As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand4 As OleDb.OleDbCommand
+    Friend WithEvents daFlats As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbCommand3 As OleDb.OleDbCommand
+    Friend WithEvents daReceive As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand11 As OleDb.OleDbCommand
     Friend WithEvents DsAccStatment1 As EvvaDor.dsAccStatment
     Friend WithEvents DsReceive1 As EvvaDor.dsReceive
     Friend WithEvents DsOwners1 As EvvaDor.dsOwners
-    Friend WithEvents OleDbSelectCommand10 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents daAccStatment As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents daAgents As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand1 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents OleDbSelectCommand10 As OleDb.OleDbCommand
+    Friend WithEvents daAccStatment As OleDb.OleDbDataAdapter
+    Friend WithEvents daAgents As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand1 As OleDb.OleDbCommand
     Friend WithEvents DsReceiveCard1 As EvvaDor.dsReceiveCard
     Friend WithEvents DsFlats1 As EvvaDor.dsFlats
     Friend WithEvents DsOffices1 As EvvaDor.dsOffices
     Friend WithEvents DsShops1 As EvvaDor.dsShops
     Friend WithEvents DsPayments1 As EvvaDor.dsPayments
-    Friend WithEvents OleDbSelectCommand5 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents daPayments As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand12 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents daReportPicture As System.Data.OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand5 As OleDb.OleDbCommand
+    Friend WithEvents daPayments As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand12 As OleDb.OleDbCommand
+    Friend WithEvents daReportPicture As OleDb.OleDbDataAdapter
     Friend WithEvents DsReportPicture1 As EvvaDor.dsReportPicture
-    Friend WithEvents daReportHeaderTexts As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand18 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbSelectCommand15 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daReportHeaderTexts As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand18 As OleDb.OleDbCommand
+    Friend WithEvents OleDbSelectCommand15 As OleDb.OleDbCommand
     Friend WithEvents DsReportHeaderTexts1 As EvvaDor.dsReportHeader
     ''' <summary>
     ''' Reads only RDAT0RCV rows with IsRCV = 0 and fills them into a table named RDAT0RCV rather
     ''' than a query name.
     ''' </summary>
-    Friend WithEvents daSpendCard As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbCommand1 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daSpendCard As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbCommand1 As OleDb.OleDbCommand
     ''' <summary>
     ''' Selects only rows with PaymentType = 2. With no table mapping, Fill puts them in a table
     ''' named "Table".
     ''' </summary>
-    Friend WithEvents daPaymentChecks As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents daAllReceive As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand13 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daPaymentChecks As OleDb.OleDbDataAdapter
+    Friend WithEvents daAllReceive As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand13 As OleDb.OleDbCommand
     Friend WithEvents DsAllReceives1 As EvvaDor.dsAllReceives
     Friend WithEvents dsPaymentChecks1 As EvvaDor.dsPaymentChecks
     Friend WithEvents DsSpendCard1 As EvvaDor.dsSpendCard
-    Friend WithEvents daAllSpend As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand14 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daAllSpend As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand14 As OleDb.OleDbCommand
     Friend WithEvents DsAllSpend1 As EvvaDor.dsAllSpend
     Friend WithEvents DsSales1 As EvvaDor.dsSales
     ''' <summary>
     ''' Its mapping targets a table literally named "Table", so the dataset schema must keep that
     ''' name.
     ''' </summary>
-    Friend WithEvents daBalanceCheck As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand16 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbSelectCommand9 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daBalanceCheck As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand16 As OleDb.OleDbCommand
+    Friend WithEvents OleDbSelectCommand9 As OleDb.OleDbCommand
     Friend WithEvents DsBalanceCheck1 As EvvaDor.dsBalanceCheck
     ''' <summary>
     ''' This is the only adapter given insert, update and delete commands; every other adapter here
     ''' only reads.
     ''' </summary>
-    Friend WithEvents daSales As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents daSpendDestinations As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbSelectCommand17 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daSales As OleDb.OleDbDataAdapter
+    Friend WithEvents daSpendDestinations As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbSelectCommand17 As OleDb.OleDbCommand
     Friend WithEvents DsSpendDestinations1 As EvvaDor.dsSpendDestinations
-    Friend WithEvents OleDbSelectCommand6 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbSelectCommand8 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbSelectCommand3 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbInsertCommand1 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbUpdateCommand1 As System.Data.OleDb.OleDbCommand
-    Friend WithEvents OleDbDeleteCommand1 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents OleDbSelectCommand6 As OleDb.OleDbCommand
+    Friend WithEvents OleDbSelectCommand8 As OleDb.OleDbCommand
+    Friend WithEvents OleDbSelectCommand3 As OleDb.OleDbCommand
+    Friend WithEvents OleDbInsertCommand1 As OleDb.OleDbCommand
+    Friend WithEvents OleDbUpdateCommand1 As OleDb.OleDbCommand
+    Friend WithEvents OleDbDeleteCommand1 As OleDb.OleDbCommand
     Friend WithEvents DsAgents1 As EvvaDor.dsAgents
     ''' <summary>
     ''' Selects only agents with Degree = 3 and builds Degree_Text in the query with nested IIF
     ''' calls.
     ''' </summary>
-    Friend WithEvents daBadAgents As System.Data.OleDb.OleDbDataAdapter
-    Friend WithEvents OleDbCommand4 As System.Data.OleDb.OleDbCommand
+    Friend WithEvents daBadAgents As OleDb.OleDbDataAdapter
+    Friend WithEvents OleDbCommand4 As OleDb.OleDbCommand
 
     'NOTE: The following procedure is required by the Component Designer
     'It can be modified using the Component Designer.  Do not modify it using the code editor.
     Private Sub InitializeComponent()
-        Me.daBuildings = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbCommand2 = New System.Data.OleDb.OleDbCommand
-        Me.cnnEvvaDor = New System.Data.OleDb.OleDbConnection
+        Me.daBuildings = New OleDb.OleDbDataAdapter
+        Me.OleDbCommand2 = New OleDb.OleDbCommand
+        Me.cnnEvvaDor = New OleDb.OleDbConnection
         Me.DsWarningCard1 = New EvvaDor.dsWarningCard
-        Me.daPayments = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand5 = New System.Data.OleDb.OleDbCommand
-        Me.daShops = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand9 = New System.Data.OleDb.OleDbCommand
-        Me.daReceiveCard = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand6 = New System.Data.OleDb.OleDbCommand
-        Me.daOffices = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand8 = New System.Data.OleDb.OleDbCommand
+        Me.daPayments = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand5 = New OleDb.OleDbCommand
+        Me.daShops = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand9 = New OleDb.OleDbCommand
+        Me.daReceiveCard = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand6 = New OleDb.OleDbCommand
+        Me.daOffices = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand8 = New OleDb.OleDbCommand
         Me.DsBuildings1 = New EvvaDor.dsBuildings
-        Me.daWarningCard = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand2 = New System.Data.OleDb.OleDbCommand
+        Me.daWarningCard = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand2 = New OleDb.OleDbCommand
         Me.DsContracts1 = New EvvaDor.dsContracts
-        Me.daOwners = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand7 = New System.Data.OleDb.OleDbCommand
-        Me.daContracts = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand4 = New System.Data.OleDb.OleDbCommand
-        Me.daFlats = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbCommand3 = New System.Data.OleDb.OleDbCommand
-        Me.daReceive = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand11 = New System.Data.OleDb.OleDbCommand
+        Me.daOwners = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand7 = New OleDb.OleDbCommand
+        Me.daContracts = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand4 = New OleDb.OleDbCommand
+        Me.daFlats = New OleDb.OleDbDataAdapter
+        Me.OleDbCommand3 = New OleDb.OleDbCommand
+        Me.daReceive = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand11 = New OleDb.OleDbCommand
         Me.DsAccStatment1 = New EvvaDor.dsAccStatment
         Me.DsReceive1 = New EvvaDor.dsReceive
         Me.DsOwners1 = New EvvaDor.dsOwners
-        Me.OleDbSelectCommand10 = New System.Data.OleDb.OleDbCommand
-        Me.daAccStatment = New System.Data.OleDb.OleDbDataAdapter
-        Me.daAgents = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand1 = New System.Data.OleDb.OleDbCommand
+        Me.OleDbSelectCommand10 = New OleDb.OleDbCommand
+        Me.daAccStatment = New OleDb.OleDbDataAdapter
+        Me.daAgents = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand1 = New OleDb.OleDbCommand
         Me.DsReceiveCard1 = New EvvaDor.dsReceiveCard
         Me.DsFlats1 = New EvvaDor.dsFlats
         Me.DsOffices1 = New EvvaDor.dsOffices
         Me.DsShops1 = New EvvaDor.dsShops
         Me.DsPayments1 = New EvvaDor.dsPayments
-        Me.daReportPicture = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand12 = New System.Data.OleDb.OleDbCommand
+        Me.daReportPicture = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand12 = New OleDb.OleDbCommand
         Me.DsReportPicture1 = New EvvaDor.dsReportPicture
-        Me.daReportHeaderTexts = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand15 = New System.Data.OleDb.OleDbCommand
+        Me.daReportHeaderTexts = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand15 = New OleDb.OleDbCommand
         Me.DsReportHeaderTexts1 = New EvvaDor.dsReportHeader
-        Me.daSpendCard = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbCommand1 = New System.Data.OleDb.OleDbCommand
-        Me.daAllReceive = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand13 = New System.Data.OleDb.OleDbCommand
+        Me.daSpendCard = New OleDb.OleDbDataAdapter
+        Me.OleDbCommand1 = New OleDb.OleDbCommand
+        Me.daAllReceive = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand13 = New OleDb.OleDbCommand
         Me.DsAllReceives1 = New EvvaDor.dsAllReceives
         Me.DsSpendCard1 = New EvvaDor.dsSpendCard
-        Me.daAllSpend = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand14 = New System.Data.OleDb.OleDbCommand
+        Me.daAllSpend = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand14 = New OleDb.OleDbCommand
         Me.DsAllSpend1 = New EvvaDor.dsAllSpend
-        Me.daBalanceCheck = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand16 = New System.Data.OleDb.OleDbCommand
+        Me.daBalanceCheck = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand16 = New OleDb.OleDbCommand
         Me.DsBalanceCheck1 = New EvvaDor.dsBalanceCheck
-        Me.daSpendDestinations = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand17 = New System.Data.OleDb.OleDbCommand
+        Me.daSpendDestinations = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand17 = New OleDb.OleDbCommand
         Me.DsSpendDestinations1 = New EvvaDor.dsSpendDestinations
         Me.DsAgents1 = New EvvaDor.dsAgents
-        Me.daBadAgents = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbCommand4 = New System.Data.OleDb.OleDbCommand
-        Me.OleDbSelectCommand3 = New System.Data.OleDb.OleDbCommand
-        Me.OleDbInsertCommand1 = New System.Data.OleDb.OleDbCommand
-        Me.OleDbUpdateCommand1 = New System.Data.OleDb.OleDbCommand
-        Me.OleDbDeleteCommand1 = New System.Data.OleDb.OleDbCommand
-        Me.daSales = New System.Data.OleDb.OleDbDataAdapter
+        Me.daBadAgents = New OleDb.OleDbDataAdapter
+        Me.OleDbCommand4 = New OleDb.OleDbCommand
+        Me.OleDbSelectCommand3 = New OleDb.OleDbCommand
+        Me.OleDbInsertCommand1 = New OleDb.OleDbCommand
+        Me.OleDbUpdateCommand1 = New OleDb.OleDbCommand
+        Me.OleDbDeleteCommand1 = New OleDb.OleDbCommand
+        Me.daSales = New OleDb.OleDbDataAdapter
         Me.DsSales1 = New EvvaDor.dsSales
-        Me.daPaymentChecks = New System.Data.OleDb.OleDbDataAdapter
-        Me.OleDbSelectCommand18 = New System.Data.OleDb.OleDbCommand
+        Me.daPaymentChecks = New OleDb.OleDbDataAdapter
+        Me.OleDbSelectCommand18 = New OleDb.OleDbCommand
         Me.dsPaymentChecks1 = New EvvaDor.dsPaymentChecks
         CType(Me.DsWarningCard1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DsBuildings1, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -638,11 +638,11 @@ Public Class frmBackupRestore
     End Function
 
     Private Function TestRestoredDatabase(ByVal pRestoredDatabaseFileName As String) As Boolean
-        Dim DatabaseTestConnection As System.Data.OleDb.OleDbConnection
+        Dim DatabaseTestConnection As OleDb.OleDbConnection
         Try
             SetStatus("اختبار القاعدة المستعادة للتأكد من سلامتها...")
 
-            DatabaseTestConnection = New System.Data.OleDb.OleDbConnection(BuildOleConnectionString(pRestoredDatabaseFileName, , , , OleConnectionOpenModesEnum.WriteConflict_Deny_ReadWrite))
+            DatabaseTestConnection = New OleDb.OleDbConnection(BuildOleConnectionString(pRestoredDatabaseFileName, , , , OleConnectionOpenModesEnum.WriteConflict_Deny_ReadWrite))
             OpenConnection(DatabaseTestConnection)
 
             Return True

@@ -8,7 +8,7 @@ Imports SharedLibrary.SharedLibrarySharedComponents
 Imports System.IO.File
 Imports System.IO.Path
 Imports Microsoft.VisualBasic
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Dialog used in one of four modes fixed at construction: create a database from the template

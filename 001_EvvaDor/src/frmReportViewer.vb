@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports SharedLibrary
 Imports SharedLibrary.SharedLibraryData
 Imports SharedLibrary.SharedLibraryShared

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On 
 
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Security
 Imports SharedLibrary
 Imports SharedLibrary.SharedLibraryShared

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.SqlClient
 
 Partial Public Class DataBinder

@@ -2,7 +2,7 @@
 
 Imports System
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
 
@@ -232,7 +232,7 @@ Partial Public Class DataBinder
 
 #Region "Initialize DataBinder"
     Public Sub InitializeControl()
-        Dim tDataGridBinder As DataGridBinder.DataGridBinder
+        Dim tDataGridBinder As DataGridBinder
 
         Try
             For Each tDataGridBinder In gRelatedDataGridBinders

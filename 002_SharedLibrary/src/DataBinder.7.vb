@@ -444,15 +444,6 @@ Partial Public Class DataBinder
         Moving = 4
     End Enum
 
-    Private Enum PreChangePositionActionEnum
-        Success = 0
-        WriteDirty = 1
-        DeleteEmpty = 2
-        WriteCanceled = 3
-        InstantCommitFailed = 4
-        ErrorOccured = 5
-    End Enum
-
     Public Enum RelatedControlType
         ctGUID = 1
         ctDataGrid = 2

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.SqlClient
 Imports SharedLibraryData
 
@@ -793,18 +793,18 @@ Partial Public Class DataBinder
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)> _
-    Public ReadOnly Property OleDataAdapter() As System.Data.OleDb.OleDbDataAdapter
+    Public ReadOnly Property OleDataAdapter() As OleDb.OleDbDataAdapter
         Get
             Return gOleDataAdapter
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)> _
-    Public Property OleConnection() As System.Data.OleDb.OleDbConnection
+    Public Property OleConnection() As OleDb.OleDbConnection
         Get
             Return gOleConnection
         End Get
-        Set(ByVal value As System.Data.OleDb.OleDbConnection)
+        Set(ByVal value As OleDb.OleDbConnection)
             gOleConnection = value
         End Set
     End Property

@@ -7,7 +7,7 @@ Partial Class ResourcesManager
     Public WithEvents ilDropDown As System.Windows.Forms.ImageList
     Public WithEvents ilDataBinder As System.Windows.Forms.ImageList
     Public WithEvents epvMainErrorProvider As System.Windows.Forms.ErrorProvider
-    Public WithEvents cnnOleMainConnection As System.Data.OleDb.OleDbConnection
+    Public WithEvents cnnOleMainConnection As OleDb.OleDbConnection
     Friend WithEvents cnnSqlMainConnection As System.Data.SqlClient.SqlConnection
 
 #End Region
@@ -24,7 +24,7 @@ Partial Class ResourcesManager
         Me.ilDropDown = New System.Windows.Forms.ImageList(Me.components)
         Me.ilDataBinder = New System.Windows.Forms.ImageList(Me.components)
         Me.epvMainErrorProvider = New System.Windows.Forms.ErrorProvider()
-        Me.cnnOleMainConnection = New System.Data.OleDb.OleDbConnection()
+        Me.cnnOleMainConnection = New OleDb.OleDbConnection()
         Me.cnnSqlMainConnection = New System.Data.SqlClient.SqlConnection()
         Me.SuspendLayout()
         '

@@ -37,11 +37,11 @@ Public Class ResourcesManager
     ''' The setter only swaps the reference. It does not open, close or dispose the previous
     ''' connection.
     ''' </summary>
-    Public Property OleMainConnection() As System.Data.OleDb.OleDbConnection
+    Public Property OleMainConnection() As OleDb.OleDbConnection
         Get
             Return Me.cnnOleMainConnection
         End Get
-        Set(ByVal Value As System.Data.OleDb.OleDbConnection)
+        Set(ByVal Value As OleDb.OleDbConnection)
             Me.cnnOleMainConnection = Value
         End Set
     End Property

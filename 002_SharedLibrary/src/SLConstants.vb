@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Data.SqlDbType
-Imports System.Data.OleDb
-Imports System.Data.OleDb.OleDbType
+Imports OleDb
+Imports OleDb.OleDbType
 Imports System.Data.ConnectionState
 Imports System.Threading
 

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Module SharedLibraryData
 
@@ -1087,7 +1087,7 @@ Public Module SharedLibraryData
         End Try
     End Function
 
-    Public Function ValidateSelectStatment(ByVal pOleConnection As System.Data.OleDb.OleDbConnection, ByVal pSelectStatment As String, Optional ByVal pErrorMessageTitle As String = "") As Exception
+    Public Function ValidateSelectStatment(ByVal pOleConnection As OleDb.OleDbConnection, ByVal pSelectStatment As String, Optional ByVal pErrorMessageTitle As String = "") As Exception
         Try
 
             If pOleConnection.State <> ConnectionState.Open Then
@@ -1104,7 +1104,7 @@ Public Module SharedLibraryData
             Else
                 Throw New Exception("This is not a valid SELECT statment, (it dose not start with Select clause)")
             End If
-        Catch ex As System.Data.OleDb.OleDbException
+        Catch ex As OleDb.OleDbException
             Dim lOleDbException As OleDbException = CType(ex, OleDbException)
             Dim lErrorText As String
 
@@ -1675,8 +1675,8 @@ Public Module SharedLibraryData
         Return RunSql(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, pSql)
     End Function
 
-    Public Function RunSql(ByVal pConnection As System.Data.OleDb.OleDbConnection, ByVal pSql As String) As Integer
-        Dim lCommand As System.Data.OleDb.OleDbCommand
+    Public Function RunSql(ByVal pConnection As OleDb.OleDbConnection, ByVal pSql As String) As Integer
+        Dim lCommand As OleDb.OleDbCommand
         Dim lRecordsAffectedCount As Integer
 
         Try
@@ -1878,11 +1878,11 @@ Public Module SharedLibraryData
 #Region " MS Access DLOOKUP Function Emulation "
 
     Public Function DLookUp(ByVal pExpression As String, ByVal pTable As String, Optional ByVal pCriteria As String = "") As Object
-        Dim lCommand As System.Data.OleDb.OleDbCommand
+        Dim lCommand As OleDb.OleDbCommand
 
         Try
             OpenConnection(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-            lCommand = New System.Data.OleDb.OleDbCommand("SELECT " & pExpression & " FROM " & pTable & IIf(pCriteria <> "", " WHERE " & pCriteria, ""), SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
+            lCommand = New OleDb.OleDbCommand("SELECT " & pExpression & " FROM " & pTable & IIf(pCriteria <> "", " WHERE " & pCriteria, ""), SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
 
             Return lCommand.ExecuteScalar
         Catch ex As Exception
@@ -1915,11 +1915,11 @@ Public Module SharedLibraryData
     ''' To return many columns use DLookupRow function
     ''' </remarks>
     Public Function DLookUp(ByVal pConnection As OleDbConnection, ByVal pSelectStatment As String) As Object
-        Dim lCommand As System.Data.OleDb.OleDbCommand
+        Dim lCommand As OleDb.OleDbCommand
 
         Try
             OpenConnection(pConnection)
-            lCommand = New System.Data.OleDb.OleDbCommand(pSelectStatment, pConnection)
+            lCommand = New OleDb.OleDbCommand(pSelectStatment, pConnection)
 
             Return lCommand.ExecuteScalar
         Catch ex As Exception
@@ -2006,7 +2006,7 @@ Public Module SharedLibraryData
             End If
 
             OpenConnection(pOleConnection)
-            lOleCommand = New System.Data.OleDb.OleDbCommand(pQueryStatment, pOleConnection)
+            lOleCommand = New OleDb.OleDbCommand(pQueryStatment, pOleConnection)
             lOleCommand.CommandType = GetQueryStatmentType(pQueryStatment)
             lOleDataAdapter.SelectCommand = lOleCommand
 
@@ -2022,14 +2022,14 @@ Public Module SharedLibraryData
         End Try
     End Function
 
-    Public Function DlookupSchema(ByVal pOleConnection As System.Data.OleDb.OleDbConnection, ByRef pDataTable As DataTable, ByVal pQueryStatment As String) As Boolean
+    Public Function DlookupSchema(ByVal pOleConnection As OleDb.OleDbConnection, ByRef pDataTable As DataTable, ByVal pQueryStatment As String) As Boolean
         Dim lOleDataAdapter As OleDbDataAdapter
         Dim lOleCommand As OleDbCommand
 
         lOleDataAdapter = New OleDbDataAdapter
         Try
             OpenConnection(pOleConnection)
-            lOleCommand = New System.Data.OleDb.OleDbCommand(pQueryStatment, pOleConnection)
+            lOleCommand = New OleDb.OleDbCommand(pQueryStatment, pOleConnection)
             lOleCommand.CommandType = GetQueryStatmentType(pQueryStatment)
             lOleDataAdapter.SelectCommand = lOleCommand
 
@@ -2041,7 +2041,7 @@ Public Module SharedLibraryData
         End Try
     End Function
 
-    Public Function DlookupSchema(ByVal pOleConnection As System.Data.OleDb.OleDbConnection, ByVal pQueryStatment As String) As DataTable
+    Public Function DlookupSchema(ByVal pOleConnection As OleDb.OleDbConnection, ByVal pQueryStatment As String) As DataTable
         Dim lOleDataAdapter As OleDbDataAdapter
         Dim lOleCommand As OleDbCommand
         Dim lDataTable As New DataTable
@@ -2049,7 +2049,7 @@ Public Module SharedLibraryData
         lOleDataAdapter = New OleDbDataAdapter
         Try
             OpenConnection(pOleConnection)
-            lOleCommand = New System.Data.OleDb.OleDbCommand(pQueryStatment, pOleConnection)
+            lOleCommand = New OleDb.OleDbCommand(pQueryStatment, pOleConnection)
             lOleCommand.CommandType = GetQueryStatmentType(pQueryStatment)
             lOleDataAdapter.SelectCommand = lOleCommand
 
@@ -2413,7 +2413,7 @@ Public Module SharedLibraryData
 
 #End Region
 
-    Public Function OpenConnection(ByVal pOleConnection As System.Data.OleDb.OleDbConnection) As Boolean
+    Public Function OpenConnection(ByVal pOleConnection As OleDb.OleDbConnection) As Boolean
         Try
             If pOleConnection.State = ConnectionState.Closed Then pOleConnection.Open()
             Return True
@@ -2431,7 +2431,7 @@ Public Module SharedLibraryData
         End Try
     End Function
 
-    Public Sub CloseConnection(ByVal pOleConnection As System.Data.OleDb.OleDbConnection)
+    Public Sub CloseConnection(ByVal pOleConnection As OleDb.OleDbConnection)
         Try
             If pOleConnection.State <> ConnectionState.Closed Then pOleConnection.Close()
         Catch ex As Exception
@@ -2832,7 +2832,7 @@ Public Module SharedLibraryData
     '''     Compact and Repair
     '''     Connection opened
     ''' </remarks>
-    Public Function CompactAndRepairDatabase(ByVal pOleConnection As System.Data.OleDb.OleDbConnection) As Boolean
+    Public Function CompactAndRepairDatabase(ByVal pOleConnection As OleDb.OleDbConnection) As Boolean
         Dim lProviderString As String
         Dim lJetEngine As Object
         Dim lSourceFileName As String

@@ -415,7 +415,7 @@ Public Module SharedLibraryWibu
         Randomize()
         ' Rnd * 32767 lies in 0 to 32766, so the truncated value always fits a non-negative Short;
         ' for example, Rnd = 0.5 gives 16383.
-        nRandom = Fix(Rnd(Timer) * 32767)
+        nRandom = Fix(Rnd(DateAndTime.Timer) * 32767)
         pszText = "WIBU-KEY-TEST"
 
         ' The box is opened only while hwkbeMain is 0. After that, later calls reuse the cached

@@ -21,7 +21,7 @@ Public Class eButton : Inherits System.Windows.Forms.Button : Implements ICaptio
 
     <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     <System.ComponentModel.Browsable(False)> _
-    Public Overrides Property Text() As String Implements ICaptionSupport.Text
+    Public Overrides Property Text() As String
         Get
             Return MyBase.Text
         End Get

@@ -353,7 +353,7 @@ Public Class eCheckBox : Inherits System.Windows.Forms.CheckBox : Implements IEC
 
     <System.ComponentModel.Browsable(False)> _
     <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overrides Property Text() As String Implements ICaptionSupport.Text
+    Public Overrides Property Text() As String
         Get
             Return MyBase.Text
         End Get

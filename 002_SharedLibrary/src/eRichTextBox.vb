@@ -408,9 +408,9 @@ Public Class eRichTextBox
     ''' </summary>
     Private Sub SetInputLanguage()
         If Me.RightToLeft = RightToLeft.Yes Then
-            InputLanguage.CurrentInputLanguage = ArabicInputLanguage
+            InputLanguage.CurrentInputLanguage = SLConstants.ArabicInputLanguage
         Else
-            InputLanguage.CurrentInputLanguage = LatinInputLanguage
+            InputLanguage.CurrentInputLanguage = SLConstants.LatinInputLanguage
         End If
     End Sub
 #End Region
@@ -957,7 +957,7 @@ Public Class eRichTextBox
             ' The message box appears once per invalid spell. The flag is cleared only when an
             ' update ends with no icon tip.
             If Not gInvalidationMessageBoxDisplayed And gEventArgs.InvalidationType <> InvalidationTypeEnum.Valid And (gEventArgs.InvalidationNotification = IEControl.InvalidationNotification.DisplayMessageBox Or gEventArgs.InvalidationNotification = IEControl.InvalidationNotification.DisplayIconAndMessage) Then
-                MsgBox(GetProperInvalidationTip(gEventArgs.InvalidationType), MsgBoxStyle.Information Or CInt(IIf(IsArabic, MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, 0)), ApplicationTitle)
+                MsgBox(GetProperInvalidationTip(gEventArgs.InvalidationType), MsgBoxStyle.Information Or CInt(IIf(SLConstants.IsArabic, MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, 0)), SLConstants.ApplicationTitle)
                 gInvalidationMessageBoxDisplayed = True
             End If
 
