@@ -20,11 +20,11 @@ Public Class ContractTypeComboBox
 
         '================================================================
         Private Sub InitializeOnNew()
-            Me.CriteriaColumDataType = DataTypeEnum.Integer
-            Me.CriteriaOperator = ComparisonOperatorWithWildCardsEnum.Equal
-            Me.CriteriaType = CriteriaTypeEnum.Static
+            Me.CriteriaColumDataType = DataTypeEnum.dtNumeric
+            Me.CriteriaOperator = ComparisonOperatorWithWildCardsEnum.EqualTo
+            Me.CriteriaType = CriteriaTypeEnum.ctWhere
             Me.DropDownStyle = ComboBoxStyle.DropDownList
-            Me.InvalidationNotification = InvalidationNotification.Childs
+            Me.InvalidationNotification = InvalidationNotification.DisplayErrorIcon
             ' Items are filled here, even in the designer. The Items property below is hidden from
             ' serialization so the designer does not write a second copy.
             Items.AddRange(New Object() {New ValueItem(0, New DualStrings("", "")), _

@@ -22,8 +22,8 @@ Public Class DateBox
         ' d show no leading zeros.
         CustomDateFormat = CStr(IIf(SLConstants.IsArabic, "yyyy/M/d", "d/M/yyyy"))
         DateFormat = DateTimeFormatEnum.Custom
-        DisplayCalendarButton = DisplayCalendarDropDownButtonEnum.Show
-        TextStyle = TextStyleEnum.DateStyle
+        DisplayCalendarButton = DisplayCalendarDropDownButtonEnum.Always
+        TextStyle = TextStyleEnum.Any
     End Sub
     '==================================================================================--
     <System.ComponentModel.Browsable(False), _

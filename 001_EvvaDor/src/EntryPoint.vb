@@ -49,7 +49,7 @@ Public Module EntryPoint
             MRConstants.ManageCreatingDefaultDirectoriesAndFiles()
 
             MainForm = New frmMain(EstablishMainConnection(MRConstants.DatabaseFileName, _
-                                                          OleConnectionOpenModesEnum.AlwaysSharpOpen), _
+                                                          OleConnectionOpenModesEnum.ShareDenyNone), _
                                    MRConstants.DatabaseFileName)
 
             ' This blocks until the main form closes.

@@ -131,13 +131,13 @@ Partial Class frmSpend
         '
         Me.txtBillNo.BoundColumnName = "BillNo"
         Me.txtBillNo.DataBinder = Me.dbSpend
-        Me.txtBillNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtBillNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBillNo.Location = New System.Drawing.Point(300, 12)
         Me.txtBillNo.Name = "txtBillNo"
         Me.txtBillNo.Size = New System.Drawing.Size(58, 21)
         Me.txtBillNo.TabIndex = 0
         Me.txtBillNo.Text = ""
-        Me.txtBillNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.FarsiText
+        Me.txtBillNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'dbSpend
         '
@@ -154,7 +154,7 @@ Partial Class frmSpend
         '
         Me.txtTheValue.BoundColumnName = "TheValue"
         Me.txtTheValue.DataBinder = Me.dbSpend
-        Me.txtTheValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtTheValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtTheValue.Location = New System.Drawing.Point(258, 114)
         Me.txtTheValue.Name = "txtTheValue"
         Me.txtTheValue.TabIndex = 7
@@ -181,7 +181,7 @@ Partial Class frmSpend
         '
         Me.txtFromAgentName.BoundColumnName = "FromAgentName"
         Me.txtFromAgentName.DataBinder = Me.dbSpend
-        Me.txtFromAgentName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtFromAgentName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromAgentName.Location = New System.Drawing.Point(28, 88)
         Me.txtFromAgentName.Name = "txtFromAgentName"
         Me.txtFromAgentName.Size = New System.Drawing.Size(330, 21)
@@ -192,7 +192,7 @@ Partial Class frmSpend
         '
         Me.txtBillDate.BoundColumnName = "BillDate"
         Me.txtBillDate.DataBinder = Me.dbSpend
-        Me.txtBillDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtBillDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBillDate.Location = New System.Drawing.Point(62, 12)
         Me.txtBillDate.Name = "txtBillDate"
         Me.txtBillDate.Size = New System.Drawing.Size(120, 21)
@@ -213,9 +213,9 @@ Partial Class frmSpend
         Me.grpPaymentType.BoundColumnName = "PaymentType"
         Me.grpPaymentType.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("نوع الدفع", "Payment Type")
         Me.grpPaymentType.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdbCache, Me.rdbCheck})
-        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.StringType
+        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
-        Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.NotApplicable
+        Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentType.DataBinder = Me.dbSpend
         Me.grpPaymentType.Location = New System.Drawing.Point(222, 285)
         Me.grpPaymentType.Name = "grpPaymentType"
@@ -252,7 +252,7 @@ Partial Class frmSpend
         '
         Me.txtCheckNo.BoundColumnName = "CheckNo"
         Me.txtCheckNo.DataBinder = Me.dbSpend
-        Me.txtCheckNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtCheckNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCheckNo.Location = New System.Drawing.Point(230, 7)
         Me.txtCheckNo.Name = "txtCheckNo"
         Me.txtCheckNo.Size = New System.Drawing.Size(122, 21)
@@ -271,7 +271,7 @@ Partial Class frmSpend
         '
         Me.txtCheckDate.BoundColumnName = "CheckDate"
         Me.txtCheckDate.DataBinder = Me.dbSpend
-        Me.txtCheckDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtCheckDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCheckDate.Location = New System.Drawing.Point(20, 6)
         Me.txtCheckDate.Name = "txtCheckDate"
         Me.txtCheckDate.Size = New System.Drawing.Size(128, 21)
@@ -290,7 +290,7 @@ Partial Class frmSpend
         '
         Me.txtBankName.BoundColumnName = "BankName"
         Me.txtBankName.DataBinder = Me.dbSpend
-        Me.txtBankName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtBankName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBankName.Location = New System.Drawing.Point(20, 32)
         Me.txtBankName.Name = "txtBankName"
         Me.txtBankName.Size = New System.Drawing.Size(332, 21)
@@ -345,12 +345,12 @@ Partial Class frmSpend
         '
         Me.cboAgent.BoundColumnName = "RCON0AGN_ID"
         Me.cboAgent.ColumnWidths = "0;30;200"
-        Me.cboAgent.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.StringType
+        Me.cboAgent.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboAgent.DataBinder = Me.dbSpend
         Me.cboAgent.DisplayMember = "NameA"
         Me.cboAgent.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.cboAgent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboAgent.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.cboAgent.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboAgent.Location = New System.Drawing.Point(186, 46)
         Me.cboAgent.MaxDropDownItems = 12
         Me.cboAgent.Name = "cboAgent"
@@ -438,7 +438,7 @@ Partial Class frmSpend
         '
         Me.txtDescription.BoundColumnName = "Description"
         Me.txtDescription.DataBinder = Me.dbSpend
-        Me.txtDescription.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtDescription.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDescription.Location = New System.Drawing.Point(30, 192)
         Me.txtDescription.Name = "txtDescription"
         Me.txtDescription.Size = New System.Drawing.Size(328, 21)
@@ -458,9 +458,9 @@ Partial Class frmSpend
         Me.grpIsPaid.BoundColumnName = "IsPaid"
         Me.grpIsPaid.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة السند", "Voucher State")
         Me.grpIsPaid.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdbPaid, Me.rdbUnPaid})
-        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.StringType
+        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
-        Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.NotApplicable
+        Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpIsPaid.DataBinder = Me.dbSpend
         Me.grpIsPaid.Location = New System.Drawing.Point(30, 285)
         Me.grpIsPaid.Name = "grpIsPaid"
@@ -497,7 +497,7 @@ Partial Class frmSpend
         '
         Me.txtTheValueText.BoundColumnName = "TheValueText"
         Me.txtTheValueText.DataBinder = Me.dbSpend
-        Me.txtTheValueText.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Triggered
+        Me.txtTheValueText.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtTheValueText.Location = New System.Drawing.Point(30, 142)
         Me.txtTheValueText.Name = "txtTheValueText"
         Me.txtTheValueText.ReadOnly = True

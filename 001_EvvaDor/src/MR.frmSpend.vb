@@ -182,7 +182,7 @@ Public Class frmSpend
     End Sub
     Private Function GetBuildingRow(ByVal pContractID As Guid) As DataRow
         Try
-            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID IN (SELECT RCON0BLD_ID FROM RDAT0CNT WHERE ID = " & PrepareValue(pContractID, DataTypeEnum.GUIDType) & ")")
+            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID IN (SELECT RCON0BLD_ID FROM RDAT0CNT WHERE ID = " & PrepareValue(pContractID, DataTypeEnum.dtGUID) & ")")
         Catch excp As Exception
             ErrorMessage(excp, True)
         End Try
@@ -190,7 +190,7 @@ Public Class frmSpend
 
     Private Function GetParentBuildingRow(ByVal pBuildingID As Guid) As DataRow
         Try
-            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE RCON0BLD_ID = " & PrepareValue(pBuildingID, DataTypeEnum.GUIDType))
+            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE RCON0BLD_ID = " & PrepareValue(pBuildingID, DataTypeEnum.dtGUID))
         Catch excp As Exception
             ErrorMessage(excp, True)
         End Try
@@ -220,7 +220,7 @@ Public Class frmSpend
     ''' </summary>
     Private Sub dbSpend_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean) Handles dbSpend.DataExceptionOccured
         Try
-            If DataExceptionServer.GetExceptionType(DataException) = DataExceptionServer.DataExceptionTypesEnum.ViolationOfUniqueIndexOrPrimaryKeyException Then
+            If DataExceptionServer.GetExceptionType(DataException) = DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation Then
                 MsgBoxEx(SwitchStrings("هناك سند آخر ( قبض أو صرف ) يحمل الرقم ", "There is a pay voucher or a receipt with number: ") & _
                                     txtBillNo.Text & SwitchStrings(" للعميل ", " for the agent ") & cboAgent.Text & SwitchStrings(", الرجاء اختيار رقم أخر للسند", ", Please enter another number"), MsgBoxStyle.Exclamation)
                 txtBillNo.Focus()
@@ -276,7 +276,7 @@ Public Class frmSpend
             filterString = "SELECT BankName, BillDate, BillNo, CheckDate, CheckNo, Description, ID, " & _
                         "IsPaid, IsRCV, PaymentType, TheValue, TheValueText, FromAgentName " & _
                         "FROM RDAT0RCV " & _
-                        "WHERE (IsRCV = 0) And ID = " & PrepareValue(gidID.Value, ConditionTargetEnum.FieldValue)
+                        "WHERE (IsRCV = 0) And ID = " & PrepareValue(gidID.Value, ConditionTargetEnum.ctMDB)
 
             f.Show(frmReportViewer.ReportTypeEnum.SpendCard, filterString, Nothing)
 

@@ -27,7 +27,7 @@ Public Class PaymentStateComboBox
 
         SelectedIndex = 0
 
-        CriteriaColumDataType = SharedLibraryShared.DataTypeEnum.Numeric
+        CriteriaColumDataType = SharedLibraryShared.DataTypeEnum.dtNumeric
         ItemsHaveValue = True
     End Sub
 End Class

@@ -31,7 +31,7 @@ Public Class PaymentTypeComboBox
 
         SelectedIndex = 0
 
-        CriteriaColumDataType = SharedLibraryShared.DataTypeEnum.Numeric
+        CriteriaColumDataType = SharedLibraryShared.DataTypeEnum.dtNumeric
         ItemsHaveValue = True
     End Sub
 End Class

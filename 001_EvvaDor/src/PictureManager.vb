@@ -109,7 +109,7 @@ Public Class PictureManager
     ''' This action should even be done even if user never update the picture.</remarks>
     Private Sub EnsurePictureRowExists()
         If IsVoid(DLookUp("SELECT ID FROM RCON0PPR WHERE ID = " & _
-            PrepareValue(gValue, DataTypeEnum.ID))) Then
+            PrepareValue(gValue, DataTypeEnum.dtGUID))) Then
 
             ' A new key is raised through ValueChanged before the insert so the bound field
             ' carries the same ID as the new row.
@@ -120,7 +120,7 @@ Public Class PictureManager
 
             RunSql(SharedLibraryResourcesManager.OleMainConnection, _
                 "INSERT INTO RCON0PPR (ID) VALUES (" & _
-                PrepareValue(gValue, DataTypeEnum.ID) & ")")
+                PrepareValue(gValue, DataTypeEnum.dtGUID) & ")")
         End If
     End Sub
 
@@ -545,7 +545,7 @@ Public Class PictureManager
     Private Sub DeletePicture()
         RunSql(SharedLibraryResourcesManager.OleMainConnection, _
             "DELETE FROM RCON0PPR WHERE ID = " & _
-            PrepareValue(gValue, DataTypeEnum.ID))
+            PrepareValue(gValue, DataTypeEnum.dtGUID))
     End Sub
 
     Private Sub SaveImage()

@@ -45,10 +45,10 @@ Partial Class RealtyBrowser
 					Or System.Windows.Forms.AnchorStyles.Right)
 		Me.txtTheBuilding.AutoSize = False
 		Me.txtTheBuilding.BoundColumnName = ""
-		Me.txtTheBuilding.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.StringType
-		Me.txtTheBuilding.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.Lower
-		Me.txtTheBuilding.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-		Me.txtTheBuilding.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Normal
+		Me.txtTheBuilding.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+		Me.txtTheBuilding.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcString
+		Me.txtTheBuilding.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+		Me.txtTheBuilding.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
 		Me.txtTheBuilding.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
 		Me.txtTheBuilding.Location = New System.Drawing.Point(53, 0)
 		Me.txtTheBuilding.Multiline = True
@@ -57,7 +57,7 @@ Partial Class RealtyBrowser
 		Me.txtTheBuilding.Size = New System.Drawing.Size(200, 20)
 		Me.txtTheBuilding.TabIndex = 64
 		Me.txtTheBuilding.Text = ""
-		Me.txtTheBuilding.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.ReadOnly
+		Me.txtTheBuilding.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
 		'
 		'btnLookupBuilding
 		'

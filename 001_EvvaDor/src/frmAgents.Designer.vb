@@ -270,7 +270,7 @@ Partial Class frmAgents
         Me.DateBox1.BoundColumnName = "BirthDate"
         Me.DateBox1.DataBinder = Me.dbAgents
         Me.DateBox1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.DateBox1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.DateBox1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.DateBox1.Location = New System.Drawing.Point(15, 52)
         Me.DateBox1.Name = "DateBox1"
         Me.DateBox1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -298,8 +298,8 @@ Partial Class frmAgents
         Me.EGroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("جواز السفر", "Passport")
         Me.EGroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.EControlLabel4, Me.txtPassportExpDate, Me.EControlLabel3, Me.txtPassportIssueDate, Me.EControlLabel2, Me.txtPassportNo})
         Me.EGroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
-        Me.EGroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coEqualTo
-        Me.EGroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctOperator
+        Me.EGroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.EGroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox1.Location = New System.Drawing.Point(7, 112)
         Me.EGroupBox1.Name = "EGroupBox1"
         Me.EGroupBox1.NoCriteriaValue = CType(100, Short)
@@ -322,7 +322,7 @@ Partial Class frmAgents
         Me.txtPassportExpDate.BoundColumnName = "PassportExpDate"
         Me.txtPassportExpDate.DataBinder = Me.dbAgents
         Me.txtPassportExpDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtPassportExpDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtPassportExpDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPassportExpDate.Location = New System.Drawing.Point(8, 73)
         Me.txtPassportExpDate.Name = "txtPassportExpDate"
         Me.txtPassportExpDate.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -345,7 +345,7 @@ Partial Class frmAgents
         Me.txtPassportIssueDate.BoundColumnName = "PassportIssueDate"
         Me.txtPassportIssueDate.DataBinder = Me.dbAgents
         Me.txtPassportIssueDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtPassportIssueDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtPassportIssueDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPassportIssueDate.Location = New System.Drawing.Point(8, 45)
         Me.txtPassportIssueDate.Name = "txtPassportIssueDate"
         Me.txtPassportIssueDate.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -365,7 +365,7 @@ Partial Class frmAgents
         '
         Me.txtPassportNo.BoundColumnName = "PassportNo"
         Me.txtPassportNo.DataBinder = Me.dbAgents
-        Me.txtPassportNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtPassportNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPassportNo.Location = New System.Drawing.Point(8, 18)
         Me.txtPassportNo.Name = "txtPassportNo"
         Me.txtPassportNo.Size = New System.Drawing.Size(96, 21)
@@ -429,7 +429,7 @@ Partial Class frmAgents
         '
         Me.txtProfession.BoundColumnName = "Profession"
         Me.txtProfession.DataBinder = Me.dbAgents
-        Me.txtProfession.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtProfession.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtProfession.Location = New System.Drawing.Point(215, 52)
         Me.txtProfession.Name = "txtProfession"
         Me.txtProfession.Size = New System.Drawing.Size(108, 21)
@@ -441,8 +441,8 @@ Partial Class frmAgents
         Me.EGroupBox2.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("الإقامة", "Residency")
         Me.EGroupBox2.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtResidencyIssueDate, Me.EControlLabel5, Me.txtResidencyNo, Me.EControlLabel6})
         Me.EGroupBox2.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
-        Me.EGroupBox2.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coEqualTo
-        Me.EGroupBox2.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctOperator
+        Me.EGroupBox2.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.EGroupBox2.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox2.Location = New System.Drawing.Point(208, 216)
         Me.EGroupBox2.Name = "EGroupBox2"
         Me.EGroupBox2.NoCriteriaValue = CType(100, Short)
@@ -455,7 +455,7 @@ Partial Class frmAgents
         Me.txtResidencyIssueDate.BoundColumnName = "ResidencyIssueDate"
         Me.txtResidencyIssueDate.DataBinder = Me.dbAgents
         Me.txtResidencyIssueDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtResidencyIssueDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtResidencyIssueDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtResidencyIssueDate.Location = New System.Drawing.Point(8, 48)
         Me.txtResidencyIssueDate.Name = "txtResidencyIssueDate"
         Me.txtResidencyIssueDate.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -475,7 +475,7 @@ Partial Class frmAgents
         '
         Me.txtResidencyNo.BoundColumnName = "ResidencyNo"
         Me.txtResidencyNo.DataBinder = Me.dbAgents
-        Me.txtResidencyNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtResidencyNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtResidencyNo.Location = New System.Drawing.Point(8, 18)
         Me.txtResidencyNo.Name = "txtResidencyNo"
         Me.txtResidencyNo.Size = New System.Drawing.Size(105, 21)
@@ -505,7 +505,7 @@ Partial Class frmAgents
         Me.txtBirthPlace.BoundColumnName = "BirthPlace"
         Me.txtBirthPlace.DataBinder = Me.dbAgents
         Me.txtBirthPlace.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtBirthPlace.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtBirthPlace.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBirthPlace.Location = New System.Drawing.Point(15, 76)
         Me.txtBirthPlace.Name = "txtBirthPlace"
         Me.txtBirthPlace.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -528,8 +528,8 @@ Partial Class frmAgents
         Me.EGroupBox3.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("بطاقة تعريف إضافية", Nothing)
         Me.EGroupBox3.Controls.AddRange(New System.Windows.Forms.Control() {Me.EControlLabel7, Me.txtAdditionalIDNo, Me.EControlLabel12, Me.cboAdditionalIDType})
         Me.EGroupBox3.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
-        Me.EGroupBox3.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coEqualTo
-        Me.EGroupBox3.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctOperator
+        Me.EGroupBox3.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.EGroupBox3.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox3.Location = New System.Drawing.Point(6, 216)
         Me.EGroupBox3.Name = "EGroupBox3"
         Me.EGroupBox3.NoCriteriaValue = CType(100, Short)
@@ -549,7 +549,7 @@ Partial Class frmAgents
         '
         Me.txtAdditionalIDNo.BoundColumnName = "AdditionalIDNo"
         Me.txtAdditionalIDNo.DataBinder = Me.dbAgents
-        Me.txtAdditionalIDNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtAdditionalIDNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAdditionalIDNo.Location = New System.Drawing.Point(8, 21)
         Me.txtAdditionalIDNo.Name = "txtAdditionalIDNo"
         Me.txtAdditionalIDNo.Size = New System.Drawing.Size(97, 21)
@@ -585,8 +585,8 @@ Partial Class frmAgents
         Me.EGroupBox5.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("بطاقات التعريف", "ID Cards")
         Me.EGroupBox5.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtID_No, Me.txtMilitaryIDNo, Me.Label3, Me.EControlLabel15})
         Me.EGroupBox5.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
-        Me.EGroupBox5.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coEqualTo
-        Me.EGroupBox5.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctOperator
+        Me.EGroupBox5.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.EGroupBox5.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox5.Location = New System.Drawing.Point(208, 112)
         Me.EGroupBox5.Name = "EGroupBox5"
         Me.EGroupBox5.NoCriteriaValue = CType(100, Short)
@@ -598,7 +598,7 @@ Partial Class frmAgents
         '
         Me.txtID_No.BoundColumnName = "ID_No"
         Me.txtID_No.DataBinder = Me.dbAgents
-        Me.txtID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtID_No.Location = New System.Drawing.Point(8, 28)
         Me.txtID_No.Name = "txtID_No"
         Me.txtID_No.Size = New System.Drawing.Size(102, 21)
@@ -644,7 +644,7 @@ Partial Class frmAgents
         '
         Me.txtRemarks.BoundColumnName = "Remarks"
         Me.txtRemarks.DataBinder = Me.dbAgents
-        Me.txtRemarks.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtRemarks.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtRemarks.Location = New System.Drawing.Point(12, 240)
         Me.txtRemarks.Name = "txtRemarks"
         Me.txtRemarks.Size = New System.Drawing.Size(317, 21)
@@ -703,7 +703,7 @@ Partial Class frmAgents
         '
         Me.txtFax.BoundColumnName = "Fax"
         Me.txtFax.DataBinder = Me.dbAgents
-        Me.txtFax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtFax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFax.Location = New System.Drawing.Point(12, 176)
         Me.txtFax.Name = "txtFax"
         Me.txtFax.Size = New System.Drawing.Size(110, 21)
@@ -714,7 +714,7 @@ Partial Class frmAgents
         '
         Me.txtMobil.BoundColumnName = "Mobile"
         Me.txtMobil.DataBinder = Me.dbAgents
-        Me.txtMobil.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtMobil.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtMobil.Location = New System.Drawing.Point(216, 176)
         Me.txtMobil.Name = "txtMobil"
         Me.txtMobil.Size = New System.Drawing.Size(113, 21)
@@ -725,7 +725,7 @@ Partial Class frmAgents
         '
         Me.txtPhone2.BoundColumnName = "Phone2"
         Me.txtPhone2.DataBinder = Me.dbAgents
-        Me.txtPhone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtPhone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPhone2.Location = New System.Drawing.Point(12, 151)
         Me.txtPhone2.Name = "txtPhone2"
         Me.txtPhone2.Size = New System.Drawing.Size(110, 21)
@@ -736,7 +736,7 @@ Partial Class frmAgents
         '
         Me.txtPhone1.BoundColumnName = "Phone1"
         Me.txtPhone1.DataBinder = Me.dbAgents
-        Me.txtPhone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtPhone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPhone1.Location = New System.Drawing.Point(216, 151)
         Me.txtPhone1.Name = "txtPhone1"
         Me.txtPhone1.Size = New System.Drawing.Size(113, 21)
@@ -747,7 +747,7 @@ Partial Class frmAgents
         '
         Me.txtAddress.BoundColumnName = "Address"
         Me.txtAddress.DataBinder = Me.dbAgents
-        Me.txtAddress.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtAddress.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAddress.Location = New System.Drawing.Point(12, 120)
         Me.txtAddress.Name = "txtAddress"
         Me.txtAddress.Size = New System.Drawing.Size(317, 21)
@@ -777,7 +777,7 @@ Partial Class frmAgents
         '
         Me.txtPOBox.BoundColumnName = "ZIPCODE"
         Me.txtPOBox.DataBinder = Me.dbAgents
-        Me.txtPOBox.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtPOBox.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPOBox.Location = New System.Drawing.Point(12, 200)
         Me.txtPOBox.Name = "txtPOBox"
         Me.txtPOBox.Size = New System.Drawing.Size(110, 21)
@@ -788,7 +788,7 @@ Partial Class frmAgents
         '
         Me.ETextBox2.BoundColumnName = "EMail"
         Me.ETextBox2.DataBinder = Me.dbAgents
-        Me.ETextBox2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.ETextBox2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.ETextBox2.Location = New System.Drawing.Point(216, 200)
         Me.ETextBox2.Name = "ETextBox2"
         Me.ETextBox2.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -894,7 +894,7 @@ Partial Class frmAgents
         '
         Me.ETextBox1.BoundColumnName = "SPN_Address"
         Me.ETextBox1.DataBinder = Me.dbAgents
-        Me.ETextBox1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.ETextBox1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.ETextBox1.Location = New System.Drawing.Point(19, 176)
         Me.ETextBox1.Name = "ETextBox1"
         Me.ETextBox1.Size = New System.Drawing.Size(307, 21)
@@ -1006,7 +1006,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_Fax.BoundColumnName = "SPN_Fax"
         Me.txtSPN_Fax.DataBinder = Me.dbAgents
-        Me.txtSPN_Fax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_Fax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_Fax.Location = New System.Drawing.Point(19, 144)
         Me.txtSPN_Fax.Name = "txtSPN_Fax"
         Me.txtSPN_Fax.TabIndex = 8
@@ -1016,7 +1016,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_Mobil.BoundColumnName = "SPN_Mobile"
         Me.txtSPN_Mobil.DataBinder = Me.dbAgents
-        Me.txtSPN_Mobil.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_Mobil.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_Mobil.Location = New System.Drawing.Point(224, 144)
         Me.txtSPN_Mobil.Name = "txtSPN_Mobil"
         Me.txtSPN_Mobil.TabIndex = 7
@@ -1026,7 +1026,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_Phone2.BoundColumnName = "SPN_Phone2"
         Me.txtSPN_Phone2.DataBinder = Me.dbAgents
-        Me.txtSPN_Phone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_Phone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_Phone2.Location = New System.Drawing.Point(19, 120)
         Me.txtSPN_Phone2.Name = "txtSPN_Phone2"
         Me.txtSPN_Phone2.TabIndex = 6
@@ -1036,7 +1036,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_Phone1.BoundColumnName = "SPN_Phone1"
         Me.txtSPN_Phone1.DataBinder = Me.dbAgents
-        Me.txtSPN_Phone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_Phone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_Phone1.Location = New System.Drawing.Point(224, 120)
         Me.txtSPN_Phone1.Name = "txtSPN_Phone1"
         Me.txtSPN_Phone1.TabIndex = 5
@@ -1046,7 +1046,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_ID_Source.BoundColumnName = "SPN_ID_Source"
         Me.txtSPN_ID_Source.DataBinder = Me.dbAgents
-        Me.txtSPN_ID_Source.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_ID_Source.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_ID_Source.Location = New System.Drawing.Point(224, 80)
         Me.txtSPN_ID_Source.Name = "txtSPN_ID_Source"
         Me.txtSPN_ID_Source.TabIndex = 4
@@ -1057,7 +1057,7 @@ Partial Class frmAgents
         Me.txtSPN_ID_Date.BoundColumnName = "SPN_ID_Date"
         Me.txtSPN_ID_Date.DataBinder = Me.dbAgents
         Me.txtSPN_ID_Date.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtSPN_ID_Date.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_ID_Date.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_ID_Date.Location = New System.Drawing.Point(19, 56)
         Me.txtSPN_ID_Date.Name = "txtSPN_ID_Date"
         Me.txtSPN_ID_Date.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -1068,7 +1068,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_ID_No.BoundColumnName = "SPN_ID_No"
         Me.txtSPN_ID_No.DataBinder = Me.dbAgents
-        Me.txtSPN_ID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_ID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_ID_No.Location = New System.Drawing.Point(224, 56)
         Me.txtSPN_ID_No.Name = "txtSPN_ID_No"
         Me.txtSPN_ID_No.TabIndex = 2
@@ -1078,7 +1078,7 @@ Partial Class frmAgents
         '
         Me.txtSPN_Name.BoundColumnName = "SPN_Name"
         Me.txtSPN_Name.DataBinder = Me.dbAgents
-        Me.txtSPN_Name.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtSPN_Name.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_Name.Location = New System.Drawing.Point(224, 24)
         Me.txtSPN_Name.Name = "txtSPN_Name"
         Me.txtSPN_Name.TabIndex = 0
@@ -1107,9 +1107,9 @@ Partial Class frmAgents
         'picAgent
         '
         Me.picAgent.BoundColumnName = "Picture_ID"
-        Me.picAgent.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNone
+        Me.picAgent.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.None
         Me.picAgent.CriteriaColumnName = Nothing
-        Me.picAgent.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coNone
+        Me.picAgent.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.None
         Me.picAgent.DataBinder = Me.dbAgents
         Me.picAgent.Location = New System.Drawing.Point(224, 32)
         Me.picAgent.Name = "picAgent"
@@ -1175,9 +1175,9 @@ Partial Class frmAgents
         'picSponsor
         '
         Me.picSponsor.BoundColumnName = "SPN_Picture_ID"
-        Me.picSponsor.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNone
+        Me.picSponsor.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.None
         Me.picSponsor.CriteriaColumnName = Nothing
-        Me.picSponsor.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coNone
+        Me.picSponsor.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.None
         Me.picSponsor.DataBinder = Me.dbAgents
         Me.picSponsor.Location = New System.Drawing.Point(16, 32)
         Me.picSponsor.Name = "picSponsor"
@@ -1209,7 +1209,7 @@ Partial Class frmAgents
         '
         Me.txtNameA.BoundColumnName = "NameA"
         Me.txtNameA.DataBinder = Me.dbAgents
-        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNameA.Location = New System.Drawing.Point(68, 11)
         Me.txtNameA.Name = "txtNameA"
         Me.txtNameA.Size = New System.Drawing.Size(136, 21)
@@ -1221,13 +1221,13 @@ Partial Class frmAgents
         Me.txtCode.BoundColumnName = "Code"
         Me.txtCode.DataBinder = Me.dbAgents
         Me.txtCode.ExtraDisAllowedChars = "+-"
-        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.icInvalidateOnChange
+        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCode.Location = New System.Drawing.Point(294, 12)
         Me.txtCode.Name = "txtCode"
         Me.txtCode.Size = New System.Drawing.Size(48, 21)
         Me.txtCode.TabIndex = 0
         Me.txtCode.Text = ""
-        Me.txtCode.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.None
+        Me.txtCode.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'gidID
         '

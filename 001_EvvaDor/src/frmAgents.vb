@@ -116,8 +116,8 @@ Public Class frmAgents
     Private Sub dbAgents_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean) Handles dbAgents.DataExceptionOccured
         Try
             Select Case GetExceptionType(DataException)
-                Case DataExceptionTypesEnum.ConstraintError
-                    If DataOperation = DataOperationsEnum.doDeleting Then
+                Case DataExceptionTypesEnum.ReferentialIntegrityViolation
+                    If DataOperation = DataOperationsEnum.Delete Then
                         Select Case GetRelatedTableName(DataException)
                             ' Receipts get their own message. Any other related table is reported
                             ' as contracts.
@@ -128,7 +128,7 @@ Public Class frmAgents
                         End Select
                         Exit Sub
                     End If
-                Case DataExceptionTypesEnum.DuplicateError
+                Case DataExceptionTypesEnum.UniqueConstraintViolation
                     MsgBoxEx("هناك عميل يحمل هذا الرقم والاسم", "There is already an agent with the same code and name", MsgBoxStyle.Exclamation)
                     txtCode.Focus()
             End Select

@@ -133,7 +133,7 @@ Partial Class frmAlienations
         Me.cboAgentName.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.cboAgentName.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboAgentName.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.cboAgentName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.cboAgentName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboAgentName.Location = New System.Drawing.Point(145, 47)
         Me.cboAgentName.Name = "cboAgentName"
         Me.cboAgentName.RowSource = "SELECT ID, ID_No, Code, NameA  FROM RCON0AGN Where IsOwner = 0 AND IsSpendDestina" & _
@@ -157,13 +157,13 @@ Partial Class frmAlienations
         Me.txtAlienationNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtAlienationNo.BoundColumnName = "Code"
         Me.txtAlienationNo.DataBinder = Me.dbAlienations
-        Me.txtAlienationNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.txtAlienationNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAlienationNo.Location = New System.Drawing.Point(292, 16)
         Me.txtAlienationNo.Name = "txtAlienationNo"
         Me.txtAlienationNo.Size = New System.Drawing.Size(64, 21)
         Me.txtAlienationNo.TabIndex = 52
         Me.txtAlienationNo.Text = ""
-        Me.txtAlienationNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Number
+        Me.txtAlienationNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'Label2
         '
@@ -181,7 +181,7 @@ Partial Class frmAlienations
         Me.txtDate.BoundColumnName = "Alienation_Date"
         Me.txtDate.DataBinder = Me.dbAlienations
         Me.txtDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.txtDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDate.Location = New System.Drawing.Point(96, 16)
         Me.txtDate.Name = "txtDate"
         Me.txtDate.Size = New System.Drawing.Size(112, 21)
@@ -205,7 +205,7 @@ Partial Class frmAlienations
         Me.cboIdendityType.DisplayMember = "NameA"
         Me.cboIdendityType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboIdendityType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.cboIdendityType.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.cboIdendityType.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboIdendityType.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("البطاقة المدنية", "ID")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("جواز السفر", "Passport"))})
         Me.cboIdendityType.Location = New System.Drawing.Point(146, 73)
         Me.cboIdendityType.Name = "cboIdendityType"
@@ -219,15 +219,15 @@ Partial Class frmAlienations
         '
         Me.txtAgent_ID_No.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtAgent_ID_No.BoundColumnName = "Agent_ID_No"
-        Me.txtAgent_ID_No.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.ntString
+        Me.txtAgent_ID_No.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.txtAgent_ID_No.DataBinder = Me.dbAlienations
-        Me.txtAgent_ID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.txtAgent_ID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAgent_ID_No.Location = New System.Drawing.Point(34, 73)
         Me.txtAgent_ID_No.Name = "txtAgent_ID_No"
         Me.txtAgent_ID_No.Size = New System.Drawing.Size(112, 21)
         Me.txtAgent_ID_No.TabIndex = 57
         Me.txtAgent_ID_No.Text = ""
-        Me.txtAgent_ID_No.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Number
+        Me.txtAgent_ID_No.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'Label4
         '
@@ -245,7 +245,7 @@ Partial Class frmAlienations
         Me.txtStartDate.BoundColumnName = "StartDate"
         Me.txtStartDate.DataBinder = Me.dbAlienations
         Me.txtStartDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtStartDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.txtStartDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtStartDate.Location = New System.Drawing.Point(242, 155)
         Me.txtStartDate.Name = "txtStartDate"
         Me.txtStartDate.Size = New System.Drawing.Size(114, 21)
@@ -280,13 +280,13 @@ Partial Class frmAlienations
         Me.txtAgent_Name.BoundColumnName = "Agent_Name"
         Me.txtAgent_Name.DataBinder = Me.dbAlienations
         Me.txtAgent_Name.ExtraDisAllowedChars = "+-"
-        Me.txtAgent_Name.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.txtAgent_Name.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAgent_Name.Location = New System.Drawing.Point(234, 73)
         Me.txtAgent_Name.Name = "txtAgent_Name"
         Me.txtAgent_Name.Size = New System.Drawing.Size(122, 21)
         Me.txtAgent_Name.TabIndex = 64
         Me.txtAgent_Name.Text = ""
-        Me.txtAgent_Name.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Number
+        Me.txtAgent_Name.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'btnBuildAlienationFile
         '
@@ -317,7 +317,7 @@ Partial Class frmAlienations
         '
         Me.txtAlienationFileName.BoundColumnName = "AlienationFileName"
         Me.txtAlienationFileName.DataBinder = Me.dbAlienations
-        Me.txtAlienationFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidateOnChange
+        Me.txtAlienationFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAlienationFileName.Location = New System.Drawing.Point(60, 183)
         Me.txtAlienationFileName.Name = "txtAlienationFileName"
         Me.txtAlienationFileName.RightToLeft = System.Windows.Forms.RightToLeft.No

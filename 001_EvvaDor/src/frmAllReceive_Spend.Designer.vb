@@ -161,7 +161,7 @@ Partial Class frmAllReceive_Spend
         '
         'qmMain
         '
-        Me.qmMain.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.QueryManagerCriteria
+        Me.qmMain.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qmMain.ParentForm = Me
         '
         'lblBuilding
@@ -220,9 +220,9 @@ Partial Class frmAllReceive_Spend
         Me.chkIncludeChildBuildings.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("إظهار بيانات الشقق والمكاتب والمحلات التابعة للبناء", "Show data for flats, shops and offices in the building")
         Me.chkIncludeChildBuildings.Checked = True
         Me.chkIncludeChildBuildings.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkIncludeChildBuildings.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Char
-        Me.chkIncludeChildBuildings.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LogicalEqual
-        Me.chkIncludeChildBuildings.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.QueryManagerCriteria
+        Me.chkIncludeChildBuildings.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkIncludeChildBuildings.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkIncludeChildBuildings.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkIncludeChildBuildings.Enabled = False
         Me.chkIncludeChildBuildings.Location = New System.Drawing.Point(384, 40)
         Me.chkIncludeChildBuildings.Name = "chkIncludeChildBuildings"
@@ -544,9 +544,9 @@ Partial Class frmAllReceive_Spend
         'chkPrintOwnerVersion
         '
         Me.chkPrintOwnerVersion.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("طباعة نسخة للمالك ونسخة للعميل", "Print two versions, for the owner and the agent")
-        Me.chkPrintOwnerVersion.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Char
-        Me.chkPrintOwnerVersion.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LogicalEqual
-        Me.chkPrintOwnerVersion.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.QueryManagerCriteria
+        Me.chkPrintOwnerVersion.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkPrintOwnerVersion.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkPrintOwnerVersion.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkPrintOwnerVersion.Enabled = False
         Me.chkPrintOwnerVersion.Location = New System.Drawing.Point(376, 27)
         Me.chkPrintOwnerVersion.Name = "chkPrintOwnerVersion"
@@ -556,9 +556,9 @@ Partial Class frmAllReceive_Spend
         'chkPrintAsCards
         '
         Me.chkPrintAsCards.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("طباعة الوصولات كبطاقات", "Print receipts as cards")
-        Me.chkPrintAsCards.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Char
-        Me.chkPrintAsCards.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LogicalEqual
-        Me.chkPrintAsCards.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.QueryManagerCriteria
+        Me.chkPrintAsCards.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkPrintAsCards.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkPrintAsCards.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkPrintAsCards.Location = New System.Drawing.Point(456, 5)
         Me.chkPrintAsCards.Name = "chkPrintAsCards"
         Me.chkPrintAsCards.Size = New System.Drawing.Size(216, 17)
@@ -626,10 +626,10 @@ Partial Class frmAllReceive_Spend
         'txtToDate
         '
         Me.txtToDate.BoundColumnName = "BillDate"
-        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.SmallDateTime
+        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtToDate.CriteriaColumnName = "BillDate"
-        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessThanOrEqualTo
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Focus
+        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToDate.Location = New System.Drawing.Point(208, 40)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.QueryManager = Me.qmMain
@@ -640,10 +640,10 @@ Partial Class frmAllReceive_Spend
         'txtFromDate
         '
         Me.txtFromDate.BoundColumnName = "BillDate"
-        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.SmallDateTime
+        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtFromDate.CriteriaColumnName = "BillDate"
-        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterThanOrEqualTo
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Focus
+        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromDate.Location = New System.Drawing.Point(208, 8)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.QueryManager = Me.qmMain
@@ -745,8 +745,8 @@ Partial Class frmAllReceive_Spend
         '
         Me.txtReceiptNo.BoundColumnName = ""
         Me.txtReceiptNo.CriteriaColumnName = "BillNo"
-        Me.txtReceiptNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LinqLike
-        Me.txtReceiptNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Focus
+        Me.txtReceiptNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.txtReceiptNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtReceiptNo.Location = New System.Drawing.Point(472, 104)
         Me.txtReceiptNo.Name = "txtReceiptNo"
         Me.txtReceiptNo.QueryManager = Me.qmMain
@@ -766,8 +766,8 @@ Partial Class frmAllReceive_Spend
         '
         Me.ETextBox1.BoundColumnName = ""
         Me.ETextBox1.CriteriaColumnName = "CheckNo"
-        Me.ETextBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LinqLike
-        Me.ETextBox1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Focus
+        Me.ETextBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.ETextBox1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.ETextBox1.Location = New System.Drawing.Point(208, 104)
         Me.ETextBox1.Name = "ETextBox1"
         Me.ETextBox1.QueryManager = Me.qmMain

@@ -469,12 +469,12 @@ Public Class frmAllReceive_Spend
             ' earlier values.
             If IsVoid(Me.txtFromDate.Value) = False Then
                 Dim vCriteria As String = gCriteria
-                vCriteria = vCriteria.Replace(Me.txtFromDate.GetCriteria(SharedLibraryData.ConditionTargetEnum.QueryManagerCriteria), "")
+                vCriteria = vCriteria.Replace(Me.txtFromDate.GetCriteria(SharedLibraryData.ConditionTargetEnum.ctMDB), "")
                 vCriteria = vCriteria.Replace("WHERE", "")
                 If vCriteria <> "" AndAlso IsMonoString(vCriteria, " "c) Then vCriteria = ""
                 vCriteria = vCriteria.Replace("AND  AND", "AND")
-                Dim vCondition As String = SharedLibraryData.AssembleCondition("BillDate", Me.txtFromDate.Value, SharedLibraryData.ComparisonOperatorEnum.LessThan, SharedLibraryData.WildcardsEnum.None, SharedLibraryData.DataTypeConvertionEnum.DefaultConvertion, SharedLibraryData.ConditionTargetEnum.QueryManagerCriteria, SharedLibraryShared.DataTypeEnum.SmallDateTime)
-                SharedLibraryData.GatherConditions(vCriteria, vCondition, SharedLibraryData.LogicalOperators.AndOperator)
+                Dim vCondition As String = SharedLibraryData.AssembleCondition("BillDate", Me.txtFromDate.Value, SharedLibraryData.ComparisonOperatorEnum.LessThan, SharedLibraryData.WildcardsEnum.None, SharedLibraryData.DataTypeConvertionEnum.tcNone, SharedLibraryData.ConditionTargetEnum.ctMDB, SharedLibraryShared.DataTypeEnum.dtDate)
+                SharedLibraryData.GatherConditions(vCriteria, vCondition, SharedLibraryData.LogicalOperators.opAND)
                 gPreviousTotal.Debit = nvDouble(SharedLibraryData.DLookUp(SharedLibraryData.AddCondition("SELECT SUM (Debit) FROM QR_Balance ", vCriteria)))
                 gPreviousTotal.Credit = nvDouble(SharedLibraryData.DLookUp(SharedLibraryData.AddCondition("SELECT SUM (Credit) FROM QR_Balance ", vCriteria)))
             End If
@@ -573,7 +573,7 @@ Public Class frmAllReceive_Spend
                 Me.cboAgent.CriteriaColumnName = "AgentID"
 
             End If
-            gCriteria = qmMain.GetCriteria(SharedLibraryData.CriteriaTypeEnum.AllCriteria)
+            gCriteria = qmMain.GetCriteria(SharedLibraryData.CriteriaTypeEnum.ctWhere)
             Select Case Me.gOpenMode
                 Case OpenModesEnum.Spend
                     vIDColumnName = "BuildingID"
@@ -582,7 +582,7 @@ Public Class frmAllReceive_Spend
                 Case OpenModesEnum.Balance
                     vIDColumnName = "UnitID"
             End Select
-            vMainFilterCondition = SharedLibraryData.AssembleCondition(vIDColumnName, Me.gidRCON0BLD_ID.Value, SharedLibraryData.ComparisonOperatorEnum.LogicalEqual, SharedLibraryData.WildcardsEnum.None, SharedLibraryData.DataTypeConvertionEnum.DefaultConvertion, SharedLibraryData.ConditionTargetEnum.QueryManagerCriteria, SharedLibraryShared.DataTypeEnum.Numeric)
+            vMainFilterCondition = SharedLibraryData.AssembleCondition(vIDColumnName, Me.gidRCON0BLD_ID.Value, SharedLibraryData.ComparisonOperatorEnum.EqualTo, SharedLibraryData.WildcardsEnum.None, SharedLibraryData.DataTypeConvertionEnum.tcNone, SharedLibraryData.ConditionTargetEnum.ctMDB, SharedLibraryShared.DataTypeEnum.dtGUID)
             ' With a whole building chosen and child units included, a row matches if it is the
             ' building itself or belongs to it. The OR pair is bracketed so the AND that follows
             ' applies to both parts.
@@ -595,13 +595,13 @@ Public Class frmAllReceive_Spend
                     Case OpenModesEnum.Balance
                         vIDColumnName = "BuildingID"
                 End Select
-                vChildBuildingFilterCondition = SharedLibraryData.AssembleCondition(vIDColumnName, gidRCON0BLD_ID.Value, SharedLibraryData.ComparisonOperatorEnum.LogicalEqual, SharedLibraryData.WildcardsEnum.None, SharedLibraryData.DataTypeConvertionEnum.DefaultConvertion, SharedLibraryData.ConditionTargetEnum.QueryManagerCriteria, SharedLibraryShared.DataTypeEnum.Numeric)
-                SharedLibraryData.GatherConditions(vMainFilterCondition, vChildBuildingFilterCondition, SharedLibraryData.LogicalOperators.OrOperator)
+                vChildBuildingFilterCondition = SharedLibraryData.AssembleCondition(vIDColumnName, gidRCON0BLD_ID.Value, SharedLibraryData.ComparisonOperatorEnum.EqualTo, SharedLibraryData.WildcardsEnum.None, SharedLibraryData.DataTypeConvertionEnum.tcNone, SharedLibraryData.ConditionTargetEnum.ctMDB, SharedLibraryShared.DataTypeEnum.dtGUID)
+                SharedLibraryData.GatherConditions(vMainFilterCondition, vChildBuildingFilterCondition, SharedLibraryData.LogicalOperators.opOR)
                 If vMainFilterCondition <> "" Then
                     vMainFilterCondition = "(" & vMainFilterCondition & ")"
                 End If
             End If
-            SharedLibraryData.GatherConditions(gCriteria, vMainFilterCondition, SharedLibraryData.LogicalOperators.AndOperator)
+            SharedLibraryData.GatherConditions(gCriteria, vMainFilterCondition, SharedLibraryData.LogicalOperators.opAND)
 
             ' The Receive base statement already ends in a WHERE clause, so the criteria are
             ' joined to it with AND instead of a second WHERE.
@@ -612,8 +612,8 @@ Public Class frmAllReceive_Spend
             End If
             gSelectStatment = Me.gBaseSelectStatment
             If Me.gOpenMode = OpenModesEnum.Receive Then
-                SharedLibraryData.GatherConditions(gCriteria, GetContractTypeCondition(), LogicalOperators.AndOperator)
-                SharedLibraryData.GatherConditions(gSelectStatment, gCriteria, LogicalOperators.AndOperator)
+                SharedLibraryData.GatherConditions(gCriteria, GetContractTypeCondition(), LogicalOperators.opAND)
+                SharedLibraryData.GatherConditions(gSelectStatment, gCriteria, LogicalOperators.opAND)
             ElseIf gOpenMode = OpenModesEnum.FreeReceive Then
                 gSelectStatment = AddCondition(gSelectStatment, gCriteria)
             ElseIf gCriteria <> Nothing Then
@@ -1189,7 +1189,7 @@ Public Class frmAllReceive_Spend
             Case 1
                 vContractStateCondition = "IsClosed <> 0"
         End Select
-        SharedLibraryData.GatherConditions(Condition, vContractStateCondition, LogicalOperators.AndOperator)
+        SharedLibraryData.GatherConditions(Condition, vContractStateCondition, LogicalOperators.opAND)
     End Sub
 
     ''' <summary>

@@ -70,30 +70,30 @@ Partial Class frmBackupRestore
         'txtBackupName
         '
         Me.txtBackupName.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.txtBackupName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
-        Me.txtBackupName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.None
-        Me.txtBackupName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Contains
-        Me.txtBackupName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Normal
+        Me.txtBackupName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.txtBackupName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+        Me.txtBackupName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.txtBackupName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.txtBackupName.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.ShortDate
-        Me.txtBackupName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.No
+        Me.txtBackupName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
         Me.txtBackupName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
         Me.txtBackupName.Location = New System.Drawing.Point(166, 167)
         Me.txtBackupName.Name = "txtBackupName"
         Me.txtBackupName.Size = New System.Drawing.Size(156, 21)
         Me.txtBackupName.TabIndex = 5
         Me.txtBackupName.Text = ""
-        Me.txtBackupName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Normal
+        Me.txtBackupName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'txtBackupDescription
         '
         Me.txtBackupDescription.AcceptsReturn = True
         Me.txtBackupDescription.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.txtBackupDescription.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
-        Me.txtBackupDescription.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.None
-        Me.txtBackupDescription.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Contains
-        Me.txtBackupDescription.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Normal
+        Me.txtBackupDescription.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.txtBackupDescription.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+        Me.txtBackupDescription.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.txtBackupDescription.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.txtBackupDescription.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.ShortDate
-        Me.txtBackupDescription.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.No
+        Me.txtBackupDescription.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
         Me.txtBackupDescription.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
         Me.txtBackupDescription.Location = New System.Drawing.Point(12, 199)
         Me.txtBackupDescription.Multiline = True
@@ -102,7 +102,7 @@ Partial Class frmBackupRestore
         Me.txtBackupDescription.Size = New System.Drawing.Size(310, 66)
         Me.txtBackupDescription.TabIndex = 6
         Me.txtBackupDescription.Text = ""
-        Me.txtBackupDescription.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Normal
+        Me.txtBackupDescription.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'Label1
         '
@@ -192,9 +192,9 @@ Partial Class frmBackupRestore
         Me.chkRepairDatabase.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("اصلاح قاعدة البيانات قبل النسخ", "Fix database before copy")
         Me.chkRepairDatabase.Checked = True
         Me.chkRepairDatabase.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkRepairDatabase.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
-        Me.chkRepairDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Contains
-        Me.chkRepairDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Normal
+        Me.chkRepairDatabase.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.chkRepairDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.chkRepairDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkRepairDatabase.Location = New System.Drawing.Point(96, 307)
         Me.chkRepairDatabase.Name = "chkRepairDatabase"
         Me.chkRepairDatabase.Size = New System.Drawing.Size(224, 16)
@@ -203,10 +203,10 @@ Partial Class frmBackupRestore
         'cboCompressionRatio
         '
         Me.cboCompressionRatio.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.cboCompressionRatio.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.Automatic
-        Me.cboCompressionRatio.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Number
-        Me.cboCompressionRatio.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.cboCompressionRatio.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Normal
+        Me.cboCompressionRatio.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.OnLoad
+        Me.cboCompressionRatio.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboCompressionRatio.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.cboCompressionRatio.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.cboCompressionRatio.DisplayComboButton = SharedLibrary.eComboBox.DisplayComboButtonEnum.Always
         Me.cboCompressionRatio.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboCompressionRatio.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
@@ -275,12 +275,12 @@ Partial Class frmBackupRestore
         'txtDatabaseFileName
         '
         Me.txtDatabaseFileName.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.txtDatabaseFileName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
-        Me.txtDatabaseFileName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.None
-        Me.txtDatabaseFileName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Contains
-        Me.txtDatabaseFileName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Normal
+        Me.txtDatabaseFileName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.txtDatabaseFileName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+        Me.txtDatabaseFileName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.txtDatabaseFileName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.txtDatabaseFileName.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.ShortDate
-        Me.txtDatabaseFileName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.No
+        Me.txtDatabaseFileName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
         Me.txtDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
         Me.txtDatabaseFileName.Location = New System.Drawing.Point(40, 127)
         Me.txtDatabaseFileName.Name = "txtDatabaseFileName"
@@ -288,7 +288,7 @@ Partial Class frmBackupRestore
         Me.txtDatabaseFileName.Size = New System.Drawing.Size(282, 21)
         Me.txtDatabaseFileName.TabIndex = 3
         Me.txtDatabaseFileName.Text = ""
-        Me.txtDatabaseFileName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Normal
+        Me.txtDatabaseFileName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'btnBrowseDatabaseFile
         '

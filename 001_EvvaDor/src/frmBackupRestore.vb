@@ -321,7 +321,7 @@ Public Class frmBackupRestore
             Else
 
                 Database = txtDatabaseFileName.Text
-                DatabaseConnectionString = BuildOleConnectionString(Database, , , , OleConnectionOpenModesEnum.ShareDeny_None_ReadWrite)
+                DatabaseConnectionString = BuildOleConnectionString(Database, , , , OleConnectionOpenModesEnum.ShareDenyNone)
 
             End If
 
@@ -642,7 +642,7 @@ Public Class frmBackupRestore
         Try
             SetStatus("اختبار القاعدة المستعادة للتأكد من سلامتها...")
 
-            DatabaseTestConnection = New OleDb.OleDbConnection(BuildOleConnectionString(pRestoredDatabaseFileName, , , , OleConnectionOpenModesEnum.WriteConflict_Deny_ReadWrite))
+            DatabaseTestConnection = New OleDb.OleDbConnection(BuildOleConnectionString(pRestoredDatabaseFileName, , , , OleConnectionOpenModesEnum.Exclusive))
             OpenConnection(DatabaseTestConnection)
 
             Return True
@@ -689,7 +689,7 @@ Public Class frmBackupRestore
 
                     DatabaseFileName = pDestinationFileName
 
-                    If EstablishMainConnection(pDestinationFileName, OleConnectionOpenModesEnum.WriteConflict_Deny_ReadWrite) = EstablishOleConnectionResultsEnum.Success Then
+                    If EstablishMainConnection(pDestinationFileName, OleConnectionOpenModesEnum.Exclusive) = EstablishOleConnectionResultsEnum.Success Then
                         MsgBoxEx(SwitchStrings("تم بنجاح الارتباط بقاعدة البيانات المستعادة", "Connecting to the restored database") & vbNewLine & vbNewLine & pDestinationFileName & vbNewLine & vbNewLine & SwitchStrings("وأصبحت القاعدة الحالية", "accomplished successfully, and it becoms the current database"), MsgBoxStyle.Information)
                     Else
                         MsgBoxEx("فشلت محاولة الارتباط بقاعدة البيانات المستعادة", "Failed to connecte to the restored database", MsgBoxStyle.Exclamation)

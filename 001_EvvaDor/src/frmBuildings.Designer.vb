@@ -230,7 +230,7 @@ Partial Class frmBuildings
         Me.txtNameA.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtNameA.BoundColumnName = "NameA"
         Me.txtNameA.DataBinder = Me.dbBuilding
-        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNameA.Location = New System.Drawing.Point(13, 9)
         Me.txtNameA.Name = "txtNameA"
         Me.txtNameA.Size = New System.Drawing.Size(91, 21)
@@ -252,7 +252,7 @@ Partial Class frmBuildings
         Me.txtCode.BoundColumnName = "Code"
         Me.txtCode.DataBinder = Me.dbBuilding
         Me.txtCode.ExtraDisAllowedChars = "+-"
-        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCode.Location = New System.Drawing.Point(280, 9)
         Me.txtCode.Name = "txtCode"
         Me.txtCode.Size = New System.Drawing.Size(60, 21)
@@ -280,7 +280,7 @@ Partial Class frmBuildings
         '
         Me.txtSeatsNo.BoundColumnName = "SeatsNo"
         Me.txtSeatsNo.DataBinder = Me.dbBuilding
-        Me.txtSeatsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtSeatsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSeatsNo.Location = New System.Drawing.Point(10, 5)
         Me.txtSeatsNo.Name = "txtSeatsNo"
         Me.txtSeatsNo.SelectAllOnEnter = True
@@ -293,7 +293,7 @@ Partial Class frmBuildings
         '
         Me.txtLivingRoomsNo.BoundColumnName = "LivingRoomsNo"
         Me.txtLivingRoomsNo.DataBinder = Me.dbBuilding
-        Me.txtLivingRoomsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtLivingRoomsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtLivingRoomsNo.Location = New System.Drawing.Point(220, 6)
         Me.txtLivingRoomsNo.Name = "txtLivingRoomsNo"
         Me.txtLivingRoomsNo.SelectAllOnEnter = True
@@ -322,7 +322,7 @@ Partial Class frmBuildings
         '
         Me.txtBedRoomsNo.BoundColumnName = "BedRoomsNo"
         Me.txtBedRoomsNo.DataBinder = Me.dbBuilding
-        Me.txtBedRoomsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtBedRoomsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBedRoomsNo.Location = New System.Drawing.Point(10, 32)
         Me.txtBedRoomsNo.Name = "txtBedRoomsNo"
         Me.txtBedRoomsNo.SelectAllOnEnter = True
@@ -335,7 +335,7 @@ Partial Class frmBuildings
         '
         Me.txtKitchensNo.BoundColumnName = "KitchensNo"
         Me.txtKitchensNo.DataBinder = Me.dbBuilding
-        Me.txtKitchensNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtKitchensNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtKitchensNo.Location = New System.Drawing.Point(220, 31)
         Me.txtKitchensNo.Name = "txtKitchensNo"
         Me.txtKitchensNo.SelectAllOnEnter = True
@@ -356,7 +356,7 @@ Partial Class frmBuildings
         '
         Me.txtBathsNo.BoundColumnName = "BathsNo"
         Me.txtBathsNo.DataBinder = Me.dbBuilding
-        Me.txtBathsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtBathsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBathsNo.Location = New System.Drawing.Point(10, 58)
         Me.txtBathsNo.Name = "txtBathsNo"
         Me.txtBathsNo.SelectAllOnEnter = True
@@ -377,7 +377,7 @@ Partial Class frmBuildings
         '
         Me.txtBalkonsNo.BoundColumnName = "BalkonsNo"
         Me.txtBalkonsNo.DataBinder = Me.dbBuilding
-        Me.txtBalkonsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtBalkonsNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBalkonsNo.Location = New System.Drawing.Point(220, 56)
         Me.txtBalkonsNo.Name = "txtBalkonsNo"
         Me.txtBalkonsNo.SelectAllOnEnter = True
@@ -407,9 +407,9 @@ Partial Class frmBuildings
         '
         Me.chkHasGroundFloor.BoundColumnName = ""
         Me.chkHasGroundFloor.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("يوجد دور أرضي", "Has a ground floor")
-        Me.chkHasGroundFloor.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
-        Me.chkHasGroundFloor.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Contains
-        Me.chkHasGroundFloor.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Value
+        Me.chkHasGroundFloor.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.chkHasGroundFloor.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.chkHasGroundFloor.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkHasGroundFloor.Location = New System.Drawing.Point(6, 9)
         Me.chkHasGroundFloor.Name = "chkHasGroundFloor"
         Me.chkHasGroundFloor.Size = New System.Drawing.Size(106, 16)
@@ -418,7 +418,7 @@ Partial Class frmBuildings
         'txtFloorNo
         '
         Me.txtFloorNo.BoundColumnName = ""
-        Me.txtFloorNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtFloorNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFloorNo.Location = New System.Drawing.Point(294, 8)
         Me.txtFloorNo.Name = "txtFloorNo"
         Me.txtFloorNo.SelectAllOnEnter = True
@@ -438,7 +438,7 @@ Partial Class frmBuildings
         'txtUndergroundFloorNo
         '
         Me.txtUndergroundFloorNo.BoundColumnName = ""
-        Me.txtUndergroundFloorNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtUndergroundFloorNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtUndergroundFloorNo.Location = New System.Drawing.Point(146, 7)
         Me.txtUndergroundFloorNo.Name = "txtUndergroundFloorNo"
         Me.txtUndergroundFloorNo.SelectAllOnEnter = True
@@ -460,10 +460,10 @@ Partial Class frmBuildings
         Me.cboTheView.AddEmptyRow = True
         Me.cboTheView.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboTheView.BoundColumnName = "TheView"
-        Me.cboTheView.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
+        Me.cboTheView.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboTheView.DataBinder = Me.dbBuilding
         Me.cboTheView.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboTheView.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.cboTheView.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboTheView.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("", "")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("على شارع", "One street")), New SharedLibrary.eComboBox.ValueItem(2, New SharedLibrary.SharedLibraryShared.DualStrings("على شارعين", "Two streets")), New SharedLibrary.eComboBox.ValueItem(3, New SharedLibrary.SharedLibraryShared.DualStrings("على ثلاثة شوارع", "Three streets")), New SharedLibrary.eComboBox.ValueItem(4, New SharedLibrary.SharedLibraryShared.DualStrings("على أربعة شوارع", "Four streets"))})
         Me.cboTheView.ItemsIndexOffset = 0
         Me.cboTheView.Location = New System.Drawing.Point(222, 60)
@@ -494,13 +494,13 @@ Partial Class frmBuildings
         Me.txtBValue.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtBValue.BoundColumnName = "BValue"
         Me.txtBValue.DataBinder = Me.dbBuilding
-        Me.txtBValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtBValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBValue.Location = New System.Drawing.Point(13, 59)
         Me.txtBValue.Name = "txtBValue"
         Me.txtBValue.Size = New System.Drawing.Size(91, 21)
         Me.txtBValue.TabIndex = 5
         Me.txtBValue.Text = ""
-        Me.txtBValue.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Money
+        Me.txtBValue.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'lblContractNo
         '
@@ -516,7 +516,7 @@ Partial Class frmBuildings
         Me.txtOwnContractNo.BoundColumnName = "OwnContractNo"
         Me.txtOwnContractNo.DataBinder = Me.dbBuilding
         Me.txtOwnContractNo.ExtraDisAllowedChars = ""
-        Me.txtOwnContractNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtOwnContractNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtOwnContractNo.Location = New System.Drawing.Point(7, 19)
         Me.txtOwnContractNo.Name = "txtOwnContractNo"
         Me.txtOwnContractNo.Size = New System.Drawing.Size(89, 21)
@@ -528,7 +528,7 @@ Partial Class frmBuildings
         Me.txtOwnContractDate.BoundColumnName = "OwnContractDate"
         Me.txtOwnContractDate.DataBinder = Me.dbBuilding
         Me.txtOwnContractDate.ExtraDisAllowedChars = ""
-        Me.txtOwnContractDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtOwnContractDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtOwnContractDate.Location = New System.Drawing.Point(215, 19)
         Me.txtOwnContractDate.Name = "txtOwnContractDate"
         Me.txtOwnContractDate.Size = New System.Drawing.Size(120, 21)
@@ -559,7 +559,7 @@ Partial Class frmBuildings
         Me.txtArea.BoundColumnName = "Area"
         Me.txtArea.DataBinder = Me.dbBuilding
         Me.txtArea.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtArea.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtArea.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtArea.Location = New System.Drawing.Point(13, 34)
         Me.txtArea.Name = "txtArea"
         Me.txtArea.Size = New System.Drawing.Size(91, 21)
@@ -582,13 +582,13 @@ Partial Class frmBuildings
         Me.cboRCON0OWN_ID.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboRCON0OWN_ID.BoundColumnName = "RCON0OWN_ID"
         Me.cboRCON0OWN_ID.ColumnWidths = "0;30;200"
-        Me.cboRCON0OWN_ID.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
+        Me.cboRCON0OWN_ID.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboRCON0OWN_ID.DataBinder = Me.dbBuilding
         Me.cboRCON0OWN_ID.DisplayMember = "NameA"
         Me.cboRCON0OWN_ID.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.cboRCON0OWN_ID.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboRCON0OWN_ID.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.cboRCON0OWN_ID.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.cboRCON0OWN_ID.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboRCON0OWN_ID.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9"})
         Me.cboRCON0OWN_ID.Location = New System.Drawing.Point(222, 34)
         Me.cboRCON0OWN_ID.Name = "cboRCON0OWN_ID"
@@ -612,9 +612,9 @@ Partial Class frmBuildings
         Me.GroupBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("عقد الملكية", "Ownership Contract")
         Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblContractNo, Me.txtOwnContractDate, Me.lblOwnContractDate, Me.txtOwnContractNo})
-        Me.GroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text
-        Me.GroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.StartsWith
-        Me.GroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Value
+        Me.GroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.GroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisStarted
+        Me.GroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.GroupBox1.Location = New System.Drawing.Point(5, 190)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.NoCriteriaValue = CType(100, Short)
@@ -651,7 +651,7 @@ Partial Class frmBuildings
         Me.cboParentBuilding.DisplayMember = "NameA"
         Me.cboParentBuilding.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.cboParentBuilding.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboParentBuilding.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.cboParentBuilding.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboParentBuilding.Location = New System.Drawing.Point(222, 4)
         Me.cboParentBuilding.Name = "cboParentBuilding"
         Me.cboParentBuilding.RowSource = "SELECT ID, RCON0OWN_ID, Code, NameA FROM RCON0BLD WHERE RCON0BLD_ID IS NULL"
@@ -679,12 +679,12 @@ Partial Class frmBuildings
         '
         'cboFloor
         '
-        Me.cboFloor.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.AutoIncrement
+        Me.cboFloor.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.OnLoad
         Me.cboFloor.BoundColumnName = "RCON0LVL_ID"
         Me.cboFloor.DataBinder = Me.dbBuilding
         Me.cboFloor.DisplayMember = "NameA"
         Me.cboFloor.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboFloor.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.cboFloor.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboFloor.Location = New System.Drawing.Point(10, 2)
         Me.cboFloor.Name = "cboFloor"
         Me.cboFloor.RowSource = ""
@@ -706,7 +706,7 @@ Partial Class frmBuildings
         Me.txtParkNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtParkNo.BoundColumnName = "ParkNo"
         Me.txtParkNo.DataBinder = Me.dbBuilding
-        Me.txtParkNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtParkNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtParkNo.Location = New System.Drawing.Point(258, 145)
         Me.txtParkNo.Name = "txtParkNo"
         Me.txtParkNo.Size = New System.Drawing.Size(82, 21)
@@ -950,7 +950,7 @@ Partial Class frmBuildings
         Me.txtLandNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtLandNo.BoundColumnName = "RegCode"
         Me.txtLandNo.DataBinder = Me.dbBuilding
-        Me.txtLandNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.InvalidatesAllControls
+        Me.txtLandNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtLandNo.Location = New System.Drawing.Point(34, 145)
         Me.txtLandNo.Name = "txtLandNo"
         Me.txtLandNo.Size = New System.Drawing.Size(71, 21)
@@ -971,9 +971,9 @@ Partial Class frmBuildings
         Me.PictureManager1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.PictureManager1.BoundColumnName = "Picture_ID"
-        Me.PictureManager1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
+        Me.PictureManager1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.PictureManager1.CriteriaColumnName = Nothing
-        Me.PictureManager1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualsTo
+        Me.PictureManager1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.PictureManager1.DataBinder = Me.dbBuilding
         Me.PictureManager1.Location = New System.Drawing.Point(11, 11)
         Me.PictureManager1.Name = "PictureManager1"

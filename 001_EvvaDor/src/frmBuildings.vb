@@ -93,7 +93,7 @@ Public Class frmBuildings
 
             Me.gBuildingType = CType(nvInteger(pBuildingDataRow("BType"), 0), BuildingTypeEnum)
             If Not IsNull(Me.gBuildingRow("RCON0BLD_ID")) Then
-                Me.gParentBuildingRow = DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & PrepareValue(Me.gBuildingRow("RCON0BLD_ID"), ConditionTargetEnum.Value))
+                Me.gParentBuildingRow = DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & PrepareValue(Me.gBuildingRow("RCON0BLD_ID"), ConditionTargetEnum.ctMDB))
             End If
 
             ' Changes are held until CommitChanges in btnOK_Click.
@@ -209,7 +209,7 @@ Public Class frmBuildings
             lFilter = " BType = " & CType(Me.gBuildingType, Integer)
             If Me.gOpenMode <> OpenBuildingsFormModesEnum.Normal Then
                 If Not IsDBNull(pNewRow("RCON0BLD_ID")) Then
-                    GatherConditions(lFilter, " RCON0BLD_ID = " & PrepareValue(pNewRow("RCON0BLD_ID"), DataTypeEnum.Numeric), LogicalOperators.[And])
+                    GatherConditions(lFilter, " RCON0BLD_ID = " & PrepareValue(pNewRow("RCON0BLD_ID"), DataTypeEnum.dtGUID), LogicalOperators.opAND)
                 End If
             End If
 
@@ -233,7 +233,7 @@ Public Class frmBuildings
             With Me.dbBuilding
                 ' CardExisting loads only the caller's row by ID. Other modes open on a new entry.
                 If Me.gOpenMode = OpenBuildingsFormModesEnum.CardExisting Then
-                    .WhereClause = "ID = " & PrepareValue(Me.gBuildingRow("ID"), ConditionTargetEnum.Value)
+                    .WhereClause = "ID = " & PrepareValue(Me.gBuildingRow("ID"), ConditionTargetEnum.ctMDB)
                 Else
                     .DataEntry = True
                 End If
@@ -461,7 +461,7 @@ Public Class frmBuildings
 
             If Me.cboParentBuilding.SelectedIndex <> -1 Then
                 lParentBuildingID = CType(CType(Me.cboParentBuilding.Items(Math.Max(Me.cboParentBuilding.SelectedIndex, 0)), DataRowView)("ID"), Guid)
-                Me.cboFloor.RowSource = "SELECT ID, NameA FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(lParentBuildingID, ConditionTargetEnum.Value) & " ORDER BY Lvl DESC"
+                Me.cboFloor.RowSource = "SELECT ID, NameA FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(lParentBuildingID, ConditionTargetEnum.ctMDB) & " ORDER BY Lvl DESC"
                 Me.cboFloor.FillList()
                 Me.cboFloor.ValueMember = "ID"
                 Me.cboFloor.DisplayMember = "NameA"
@@ -680,13 +680,13 @@ Public Class frmBuildings
             Dim lUndergoundFloorsCount As Integer
             Dim lHasGroundFloor As Boolean
             Dim lNewUndergoundFloorsCount As Integer
-            Dim lBldID As String = PrepareValue(Me.gidID.Value, ConditionTargetEnum.Value)
+            Dim lBldID As String = PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB)
             Dim lParentBuildingID As Guid
 
             If gBuildingType = BuildingTypeEnum.Building Then
                 lParentBuildingID = CType(Me.gidID.Value, Guid)
             Else
-                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD FORM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.Value))), Guid)
+                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD FORM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
             End If
             lFloorsCount = GetFloorsCount(lParentBuildingID)
             lUndergoundFloorsCount = GetUndergroundFloorsCount(lParentBuildingID)
@@ -736,7 +736,7 @@ Public Class frmBuildings
     ''' </summary>
     Private Function GetFloorsCount(ByVal pParentBuildingID As Guid) As Integer
         Try
-            Return nvInteger(DLookUp("SELECT COUNT (*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.Value) & " AND Lvl > 0"), 0)
+            Return nvInteger(DLookUp("SELECT COUNT (*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.ctMDB) & " AND Lvl > 0"), 0)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
@@ -744,7 +744,7 @@ Public Class frmBuildings
 
     Private Function GetUndergroundFloorsCount(ByVal pParentBuildingID As Guid) As Integer
         Try
-            Return nvInteger(DLookUp("SELECT COUNT (*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.Value) & " AND Lvl < 0"), 0)
+            Return nvInteger(DLookUp("SELECT COUNT (*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.ctMDB) & " AND Lvl < 0"), 0)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
@@ -755,7 +755,7 @@ Public Class frmBuildings
     ''' </summary>
     Private Function GetHasGroundFloor(ByVal pParentBuildingID As Guid) As Boolean
         Try
-            Return nvBoolean(DLookUp("SELECT COUNT (*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.Value) & " AND Lvl = 0"), False)
+            Return nvBoolean(DLookUp("SELECT COUNT (*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.ctMDB) & " AND Lvl = 0"), False)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
@@ -807,14 +807,14 @@ Public Class frmBuildings
             Dim lNewFloorsCount As Integer
             Dim lNewUndergoundFloorsCount As Integer
             Dim lNewHasGroundFloor As Boolean
-            Dim lBldID As String = PrepareValue(Me.gidID.Value, ConditionTargetEnum.Value)
+            Dim lBldID As String = PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB)
             Dim lParentBuildingID As Guid
 
             'Get the upper parent building ID.
             If gBuildingType = BuildingTypeEnum.Building Then
                 lParentBuildingID = CType(Me.gidID.Value, Guid)
             Else
-                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD FORM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.Value))), Guid)
+                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD FORM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
             End If
             lFloorsCount = GetFloorsCount(lParentBuildingID)
             lUndergoundFloorsCount = GetUndergroundFloorsCount(lParentBuildingID)
@@ -864,13 +864,13 @@ Public Class frmBuildings
                             ByVal pLevelType As FloorTypesEnum) As String
         GetLevelsQueryStatment = "SELECT TOP @LevelsCount@ ID FROM RCON0LVL WHERE RCON0BLD_ID = @BuildingID@ ORDER BY Lvl @OrderDirection@"
         GetLevelsQueryStatment = GetLevelsQueryStatment.Replace("@LevelsCount@", pLevelsCount)
-        GetLevelsQueryStatment = GetLevelsQueryStatment.Replace("@BuildingID@", PrepareValue(pParentBuildingID, ConditionTargetEnum.Value))
+        GetLevelsQueryStatment = GetLevelsQueryStatment.Replace("@BuildingID@", PrepareValue(pParentBuildingID, ConditionTargetEnum.ctMDB))
 
         Select Case pLevelType
             Case FloorTypesEnum.Floor
                 GetLevelsQueryStatment = GetLevelsQueryStatment.Replace("@OrderDirection@", "DESC")
             Case FloorTypesEnum.GroundFloor
-                GetLevelsQueryStatment = "SELECT ID FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.Value) & " AND Lvl = 0"
+                GetLevelsQueryStatment = "SELECT ID FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pParentBuildingID, ConditionTargetEnum.ctMDB) & " AND Lvl = 0"
             Case FloorTypesEnum.UndergroundFloor
                 GetLevelsQueryStatment = GetLevelsQueryStatment.Replace("@OrderDirection@", "ASC")
         End Select
@@ -916,9 +916,9 @@ Public Class frmBuildings
     Private Sub AddLevel(ByVal pParentBuildingID As Guid, ByVal pLevel As Integer)
         Dim lSqlText As String
         lSqlText = "INSERT INTO RCON0LVL (RCON0BLD_ID, Lvl, NameA) VALUES (" _
-                & PrepareValue(pParentBuildingID, DataTypeEnum.Numeric) & " , " _
+                & PrepareValue(pParentBuildingID, DataTypeEnum.dtGUID) & " , " _
                 & pLevel & " , " _
-                & PrepareValue(FormatLevelName(pLevel), DataTypeEnum.Text) & ")"
+                & PrepareValue(FormatLevelName(pLevel), DataTypeEnum.dtString) & ")"
         RunSql(OleMainConnection, lSqlText)
     End Sub
 
@@ -963,7 +963,7 @@ Public Class frmBuildings
             lStructName = BuildingTypeToString(gBuildingType)
 
             Select Case lExceptionType
-                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ReferenceViolation
+                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ReferentialIntegrityViolation
                     Dim lRelatedTableName As String
 
                     lRelatedTableName = SharedLibrary.DataExceptionServer.GetRelatedTableName(DataException)
@@ -986,7 +986,7 @@ Public Class frmBuildings
                                                      "you must delete them first")
                     End Select
                 ' Moves focus to the code so the user can change the value that clashed.
-                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.DuplicateKey
+                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation
                     lMessage = SwitchStrings("هناك عقار بهذا الرقم والاسم", _
                                                                     "There is already a Realty eith the same code and name")
                     Me.txtCode.Focus()
@@ -1019,10 +1019,10 @@ Public Class frmBuildings
         If gBuildingType = BuildingTypeEnum.Building Then
             lParentBuildingID = CType(Me.gidID.Value, Guid)
         Else
-            lParentBuildingID = CType(nz(DLookUp("SELECT ID FROM RCON0BLD WHERE RCON0BLD_ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.Value))), Guid)
+            lParentBuildingID = CType(nz(DLookUp("SELECT ID FROM RCON0BLD WHERE RCON0BLD_ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
         End If
 
-        lCriteria = "RCON0BLD_ID  = " & PrepareValue(lParentBuildingID, ConditionTargetEnum.Value)
+        lCriteria = "RCON0BLD_ID  = " & PrepareValue(lParentBuildingID, ConditionTargetEnum.ctMDB)
         Me.gChngedByMe = True
         Me.txtFloorNo.Text = nvString(DLookUp("COUNT(*)", "RCON0LVL", lCriteria & " AND Lvl > 0"), "")
         Me.txtUndergroundFloorNo.Text = nvString(DLookUp("COUNT(*)", "RCON0LVL", lCriteria & " AND Lvl < 0"), "")
@@ -1063,7 +1063,7 @@ Public Class frmBuildings
     Private Sub ManageDeletingFloors()
         'Delete the related floors
         If gBuildingType = BuildingTypeEnum.Building Then
-            RunSql(OleMainConnection, "DELETE FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(Me.gDeletedBuildingID, ConditionTargetEnum.Value))
+            RunSql(OleMainConnection, "DELETE FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(Me.gDeletedBuildingID, ConditionTargetEnum.ctMDB))
         End If
     End Sub
 

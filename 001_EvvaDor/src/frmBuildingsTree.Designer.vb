@@ -374,7 +374,7 @@ Partial Class frmBuildingsTree
         '
         Me.txtSearch.AutoSize = False
         Me.txtSearch.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.txtSearch.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Legal
+        Me.txtSearch.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSearch.Location = New System.Drawing.Point(66, 2)
         Me.txtSearch.Name = "txtSearch"
         Me.txtSearch.Size = New System.Drawing.Size(84, 18)

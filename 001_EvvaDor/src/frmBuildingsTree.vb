@@ -43,7 +43,7 @@ Public Class frmBuildingsTree
     ''' </summary>
     Public Shared Function GetBuildingInfo(ByVal pBuildingID As Guid) As System.Data.DataRow
         Try
-            Dim mBuildingID As String = PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.Database)
+            Dim mBuildingID As String = PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB)
             Dim mSql As String
             Dim mB As DataTable
             mSql = "SELECT * FROM Q_BuildingInfo WHERE BuildingID = " & mBuildingID
@@ -749,7 +749,7 @@ Public Class frmBuildingsTree
                 Case mdlBuildings.BuildingTypeEnum.Building
                     ' A building can be deleted only when no row in RCON0BLD names it as parent.
                     ' Otherwise it is expanded to show what must go first.
-                    If IsVoid(DLookUp("SELECT ID FROM RCON0BLD WHERE RCON0BLD_ID = " & PrepareValue(mID, SharedLibraryData.ConditionTargetEnum.Database))) Then
+                    If IsVoid(DLookUp("SELECT ID FROM RCON0BLD WHERE RCON0BLD_ID = " & PrepareValue(mID, SharedLibraryData.ConditionTargetEnum.ctMDB))) Then
                         If MsgBoxEx("هل تريد بالتأكيد حذف هذا البناء؟", "Do you want to delete this building ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation) = MsgBoxResult.Yes Then
                             DeleteBuilding(mNode)
                         End If
@@ -789,7 +789,7 @@ Public Class frmBuildingsTree
 
     Private Function DeleteFloor(ByVal pFloorID As Guid) As Boolean
         Try
-            Dim mSql As String = "DELETE FROM RCON0LVL WHERE ID  = " & PrepareValue(pFloorID, SharedLibraryData.ConditionTargetEnum.Database)
+            Dim mSql As String = "DELETE FROM RCON0LVL WHERE ID  = " & PrepareValue(pFloorID, SharedLibraryData.ConditionTargetEnum.ctMDB)
             ' True when at least one row was removed.
             Return (RunSql(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, mSql) <> 0)
         Catch ex As Exception
@@ -799,7 +799,7 @@ Public Class frmBuildingsTree
 
     Private Sub DeleteBuilding(ByVal pNode As BuildingTreeNode)
         Try
-            Dim mSql As String = "DELETE FROM RCON0BLD WHERE ID  = " & PrepareValue(pNode.ID, SharedLibraryData.ConditionTargetEnum.Database)
+            Dim mSql As String = "DELETE FROM RCON0BLD WHERE ID  = " & PrepareValue(pNode.ID, SharedLibraryData.ConditionTargetEnum.ctMDB)
             Dim mSucceed As Integer = RunSql(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, mSql)
 
             ' Exactly one deleted row counts as success. Any other count is reported as blocking
@@ -808,7 +808,7 @@ Public Class frmBuildingsTree
                 ' A building's floors are deleted only after the building row itself was removed,
                 ' so a refused delete keeps its floors.
                 If pNode.Type = mdlBuildings.BuildingTypeEnum.Building Then
-                    mSql = "DELETE FROM RCON0LVL WHERE RCON0BLD_ID  = " & PrepareValue(pNode.ID, SharedLibraryData.ConditionTargetEnum.Database)
+                    mSql = "DELETE FROM RCON0LVL WHERE RCON0BLD_ID  = " & PrepareValue(pNode.ID, SharedLibraryData.ConditionTargetEnum.ctMDB)
                     RunSql(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, mSql)
                 End If
                 tvwMain.Nodes.Remove(pNode)
@@ -908,7 +908,7 @@ Public Class frmBuildingsTree
                 ' and lands.
                 gBuildingsDataView.RowFilter = "RCON0BLD_ID IS NULL"
             Else
-                gBuildingsDataView.RowFilter = "ID = " & PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.DataView)
+                gBuildingsDataView.RowFilter = "ID = " & PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.ctDataView)
                 If Not IsNothing(pBuildingNode) Then
                     ' The old node's index is kept so the rebuilt node goes back to the same place
                     ' instead of the end.
@@ -937,7 +937,7 @@ Public Class frmBuildingsTree
 
                 ' Floors come in Lvl descending order, so the highest floor is listed first under
                 ' its building.
-                mFloorsInfo = DlookupTable("SELECT ID, NameA FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(mBuildingID, SharedLibraryData.ConditionTargetEnum.Database) & _
+                mFloorsInfo = DlookupTable("SELECT ID, NameA FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(mBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB) & _
                                                " ORDER BY Lvl DESC")
 
                 If mFloorsInfo.Rows.Count > 0 Then
@@ -953,7 +953,7 @@ Public Class frmBuildingsTree
 
                         ' Units are matched to a floor by RCON0LVL_ID alone, and keep the NameA
                         ' sort set above.
-                        gBuildingsDataView.RowFilter = "RCON0LVL_ID = " & PrepareValue(mFloorsInfo.Rows(j)("ID"), SharedLibraryData.ConditionTargetEnum.DataView)
+                        gBuildingsDataView.RowFilter = "RCON0LVL_ID = " & PrepareValue(mFloorsInfo.Rows(j)("ID"), SharedLibraryData.ConditionTargetEnum.ctDataView)
                         Dim mItemIndex As Integer = (gBuildingsDataView.Count) - 1
                         For k = 0 To mItemIndex
                             mBuildingView = gBuildingsDataView.Item(k)
@@ -1205,7 +1205,7 @@ Public Class frmBuildingsTree
             ' In not-hired mode, a property with any open contract is refused and the user is told
             ' the contract number.
             If gOnlyNotHired AndAlso Not (mBuildingStates Is Nothing) AndAlso mBuildingStates.Rows.Count <> 0 Then
-                Dim mContractNo As Integer = CInt(DLookUpRow("SELECT ContractNo FROM RDAT0CNT WHERE RCON0BLD_ID = " & PrepareValue(mBuildingID, SharedLibraryData.ConditionTargetEnum.Database))("ContractNo"))
+                Dim mContractNo As Integer = CInt(DLookUpRow("SELECT ContractNo FROM RDAT0CNT WHERE RCON0BLD_ID = " & PrepareValue(mBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB))("ContractNo"))
                 MsgBoxEx(SwitchStrings("العقار", "The Realty:") & " ( " & tvwMain.SelectedNode.Text & " ) " & SwitchStrings("له عقد مفتوح يحمل الرقم", "has an open contract with number") & " " & mContractNo, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
                 tvwMain.Focus()
                 Return False
@@ -1249,7 +1249,7 @@ Public Class frmBuildingsTree
             If mDialogResult = DialogResult.OK Then
                 ' After OK the state is reread from RCON0BLD, with 1 when it is null.
                 Return nvInteger(DLookUp("SELECT BState FROM RCON0BLD WHERE ID = " & _
-                                                 PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.Database)), 1)
+                                                 PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB)), 1)
             Else
                 ' None means cancelled, and the caller then leaves the node unchanged.
                 Return BuildingStateEnum.None
@@ -1264,7 +1264,7 @@ Public Class frmBuildingsTree
 
     Private Function GetLastContractID(ByVal pRealtyID As Guid) As Object
         ' The newest open contract by FromDate, or null when the property has none.
-        Return DLookUp("SELECT TOP 1 ID FROM RDAT0CNT WHERE IsClosed = 0 AND RCON0BLD_ID =  " & PrepareValue(pRealtyID, SharedLibraryData.ConditionTargetEnum.Database) & " ORDER BY FromDate DESC")
+        Return DLookUp("SELECT TOP 1 ID FROM RDAT0CNT WHERE IsClosed = 0 AND RCON0BLD_ID =  " & PrepareValue(pRealtyID, SharedLibraryData.ConditionTargetEnum.ctMDB) & " ORDER BY FromDate DESC")
     End Function
 #End Region
 
@@ -1318,7 +1318,7 @@ Public Class frmBuildingsTree
 
 #Region "OnException Occurs>>>Get the error Description"
     Private Sub dbBuildings_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean)
-        If SharedLibrary.DataExceptionServer.GetExceptionType(DataException) = SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ForeginConstraint Then
+        If SharedLibrary.DataExceptionServer.GetExceptionType(DataException) = SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ReferentialIntegrityViolation Then
             Dim mTableName As String = SharedLibrary.DataExceptionServer.GetRelatedTableName(DataException)
             Dim mErrorString As String
             Select Case mTableName
@@ -1400,13 +1400,13 @@ Public Class frmBuildingsTree
             If mFloorName = Nothing Then Exit Sub
 
             ' Floor names must be unique across all of RCON0LVL, compared upper-cased.
-            If nvInteger(DLookUp("SELECT COUNT(*) FROM RCON0LVL WHERE UCase(NameA) = " & PrepareValue(mFloorName.ToUpper, SharedLibraryShared.DataTypeEnum.GeneralString)), 0) <> 0 Then
+            If nvInteger(DLookUp("SELECT COUNT(*) FROM RCON0LVL WHERE UCase(NameA) = " & PrepareValue(mFloorName.ToUpper, SharedLibraryShared.DataTypeEnum.dtString)), 0) <> 0 Then
                 MsgBoxEx("اسم الدور " & mFloorName & " موجود حالياً, اختر اسماً آخر", "Floor name " & mFloorName & " already exists, specify another name", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
 
             ' A missing Lvl counts as 0.
-            Dim mLevel As Integer = nvInteger(DLookUp("SELECT Lvl FROM RCON0LVL WHERE ID = " & PrepareValue(mSelectedFloor.ID, SharedLibraryData.ConditionTargetEnum.Database)), 0)
+            Dim mLevel As Integer = nvInteger(DLookUp("SELECT Lvl FROM RCON0LVL WHERE ID = " & PrepareValue(mSelectedFloor.ID, SharedLibraryData.ConditionTargetEnum.ctMDB)), 0)
             If pInsertAbove Then
                 mLevel += 1
             Else
@@ -1456,10 +1456,10 @@ Public Class frmBuildingsTree
 
             Dim mNewRowID As Guid
             mNewRowID = Guid.NewGuid
-            mSql = "INSERT INTO RCON0LVL (ID, RCON0BLD_ID, NameA, Lvl) VALUES (" & PrepareValue(mNewRowID, SharedLibraryData.ConditionTargetEnum.Database) & " , " & _
-                        PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.Database) & " , " & _
-                        PrepareValue(pLevelName, SharedLibraryShared.DataTypeEnum.GeneralString) & " , " & _
-                        PrepareValue(pLevel, SharedLibraryShared.DataTypeEnum.Integer) & ")"
+            mSql = "INSERT INTO RCON0LVL (ID, RCON0BLD_ID, NameA, Lvl) VALUES (" & PrepareValue(mNewRowID, SharedLibraryData.ConditionTargetEnum.ctMDB) & " , " & _
+                        PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB) & " , " & _
+                        PrepareValue(pLevelName, SharedLibraryShared.DataTypeEnum.dtString) & " , " & _
+                        PrepareValue(pLevel, SharedLibraryShared.DataTypeEnum.dtNumeric) & ")"
             If RunSql(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, mSql) > 0 Then
                 Return mNewRowID
             End If
@@ -1484,7 +1484,7 @@ Public Class frmBuildingsTree
 
     Private Function RenameItem(ByVal pNewName As String) As Boolean
         Try
-            Dim mSql As String = "UPDATE @TableName@ SET NameA = " & PrepareValue(pNewName, SharedLibraryShared.DataTypeEnum.GeneralString) & " WHERE ID = " & PrepareValue(CType(tvwMain.SelectedNode, BuildingTreeNode).ID, SharedLibraryData.ConditionTargetEnum.Database)
+            Dim mSql As String = "UPDATE @TableName@ SET NameA = " & PrepareValue(pNewName, SharedLibraryShared.DataTypeEnum.dtString) & " WHERE ID = " & PrepareValue(CType(tvwMain.SelectedNode, BuildingTreeNode).ID, SharedLibraryData.ConditionTargetEnum.ctMDB)
             Dim mTableName As String
             ' Floors are stored in RCON0LVL, every other node in RCON0BLD.
             If CType(tvwMain.SelectedNode, BuildingTreeNode).Type = mdlBuildings.BuildingTypeEnum.Floor Then

@@ -160,9 +160,9 @@ Partial Class frmConstants
         '
         Me.grpBackgroundImage.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("صورة الخلفية", "Background Picture")
         Me.grpBackgroundImage.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnBrowseBackgroundImage, Me.Label6, Me.cboBackgroundImageStyle, Me.btnApplyBackgoundPicture})
-        Me.grpBackgroundImage.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.grpBackgroundImage.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.grpBackgroundImage.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.grpBackgroundImage.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpBackgroundImage.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.grpBackgroundImage.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpBackgroundImage.Location = New System.Drawing.Point(12, 127)
         Me.grpBackgroundImage.Name = "grpBackgroundImage"
         Me.grpBackgroundImage.NoCriteriaValue = 100
@@ -192,7 +192,7 @@ Partial Class frmConstants
         'cboBackgroundImageStyle
         '
         Me.cboBackgroundImageStyle.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboBackgroundImageStyle.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.cboBackgroundImageStyle.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboBackgroundImageStyle.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("تكرار", "Tile")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("تمدد", "Stretch")), New SharedLibrary.eComboBox.ValueItem(2, New SharedLibrary.SharedLibraryShared.DualStrings("إخفاء", "Hide"))})
         Me.cboBackgroundImageStyle.Location = New System.Drawing.Point(172, 27)
         Me.cboBackgroundImageStyle.Name = "cboBackgroundImageStyle"
@@ -209,9 +209,9 @@ Partial Class frmConstants
         'chkDisplayReportHeader
         '
         Me.chkDisplayReportHeader.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("إظهار ترويسة التقرير", "Show Report Header")
-        Me.chkDisplayReportHeader.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[String]
-        Me.chkDisplayReportHeader.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Default
-        Me.chkDisplayReportHeader.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.chkDisplayReportHeader.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.chkDisplayReportHeader.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkDisplayReportHeader.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkDisplayReportHeader.Location = New System.Drawing.Point(333, 80)
         Me.chkDisplayReportHeader.Name = "chkDisplayReportHeader"
         Me.chkDisplayReportHeader.Size = New System.Drawing.Size(133, 18)
@@ -262,7 +262,7 @@ Partial Class frmConstants
         '
         'txtCurrencyName
         '
-        Me.txtCurrencyName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtCurrencyName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCurrencyName.Location = New System.Drawing.Point(321, 12)
         Me.txtCurrencyName.Name = "txtCurrencyName"
         Me.txtCurrencyName.Size = New System.Drawing.Size(72, 21)
@@ -382,7 +382,7 @@ Partial Class frmConstants
         'txtImagesPath
         '
         Me.txtImagesPath.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtImagesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtImagesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtImagesPath.Location = New System.Drawing.Point(38, 359)
         Me.txtImagesPath.Name = "txtImagesPath"
         Me.txtImagesPath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -405,9 +405,9 @@ Partial Class frmConstants
         '
         Me.grpLeases.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("الإيجار", "Lease")
         Me.grpLeases.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtRentReceiptTemplate, Me.btnBrowseRentReceiptTemplate, Me.EControlLabel2, Me.btnBrowseContractTemplateFile, Me.txtContractTemplateFile, Me.txtContractFilesPath, Me.Label2, Me.btnBrowseContractFilesPath, Me.Label1})
-        Me.grpLeases.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.grpLeases.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.grpLeases.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.grpLeases.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpLeases.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.grpLeases.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpLeases.Location = New System.Drawing.Point(5, 2)
         Me.grpLeases.Name = "grpLeases"
         Me.grpLeases.NoCriteriaValue = 100
@@ -418,7 +418,7 @@ Partial Class frmConstants
         'txtRentReceiptTemplate
         '
         Me.txtRentReceiptTemplate.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtRentReceiptTemplate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtRentReceiptTemplate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtRentReceiptTemplate.Location = New System.Drawing.Point(32, 65)
         Me.txtRentReceiptTemplate.Name = "txtRentReceiptTemplate"
         Me.txtRentReceiptTemplate.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -459,7 +459,7 @@ Partial Class frmConstants
         'txtContractTemplateFile
         '
         Me.txtContractTemplateFile.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtContractTemplateFile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtContractTemplateFile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtContractTemplateFile.Location = New System.Drawing.Point(32, 15)
         Me.txtContractTemplateFile.Name = "txtContractTemplateFile"
         Me.txtContractTemplateFile.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -470,7 +470,7 @@ Partial Class frmConstants
         'txtContractFilesPath
         '
         Me.txtContractFilesPath.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtContractFilesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtContractFilesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtContractFilesPath.Location = New System.Drawing.Point(32, 40)
         Me.txtContractFilesPath.Name = "txtContractFilesPath"
         Me.txtContractFilesPath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -509,9 +509,9 @@ Partial Class frmConstants
         '
         Me.grpSellContracts.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("البيع", "Sell")
         Me.grpSellContracts.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnBrowseSellContractTemplateFile, Me.txtSellContractTemplateFile, Me.txtSellContractFilesPath, Me.EControlLabel8, Me.EControlLabel6, Me.btnBrowseSellContractFilesPath, Me.txtSellReceiptTemplate, Me.EControlLabel1, Me.btnBrowseSellReceiptTemplate})
-        Me.grpSellContracts.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.grpSellContracts.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.grpSellContracts.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.grpSellContracts.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpSellContracts.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.grpSellContracts.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpSellContracts.Location = New System.Drawing.Point(5, 95)
         Me.grpSellContracts.Name = "grpSellContracts"
         Me.grpSellContracts.NoCriteriaValue = 100
@@ -533,7 +533,7 @@ Partial Class frmConstants
         'txtSellContractTemplateFile
         '
         Me.txtSellContractTemplateFile.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtSellContractTemplateFile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtSellContractTemplateFile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSellContractTemplateFile.Location = New System.Drawing.Point(32, 16)
         Me.txtSellContractTemplateFile.Name = "txtSellContractTemplateFile"
         Me.txtSellContractTemplateFile.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -544,7 +544,7 @@ Partial Class frmConstants
         'txtSellContractFilesPath
         '
         Me.txtSellContractFilesPath.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtSellContractFilesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtSellContractFilesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSellContractFilesPath.Location = New System.Drawing.Point(32, 40)
         Me.txtSellContractFilesPath.Name = "txtSellContractFilesPath"
         Me.txtSellContractFilesPath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -583,9 +583,9 @@ Partial Class frmConstants
         '
         Me.grpAlienatons.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("التنازل", "Alienation")
         Me.grpAlienatons.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtAlienationFilesPath, Me.Label21, Me.Label20, Me.btnBrowseAlienationTemplateFile, Me.btnBrowseAlienationFilesPath, Me.txtAlienationTemplateFile})
-        Me.grpAlienatons.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.grpAlienatons.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.grpAlienatons.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.grpAlienatons.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpAlienatons.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.grpAlienatons.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpAlienatons.Location = New System.Drawing.Point(5, 258)
         Me.grpAlienatons.Name = "grpAlienatons"
         Me.grpAlienatons.NoCriteriaValue = 100
@@ -596,7 +596,7 @@ Partial Class frmConstants
         'txtAlienationFilesPath
         '
         Me.txtAlienationFilesPath.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtAlienationFilesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtAlienationFilesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAlienationFilesPath.Location = New System.Drawing.Point(33, 38)
         Me.txtAlienationFilesPath.Name = "txtAlienationFilesPath"
         Me.txtAlienationFilesPath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -645,7 +645,7 @@ Partial Class frmConstants
         'txtAlienationTemplateFile
         '
         Me.txtAlienationTemplateFile.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtAlienationTemplateFile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtAlienationTemplateFile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAlienationTemplateFile.Location = New System.Drawing.Point(33, 14)
         Me.txtAlienationTemplateFile.Name = "txtAlienationTemplateFile"
         Me.txtAlienationTemplateFile.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -657,9 +657,9 @@ Partial Class frmConstants
         '
         Me.grpDatabase.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("قواعد البيانات", "Database")
         Me.grpDatabase.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnBrowseDatabasesBackupPath, Me.btnBrowseNewDatabasesPath, Me.txtDatabasesBackupPath, Me.txtNewDatabasesPath, Me.Label9, Me.Label10})
-        Me.grpDatabase.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.grpDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.grpDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.grpDatabase.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.grpDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpDatabase.Location = New System.Drawing.Point(4, 189)
         Me.grpDatabase.Name = "grpDatabase"
         Me.grpDatabase.NoCriteriaValue = 100
@@ -692,7 +692,7 @@ Partial Class frmConstants
         'txtDatabasesBackupPath
         '
         Me.txtDatabasesBackupPath.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtDatabasesBackupPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtDatabasesBackupPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDatabasesBackupPath.Location = New System.Drawing.Point(33, 41)
         Me.txtDatabasesBackupPath.Name = "txtDatabasesBackupPath"
         Me.txtDatabasesBackupPath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -703,7 +703,7 @@ Partial Class frmConstants
         'txtNewDatabasesPath
         '
         Me.txtNewDatabasesPath.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtNewDatabasesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtNewDatabasesPath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNewDatabasesPath.Location = New System.Drawing.Point(33, 17)
         Me.txtNewDatabasesPath.Name = "txtNewDatabasesPath"
         Me.txtNewDatabasesPath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -816,9 +816,9 @@ Partial Class frmConstants
         'chkDisplayReportPicture
         '
         Me.chkDisplayReportPicture.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("إظهار صورة الترويسة", "Show header picture")
-        Me.chkDisplayReportPicture.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[String]
-        Me.chkDisplayReportPicture.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Default
-        Me.chkDisplayReportPicture.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.chkDisplayReportPicture.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.chkDisplayReportPicture.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkDisplayReportPicture.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkDisplayReportPicture.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.chkDisplayReportPicture.Location = New System.Drawing.Point(343, 9)
         Me.chkDisplayReportPicture.Name = "chkDisplayReportPicture"
@@ -849,9 +849,9 @@ Partial Class frmConstants
         '
         Me.grpReportPictureDimension.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("موضع (مم)", "Position (mm)")
         Me.grpReportPictureDimension.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtReportPictureLeft, Me.Label11, Me.txtReportPictureTop, Me.Label12})
-        Me.grpReportPictureDimension.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.grpReportPictureDimension.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.grpReportPictureDimension.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.grpReportPictureDimension.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpReportPictureDimension.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.grpReportPictureDimension.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpReportPictureDimension.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.grpReportPictureDimension.Location = New System.Drawing.Point(22, 305)
         Me.grpReportPictureDimension.Name = "grpReportPictureDimension"
@@ -870,7 +870,7 @@ Partial Class frmConstants
         Me.txtReportPictureLeft.Size = New System.Drawing.Size(59, 21)
         Me.txtReportPictureLeft.TabIndex = 69
         Me.txtReportPictureLeft.Text = ""
-        Me.txtReportPictureLeft.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.[Double]
+        Me.txtReportPictureLeft.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'Label11
         '
@@ -890,7 +890,7 @@ Partial Class frmConstants
         Me.txtReportPictureTop.Size = New System.Drawing.Size(59, 21)
         Me.txtReportPictureTop.TabIndex = 69
         Me.txtReportPictureTop.Text = ""
-        Me.txtReportPictureTop.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.[Double]
+        Me.txtReportPictureTop.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'Label12
         '
@@ -912,9 +912,9 @@ Partial Class frmConstants
         '
         Me.GroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("أبعاد (مم)", "Dimensions (mm)")
         Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtReportPictureWidth, Me.Label15, Me.txtReportPictureHeight, Me.Label18})
-        Me.GroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
-        Me.GroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-        Me.GroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.[And]
+        Me.GroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.GroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.GroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.GroupBox1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.GroupBox1.Location = New System.Drawing.Point(261, 305)
         Me.GroupBox1.Name = "GroupBox1"
@@ -933,7 +933,7 @@ Partial Class frmConstants
         Me.txtReportPictureWidth.Size = New System.Drawing.Size(59, 21)
         Me.txtReportPictureWidth.TabIndex = 69
         Me.txtReportPictureWidth.Text = ""
-        Me.txtReportPictureWidth.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.[Double]
+        Me.txtReportPictureWidth.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'Label15
         '
@@ -953,7 +953,7 @@ Partial Class frmConstants
         Me.txtReportPictureHeight.Size = New System.Drawing.Size(59, 21)
         Me.txtReportPictureHeight.TabIndex = 69
         Me.txtReportPictureHeight.Text = ""
-        Me.txtReportPictureHeight.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.[Double]
+        Me.txtReportPictureHeight.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'Label18
         '
@@ -966,7 +966,7 @@ Partial Class frmConstants
         'txtSellReceiptTemplate
         '
         Me.txtSellReceiptTemplate.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtSellReceiptTemplate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtSellReceiptTemplate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSellReceiptTemplate.Location = New System.Drawing.Point(33, 67)
         Me.txtSellReceiptTemplate.Name = "txtSellReceiptTemplate"
         Me.txtSellReceiptTemplate.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -1004,7 +1004,7 @@ Partial Class frmConstants
         'txtReceiptTemplate
         '
         Me.txtReceiptTemplate.ExtraDisAllowedChars = "*?""<>|"
-        Me.txtReceiptTemplate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.NormalInvalidation
+        Me.txtReceiptTemplate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtReceiptTemplate.Location = New System.Drawing.Point(38, 335)
         Me.txtReceiptTemplate.Name = "txtReceiptTemplate"
         Me.txtReceiptTemplate.RightToLeft = System.Windows.Forms.RightToLeft.No

@@ -189,9 +189,9 @@ Partial Public Class frmContracts
         Me.chkIsClosed.BackColor = System.Drawing.SystemColors.Info
         Me.chkIsClosed.BoundColumnName = "IsClosed"
         Me.chkIsClosed.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("مغلق؟", Nothing)
-        Me.chkIsClosed.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
-        Me.chkIsClosed.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.chkIsClosed.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.AndOperator
+        Me.chkIsClosed.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkIsClosed.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkIsClosed.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkIsClosed.DataBinder = Me.dbContracts
         Me.chkIsClosed.Location = New System.Drawing.Point(7, 336)
         Me.chkIsClosed.Name = "chkIsClosed"
@@ -254,12 +254,12 @@ Partial Public Class frmContracts
         '
         Me.cboRCON0AGN_ID.BoundColumnName = "RCON0AGN_ID"
         Me.cboRCON0AGN_ID.ColumnWidths = "0;30;200"
-        Me.cboRCON0AGN_ID.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
+        Me.cboRCON0AGN_ID.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboRCON0AGN_ID.DataBinder = Me.dbContracts
         Me.cboRCON0AGN_ID.DisplayMember = "NameA"
         Me.cboRCON0AGN_ID.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.cboRCON0AGN_ID.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboRCON0AGN_ID.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.cboRCON0AGN_ID.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboRCON0AGN_ID.Location = New System.Drawing.Point(230, 113)
         Me.cboRCON0AGN_ID.Name = "cboRCON0AGN_ID"
         Me.cboRCON0AGN_ID.RowSource = "SELECT ID, Code, NameA From RCON0AGN WHERE IsOwner = 0 AND IsSpendDestination = " & _
@@ -273,7 +273,7 @@ Partial Public Class frmContracts
         '
         Me.txtContractNo.BoundColumnName = "ContractNo"
         Me.txtContractNo.DataBinder = Me.dbContracts
-        Me.txtContractNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtContractNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtContractNo.Location = New System.Drawing.Point(68, 27)
         Me.txtContractNo.Name = "txtContractNo"
         Me.txtContractNo.Size = New System.Drawing.Size(78, 21)
@@ -334,7 +334,7 @@ Partial Public Class frmContracts
         '
         Me.txtToDate.BoundColumnName = "ToDate"
         Me.txtToDate.DataBinder = Me.dbContracts
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToDate.Location = New System.Drawing.Point(22, 84)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.Size = New System.Drawing.Size(124, 21)
@@ -346,7 +346,7 @@ Partial Public Class frmContracts
         '
         Me.txtFromDate.BoundColumnName = "FromDate"
         Me.txtFromDate.DataBinder = Me.dbContracts
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromDate.Location = New System.Drawing.Point(22, 56)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.Size = New System.Drawing.Size(124, 21)
@@ -359,13 +359,13 @@ Partial Public Class frmContracts
         Me.txtTheValue.BoundColumnName = "TheValue"
         Me.txtTheValue.DataBinder = Me.dbContracts
         Me.txtTheValue.ExtraDisAllowedChars = "+-"
-        Me.txtTheValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtTheValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtTheValue.Location = New System.Drawing.Point(297, 142)
         Me.txtTheValue.Name = "txtTheValue"
         Me.txtTheValue.Size = New System.Drawing.Size(84, 21)
         Me.txtTheValue.TabIndex = 34
         Me.txtTheValue.Text = ""
-        Me.txtTheValue.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Decimal
+        Me.txtTheValue.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         Me.txtTheValue.TreatEnterAsTab = True
         '
         'lblOwner
@@ -380,7 +380,7 @@ Partial Public Class frmContracts
         Me.txtPeriod.AutoSize = False
         Me.txtPeriod.BoundColumnName = "Period"
         Me.txtPeriod.DataBinder = Me.dbContracts
-        Me.txtPeriod.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtPeriod.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPeriod.Location = New System.Drawing.Point(22, 113)
         Me.txtPeriod.Multiline = True
         Me.txtPeriod.Name = "txtPeriod"
@@ -430,7 +430,7 @@ Partial Public Class frmContracts
         '
         Me.txtContractFilePath.BoundColumnName = "ContractFilePath"
         Me.txtContractFilePath.DataBinder = Me.dbContracts
-        Me.txtContractFilePath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtContractFilePath.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtContractFilePath.Location = New System.Drawing.Point(56, 6)
         Me.txtContractFilePath.Name = "txtContractFilePath"
         Me.txtContractFilePath.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -470,7 +470,7 @@ Partial Public Class frmContracts
         Me.txtRemarks.BoundColumnName = "Remarks"
         Me.txtRemarks.DataBinder = Me.dbContracts
         Me.txtRemarks.ExtraDisAllowedChars = "+-"
-        Me.txtRemarks.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtRemarks.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtRemarks.Location = New System.Drawing.Point(21, 232)
         Me.txtRemarks.Name = "txtRemarks"
         Me.txtRemarks.Size = New System.Drawing.Size(360, 21)
@@ -547,7 +547,7 @@ Partial Public Class frmContracts
         '
         Me.txtDelegate.BoundColumnName = "Delegation"
         Me.txtDelegate.DataBinder = Me.dbContracts
-        Me.txtDelegate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.LostFocusInvalidation
+        Me.txtDelegate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDelegate.Location = New System.Drawing.Point(21, 202)
         Me.txtDelegate.Name = "txtDelegate"
         Me.txtDelegate.Size = New System.Drawing.Size(126, 21)
@@ -579,8 +579,8 @@ Partial Public Class frmContracts
         Me.chkPrintChecks.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("مع معلومات الشيكات", "Along with checks")
         Me.chkPrintChecks.Checked = True
         Me.chkPrintChecks.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkPrintChecks.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
-        Me.chkPrintChecks.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.AndOperator
+        Me.chkPrintChecks.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkPrintChecks.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkPrintChecks.Location = New System.Drawing.Point(8, 304)
         Me.chkPrintChecks.Name = "chkPrintChecks"
         Me.chkPrintChecks.Size = New System.Drawing.Size(120, 24)

@@ -39,9 +39,9 @@ Partial Public Class frmContracts
       Select Case gOpenMode
         Case OpenModesEnum.OnlyOpenedContracts
           ' IsClosed = 0 means open; any other value counts as closed.
-          GatherConditions(strWhere, "IsClosed = 0", LogicalOperators.[And])
+          GatherConditions(strWhere, "IsClosed = 0", LogicalOperators.opAND)
         Case OpenModesEnum.OnlyClosedContracts
-          GatherConditions(strWhere, "IsClosed <> 0", LogicalOperators.[And])
+          GatherConditions(strWhere, "IsClosed <> 0", LogicalOperators.opAND)
       End Select
       dbContracts.WhereClause = strWhere
       Select Case gOpenMode
@@ -566,7 +566,7 @@ Partial Public Class frmContracts
       ' points to it, otherwise Hired.
       bState = IIf(IsVoid(DLookUp("SELECT RCON0BLD_ID FROM RDAT0CNT WHERE IsClosed = 0 AND RCON0BLD_ID = " & PrepareValue(gidRCON0BLD_ID.Value))), BuildingStateEnum.Free, BuildingStateEnum.Hired)
       If Not IsVoid(gidRCON0BLD_ID.Value) Then
-        strCondition = " WHERE " & AssembleCondition("ID", gidRCON0BLD_ID.Value, ComparisonOperatorEnum.Equal, WildcardsEnum.None, DataTypeConvertionEnum.DefaultBehaviour, ConditionTargetEnum.DomainValue, SharedLibrary.SharedLibraryShared.DataTypeEnum.GUID)
+        strCondition = " WHERE " & AssembleCondition("ID", gidRCON0BLD_ID.Value, ComparisonOperatorEnum.EqualTo, WildcardsEnum.None, DataTypeConvertionEnum.tcNone, ConditionTargetEnum.ctMDB, SharedLibrary.SharedLibraryShared.DataTypeEnum.dtGUID)
       Else
         strCondition = ""
       End If

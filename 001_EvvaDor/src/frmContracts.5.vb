@@ -14,7 +14,7 @@ Partial Public Class frmContracts
         Me.New()
         Try
             With Me
-                .dbContracts.WhereClause = " ID = " & PrepareValue(pContractID, SharedLibraryData.ConditionTargetEnum.Key)
+                .dbContracts.WhereClause = " ID = " & PrepareValue(pContractID, SharedLibraryData.ConditionTargetEnum.ctMDB)
                 .dbContracts.IsInstantCommit = False
                 .dbContracts.PerformCloseActions = False
                 ' The type is read once when the form opens.

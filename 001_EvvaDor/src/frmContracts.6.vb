@@ -348,7 +348,7 @@ Partial Public Class frmContracts
             ' A void ID returns Nothing, as does any exception after it is reported.
             If Not IsVoid(pAgentID) Then
 
-                Return DLookUpRow("SELECT * FROM RCON0AGN WHERE ID = " & PrepareValue((pAgentID), ConditionTargetEnum.DataBase))
+                Return DLookUpRow("SELECT * FROM RCON0AGN WHERE ID = " & PrepareValue((pAgentID), ConditionTargetEnum.ctMDB))
 
             End If
 
@@ -373,7 +373,7 @@ Partial Public Class frmContracts
             If Not IsVoid(pBuildingID) Then
 
                 Dim row As DataRow = DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & _
-                                  PrepareValue(pBuildingID, ConditionTargetEnum.DataBase))
+                                  PrepareValue(pBuildingID, ConditionTargetEnum.ctMDB))
 
 
                 Return row
@@ -400,7 +400,7 @@ Partial Public Class frmContracts
             If Not IsVoid(pParentBuildingID) Then
 
                 Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & _
-                                  PrepareValue(pParentBuildingID, ConditionTargetEnum.DataBase))
+                                  PrepareValue(pParentBuildingID, ConditionTargetEnum.ctMDB))
 
             End If
 
@@ -423,7 +423,7 @@ Partial Public Class frmContracts
             If Not IsVoid(pOwnerID) Then
 
                 Return DLookUpRow("SELECT * FROM RCON0AGN WHERE ID = " & _
-                                  PrepareValue(pOwnerID, ConditionTargetEnum.DataBase))
+                                  PrepareValue(pOwnerID, ConditionTargetEnum.ctMDB))
 
             End If
 
@@ -584,7 +584,7 @@ Partial Public Class frmContracts
 
             If Not IsVoid(pBuildingID) Then
 
-                Return CType(DLookUp("SELECT RCON0OWN_ID FROM RCON0BLD WHERE ID = " & PrepareValue(pBuildingID, ConditionTargetEnum.DataBase)), Guid)
+                Return CType(DLookUp("SELECT RCON0OWN_ID FROM RCON0BLD WHERE ID = " & PrepareValue(pBuildingID, ConditionTargetEnum.ctMDB)), Guid)
 
             End If
 

@@ -314,8 +314,8 @@ Partial Public Class frmContracts
             ' The cache is set before loading. If loading fails, the same agent is not retried
             ' until a different agent has been shown.
             pLastAgentID = nz(cboRCON0AGN_ID.Value, Guid.Empty)
-            Dim pAgentPictureID As Guid = nz(DLookUp("SELECT Picture_ID FROM RCON0AGN WHERE ID = " & PrepareValue(dbContracts.CurrentRowView.Item("RCON0AGN_ID"), DataTypeEnum.GuidType)), Nothing)
-            Dim strSqlPictureID As String = PrepareValue(pAgentPictureID, DataTypeEnum.GuidType)
+            Dim pAgentPictureID As Guid = nz(DLookUp("SELECT Picture_ID FROM RCON0AGN WHERE ID = " & PrepareValue(dbContracts.CurrentRowView.Item("RCON0AGN_ID"), DataTypeEnum.dtGUID)), Nothing)
+            Dim strSqlPictureID As String = PrepareValue(pAgentPictureID, DataTypeEnum.dtGUID)
             Dim pstrPictureFileName As String
 
             Dim pPictureStorageType As ImageStorageTypesEnum = DLookUp("SELECT PictureStorageType FROM RCON0PPR WHERE ID = " & strSqlPictureID)

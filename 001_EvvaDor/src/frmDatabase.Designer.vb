@@ -73,7 +73,7 @@ Partial Class frmDatabase
         'txtDatabaseFileName
         '
         Me.txtDatabaseFileName.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
-        Me.txtDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.[Default]
+        Me.txtDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDatabaseFileName.Location = New System.Drawing.Point(30, 53)
         Me.txtDatabaseFileName.Name = "txtDatabaseFileName"
         Me.txtDatabaseFileName.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -141,7 +141,7 @@ Partial Class frmDatabase
         '
         'txtCurrentDatabaseFileName
         '
-        Me.txtCurrentDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.[Default]
+        Me.txtCurrentDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCurrentDatabaseFileName.Location = New System.Drawing.Point(12, 86)
         Me.txtCurrentDatabaseFileName.Name = "txtCurrentDatabaseFileName"
         Me.txtCurrentDatabaseFileName.ReadOnly = True
@@ -182,9 +182,9 @@ Partial Class frmDatabase
         Me.chkConnectToTheNewDatabase.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("ارتباط بالقاعدة الجديدة بعد إنشائها", "Connect to the created database")
         Me.chkConnectToTheNewDatabase.Checked = True
         Me.chkConnectToTheNewDatabase.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkConnectToTheNewDatabase.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.eString
-        Me.chkConnectToTheNewDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.eEqualsTo
-        Me.chkConnectToTheNewDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.eLike
+        Me.chkConnectToTheNewDatabase.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.chkConnectToTheNewDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkConnectToTheNewDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkConnectToTheNewDatabase.Location = New System.Drawing.Point(236, 8)
         Me.chkConnectToTheNewDatabase.Name = "chkConnectToTheNewDatabase"
         Me.chkConnectToTheNewDatabase.Size = New System.Drawing.Size(184, 17)
@@ -234,9 +234,9 @@ Partial Class frmDatabase
         'chkImportExistingData
         '
         Me.chkImportExistingData.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("استيراد البيانات من قاعدة موجودة", "Import data from an existing database")
-        Me.chkImportExistingData.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.eString
-        Me.chkImportExistingData.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.eEqualsTo
-        Me.chkImportExistingData.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.eLike
+        Me.chkImportExistingData.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.chkImportExistingData.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkImportExistingData.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkImportExistingData.Location = New System.Drawing.Point(136, 12)
         Me.chkImportExistingData.Name = "chkImportExistingData"
         Me.chkImportExistingData.Size = New System.Drawing.Size(280, 17)
@@ -245,7 +245,7 @@ Partial Class frmDatabase
         'txtImportedDatabaseFileName
         '
         Me.txtImportedDatabaseFileName.Enabled = False
-        Me.txtImportedDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.[Default]
+        Me.txtImportedDatabaseFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtImportedDatabaseFileName.Location = New System.Drawing.Point(29, 36)
         Me.txtImportedDatabaseFileName.Name = "txtImportedDatabaseFileName"
         Me.txtImportedDatabaseFileName.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -277,7 +277,7 @@ Partial Class frmDatabase
         '
         'dbCopyData
         '
-        Me.dbCopyData.AutoFill = SharedLibrary.DataBinder.AutoFillEnum.efNone
+        Me.dbCopyData.AutoFill = SharedLibrary.DataBinder.AutoFillEnum.No
         Me.dbCopyData.AutoInitialize = False
         Me.dbCopyData.ContainerForm = Me
         Me.dbCopyData.IsAdditionAllowed = False

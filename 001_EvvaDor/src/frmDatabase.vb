@@ -417,7 +417,7 @@ Public Class frmDatabase
         Try
             If Not ValidateDatabaseFile(pDatabaseFileName) Then Return False
             If Not MakeCurrentDatabase(pDatabaseFileName) Then
-                EstablishMainConnection(MRConstants.DatabaseFileName, OleConnectionOpenModesEnum.eUpdate)
+                EstablishMainConnection(MRConstants.DatabaseFileName, OleConnectionOpenModesEnum.ReadWrite)
                 Return False
             Else
                 MsgBoxEx(SwitchStrings(":تم الارتباط بقاعدة البيانات", "Connected successfully to the database:") & vbCrLf & vbCrLf & pDatabaseFileName, MsgBoxStyle.Information)
@@ -621,7 +621,7 @@ Public Class frmDatabase
     Private Sub AddFloor(ByVal pDestinationConnection As OleDbConnection, ByVal pBuildingID As Guid, ByVal pLevel As Integer)
         ' The level name comes from frmBuildings.FormatLevelName and is stored as a Unicode
         ' string.
-        Dim Sql As String = "INSERT INTO RCON0LVL (RCON0BLD_ID, Lvl, NameA) VALUES (" & PrepareValue(pBuildingID, ConditionTargetEnum.eCondition) & ", " & pLevel & "," & PrepareValue(frmBuildings.FormatLevelName(pLevel), DataTypeEnum.eUnicodeString) & ")"
+        Dim Sql As String = "INSERT INTO RCON0LVL (RCON0BLD_ID, Lvl, NameA) VALUES (" & PrepareValue(pBuildingID, ConditionTargetEnum.ctMDB) & ", " & pLevel & "," & PrepareValue(frmBuildings.FormatLevelName(pLevel), DataTypeEnum.dtString) & ")"
         RunSql(pDestinationConnection, Sql)
     End Sub
 
@@ -702,7 +702,7 @@ Public Class frmDatabase
     ''' </summary>
     Private Function EstablishConnection(ByVal pDatabaseFileName As String) As OleDbConnection
         Try
-            Dim ConnectionString As String = BuildOleConnectionString(pDatabaseFileName, "DATABASE_PASSWORD", "Admin", "", OleConnectionOpenModesEnum.eUpdate)
+            Dim ConnectionString As String = BuildOleConnectionString(pDatabaseFileName, "DATABASE_PASSWORD", "Admin", "", OleConnectionOpenModesEnum.ReadWrite)
             Dim Connection As New OleDbConnection(ConnectionString)
             Connection.Open()
             Return Connection
@@ -959,7 +959,7 @@ Public Class frmDatabase
     ''' </summary>
     Private Function MakeCurrentDatabase(ByVal pDatabaseFileName As String) As Boolean
         Try
-            Dim EstablishConnectionResult As EstablishOleConnectionResultsEnum = EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.eUpdate)
+            Dim EstablishConnectionResult As EstablishOleConnectionResultsEnum = EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.ReadWrite)
             If EstablishConnectionResult = EstablishOleConnectionResultsEnum.Success Then
                 If ManageDemoModeLimitationsWhenConnectingToDatabase() Then
                     MainForm.ShowLoginForm()

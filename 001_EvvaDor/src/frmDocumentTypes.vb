@@ -84,7 +84,7 @@ Public Class frmDocumentTypes
             Cancel = True
             Exit Sub
         End If
-        If dbMain.LastDataOperation <> DataOperationsEnum.DeleteRow Then
+        If dbMain.LastDataOperation <> DataOperationsEnum.Delete Then
             CompactAdditionalFieldValues()
         End If
     End Sub
@@ -130,7 +130,7 @@ Public Class frmDocumentTypes
 
             Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ReferentialIntegrityViolation
                 ' A referential integrity error shows a message only for a delete.
-                If DataOperation = SharedLibrary.SharedLibraryData.DataOperationsEnum.DeleteRow Then
+                If DataOperation = SharedLibrary.SharedLibraryData.DataOperationsEnum.Delete Then
                     mdlShared.MsgBoxEx("لا يمكن حذف هذا النوع لأنه مستعمل", "This type cannot be deleted because it's used", MsgBoxStyle.Exclamation)
                 End If
 

@@ -174,7 +174,7 @@ Partial Class frmDocuments
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDocumentFileName.BoundColumnName = "FileName"
         Me.txtDocumentFileName.DataBinder = Me.dbMain
-        Me.txtDocumentFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.TextChanged
+        Me.txtDocumentFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDocumentFileName.Location = New System.Drawing.Point(32, 360)
         Me.txtDocumentFileName.Name = "txtDocumentFileName"
         Me.txtDocumentFileName.RightToLeft = System.Windows.Forms.RightToLeft.No

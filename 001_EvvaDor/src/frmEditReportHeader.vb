@@ -57,7 +57,7 @@ Public Class frmEditReportHeader
 
         gTextLinesDistance = txtLine2.Top - txtLine1.Bottom
 
-        Dim vHeaderID As String = PrepareValue(pParentHeaderID, DataTypeEnum.eGuid)
+        Dim vHeaderID As String = PrepareValue(pParentHeaderID, DataTypeEnum.dtGUID)
         ' The header and its lines are filtered by the same ID, so dbLines holds only the rows
         ' that belong to this header.
         With dbHeader
@@ -157,14 +157,14 @@ Public Class frmEditReportHeader
         ' The insert only ensures at least one row exists. The updates below carry no WHERE
         ' clause, so each one applies to every row in RCON0RHT.
         If nvInteger(DLookUp("SELECT COUNT(*) FROM RCON0RHT"), 0) = 0 Then
-            RunSql(SharedLibraryResourcesManager.OleMainConnection, "INSERT INTO RCON0RHT (ID) VALUES (" & PrepareValue(Guid.NewGuid, DataTypeEnum.eGuid) & ")")
+            RunSql(SharedLibraryResourcesManager.OleMainConnection, "INSERT INTO RCON0RHT (ID) VALUES (" & PrepareValue(Guid.NewGuid, DataTypeEnum.dtGUID) & ")")
         End If
 
         Dim i As Integer
         For i = 1 To cTextLinesCount
             ' Column names are built from the index, for example i = 3 gives TextLine3 taken from
             ' txtLine3.
-            Dim lSQL As String = "UPDATE RCON0RHT SET TextLine" & i & " = " & PrepareValue(gTextLines(i - 1).Text, DataTypeEnum.eString)
+            Dim lSQL As String = "UPDATE RCON0RHT SET TextLine" & i & " = " & PrepareValue(gTextLines(i - 1).Text, DataTypeEnum.dtString)
             RunSql(SharedLibraryResourcesManager.OleMainConnection, lSQL)
         Next
     End Sub

@@ -30,20 +30,20 @@ Partial Public Class frmGeneralInfo
         '
         'txtApplicationFileName
         '
-        Me.txtApplicationFileName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.StringDataType
-        Me.txtApplicationFileName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.eStringToString
-        Me.txtApplicationFileName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.[Like]
-        Me.txtApplicationFileName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.TextFilter
-        Me.txtApplicationFileName.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.DDMMYYYY_Dash
-        Me.txtApplicationFileName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Automatic
-        Me.txtApplicationFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Manual
+        Me.txtApplicationFileName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.txtApplicationFileName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcString
+        Me.txtApplicationFileName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.txtApplicationFileName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
+        Me.txtApplicationFileName.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.ShortDate
+        Me.txtApplicationFileName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
+        Me.txtApplicationFileName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtApplicationFileName.Location = New System.Drawing.Point(11, 20)
         Me.txtApplicationFileName.Name = "txtApplicationFileName"
         Me.txtApplicationFileName.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.txtApplicationFileName.Size = New System.Drawing.Size(330, 21)
         Me.txtApplicationFileName.TabIndex = 0
         Me.txtApplicationFileName.Text = ""
-        Me.txtApplicationFileName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum._Normal
+        Me.txtApplicationFileName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'Label1
         '

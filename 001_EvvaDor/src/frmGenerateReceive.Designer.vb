@@ -70,10 +70,10 @@ Partial Class frmGenerateReceive
         'txtToDate
         '
         Me.txtToDate.BoundColumnName = "BillDate"
-        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.DateTime
+        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtToDate.CriteriaColumnName = "PayDate"
-        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessThanOrEqual
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RowChanged
+        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToDate.Location = New System.Drawing.Point(104, 64)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.QueryManager = Me.qmMain
@@ -83,16 +83,16 @@ Partial Class frmGenerateReceive
         '
         'qmMain
         '
-        Me.qmMain.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.Controls
+        Me.qmMain.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qmMain.ParentForm = Me
         '
         'txtFromDate
         '
         Me.txtFromDate.BoundColumnName = "BillDate"
-        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.DateTime
+        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtFromDate.CriteriaColumnName = "PayDate"
-        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterThanOrEqual
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RowChanged
+        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromDate.Location = New System.Drawing.Point(320, 64)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.QueryManager = Me.qmMain
@@ -171,9 +171,9 @@ Partial Class frmGenerateReceive
         Me.chkIncludeChildBuildings.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("إظهار بيانات الشقق والمحلات والمكاتب التابعة للبناء", "Show data for flats, shops and offices in the building")
         Me.chkIncludeChildBuildings.Checked = True
         Me.chkIncludeChildBuildings.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkIncludeChildBuildings.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Boolean
-        Me.chkIncludeChildBuildings.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.chkIncludeChildBuildings.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ContentCriteria
+        Me.chkIncludeChildBuildings.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkIncludeChildBuildings.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.chkIncludeChildBuildings.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkIncludeChildBuildings.Location = New System.Drawing.Point(88, 38)
         Me.chkIncludeChildBuildings.Name = "chkIncludeChildBuildings"
         Me.chkIncludeChildBuildings.Size = New System.Drawing.Size(352, 18)

@@ -162,15 +162,15 @@ Partial Public Class frmGenerateReceive
                             ByVal pIsRCV As Boolean, _
                             ByVal pCheckNo As Object, _
                             ByVal pBankName As Object)
-            Me.ID = PrepareValue(pID, DataTypeEnum.Guid)
-            Me.RCON0AGN_ID = PrepareValue(pRCON0AGN_ID, DataTypeEnum.Guid)
-            Me.RDAT0PAY_ID = PrepareValue(pRDAT0PAY_ID, DataTypeEnum.Guid)
+            Me.ID = PrepareValue(pID, DataTypeEnum.dtGUID)
+            Me.RCON0AGN_ID = PrepareValue(pRCON0AGN_ID, DataTypeEnum.dtGUID)
+            Me.RDAT0PAY_ID = PrepareValue(pRDAT0PAY_ID, DataTypeEnum.dtGUID)
             Me.BillNo = pBillNo
-            Me.BillDate = PrepareValue(pBillDate, DataTypeEnum.DateTime)
+            Me.BillDate = PrepareValue(pBillDate, DataTypeEnum.dtDate)
             Me.TheValue = pTheValue
-            Me.TheValueText = PrepareValue(pTheValueText, DataTypeEnum.String)
-            Me.FromAgentName = PrepareValue(pFromAgentName, DataTypeEnum.String)
-            Me.Description = PrepareValue(pDescription, DataTypeEnum.String)
+            Me.TheValueText = PrepareValue(pTheValueText, DataTypeEnum.dtString)
+            Me.FromAgentName = PrepareValue(pFromAgentName, DataTypeEnum.dtString)
+            Me.Description = PrepareValue(pDescription, DataTypeEnum.dtString)
             Me.PaymentType = pPaymentType
             ' CInt on a Boolean gives -1 for True and 0 for False, so IsRCV is stored as -1.
             Me.IsPaid = CInt(pIsPaid)
@@ -222,7 +222,7 @@ Partial Public Class frmGenerateReceive
             Dim lTempCriteria As String = qmMain.GetCriteria()
             Dim lBuildingID As String = PrepareValue( _
                 gidRCON0BLD_ID.Value, _
-                DataTypeEnum.Guid)
+                DataTypeEnum.dtGUID)
             Dim lCriteriaString As String = "ContractType = " & gContractType
             GatherConditions(lTempCriteria, lCriteriaString)
 

@@ -46,7 +46,7 @@ Partial Class frmLookupAgent
         '
         'qmMain
         '
-        Me.qmMain.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.DataBase_RowCriteria
+        Me.qmMain.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qmMain.ParentForm = Me
         '
         'lblNameA
@@ -72,9 +72,9 @@ Partial Class frmLookupAgent
         '
         Me.txtCode.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
         Me.txtCode.CriteriaColumnName = "Code"
-        Me.txtCode.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equals
+        Me.txtCode.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.txtCode.ExtraDisAllowedChars = "+-"
-        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Clear
+        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCode.Location = New System.Drawing.Point(125, 10)
         Me.txtCode.Name = "txtCode"
         Me.txtCode.QueryManager = Me.qmMain
@@ -86,9 +86,9 @@ Partial Class frmLookupAgent
         'txtNameA
         '
         Me.txtNameA.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.txtNameA.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.txtNameA.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.txtNameA.CriteriaColumnName = "NameA"
-        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Clear
+        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNameA.Location = New System.Drawing.Point(264, 10)
         Me.txtNameA.Name = "txtNameA"
         Me.txtNameA.QueryManager = Me.qmMain
@@ -108,10 +108,10 @@ Partial Class frmLookupAgent
         'txtID_No
         '
         Me.txtID_No.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.txtID_No.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.txtID_No.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.txtID_No.CriteriaColumnName = "ID_No"
-        Me.txtID_No.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equals
-        Me.txtID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Clear
+        Me.txtID_No.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.txtID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtID_No.Location = New System.Drawing.Point(429, 10)
         Me.txtID_No.Name = "txtID_No"
         Me.txtID_No.QueryManager = Me.qmMain
@@ -158,7 +158,7 @@ Partial Class frmLookupAgent
         '
         Me.cboDegree.AddEmptyRow = True
         Me.cboDegree.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Data
+        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboDegree.CriteriaColumnName = "Degree"
         Me.cboDegree.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDegree.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("", "")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("جيد", "Good")), New SharedLibrary.eComboBox.ValueItem(2, New SharedLibrary.SharedLibraryShared.DualStrings("مقبول", "Acceptable")), New SharedLibrary.eComboBox.ValueItem(3, New SharedLibrary.SharedLibraryShared.DualStrings("غير جيد", "Inconvenient"))})
@@ -182,9 +182,9 @@ Partial Class frmLookupAgent
         'txtSPN_Name
         '
         Me.txtSPN_Name.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.txtSPN_Name.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.txtSPN_Name.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.txtSPN_Name.CriteriaColumnName = "SPN_Name"
-        Me.txtSPN_Name.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Clear
+        Me.txtSPN_Name.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtSPN_Name.Location = New System.Drawing.Point(0, 8)
         Me.txtSPN_Name.Name = "txtSPN_Name"
         Me.txtSPN_Name.QueryManager = Me.qmMain

@@ -85,7 +85,7 @@ Partial Public Class frmLookupAgent
 
         Dim lAgentsCriteria, lCriteria As String
 
-        lAgentsCriteria = qmMain.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Row)
+        lAgentsCriteria = qmMain.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere)
 
         ' Agent results get only the user's criteria, with no type filter and no ORDER BY.
         If gOpenType = OpenTypeEnum.Agent Then
@@ -287,7 +287,7 @@ Partial Public Class frmLookupAgent
 
     Private Function GetCriteria() As String
 
-        Return qmMain.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Row)
+        Return qmMain.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere)
 
     End Function
 

@@ -95,7 +95,7 @@ Partial Class frmLookupBuildings
         '
         'qymBuildings
         '
-        Me.qymBuildings.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.eSQLObject
+        Me.qymBuildings.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qymBuildings.ParentForm = Me
         '
         'cboOwnerName
@@ -171,10 +171,10 @@ Partial Class frmLookupBuildings
         '
         Me.grbBuildingState.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة العقار", "Realty state")
         Me.grbBuildingState.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoAll, Me.rdoHired, Me.rdoEmpty})
-        Me.grbBuildingState.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Number
+        Me.grbBuildingState.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grbBuildingState.CriteriaColumnName = ""
-        Me.grbBuildingState.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.grbBuildingState.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.SQLStatementBuilder
+        Me.grbBuildingState.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grbBuildingState.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grbBuildingState.Location = New System.Drawing.Point(384, 34)
         Me.grbBuildingState.Name = "grbBuildingState"
         Me.grbBuildingState.NoCriteriaValue = CType(100, Short)
@@ -310,7 +310,7 @@ Partial Class frmLookupBuildings
         '
         Me.txtFromValue.CriteriaColumnName = "BValue"
         Me.txtFromValue.CriteriaExtra = "OR BValue IS NULL"
-        Me.txtFromValue.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.NoSignLessEqual
+        Me.txtFromValue.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
         Me.txtFromValue.Location = New System.Drawing.Point(480, 40)
         Me.txtFromValue.Name = "txtFromValue"
         Me.txtFromValue.QueryManager = Me.qymBuildings
@@ -322,7 +322,7 @@ Partial Class frmLookupBuildings
         '
         Me.ETextBox1.CriteriaColumnName = "BValue"
         Me.ETextBox1.CriteriaExtra = "OR BValue IS NULL"
-        Me.ETextBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.NoSignMoreEqual
+        Me.ETextBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
         Me.ETextBox1.Location = New System.Drawing.Point(480, 70)
         Me.ETextBox1.Name = "ETextBox1"
         Me.ETextBox1.QueryManager = Me.qymBuildings
@@ -404,9 +404,9 @@ Partial Class frmLookupBuildings
         '
         'txtRegCode
         '
-        Me.txtRegCode.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.txtRegCode.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.txtRegCode.CriteriaColumnName = "RegCode"
-        Me.txtRegCode.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
+        Me.txtRegCode.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.txtRegCode.Location = New System.Drawing.Point(8, 8)
         Me.txtRegCode.Name = "txtRegCode"
         Me.txtRegCode.QueryManager = Me.qymBuildings
@@ -425,9 +425,9 @@ Partial Class frmLookupBuildings
         '
         'txtWaterGaugeNo
         '
-        Me.txtWaterGaugeNo.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.txtWaterGaugeNo.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.txtWaterGaugeNo.CriteriaColumnName = "WaterGaugeNo"
-        Me.txtWaterGaugeNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
+        Me.txtWaterGaugeNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.txtWaterGaugeNo.Location = New System.Drawing.Point(8, 40)
         Me.txtWaterGaugeNo.Name = "txtWaterGaugeNo"
         Me.txtWaterGaugeNo.QueryManager = Me.qymBuildings
@@ -446,9 +446,9 @@ Partial Class frmLookupBuildings
         '
         'ETextBox3
         '
-        Me.ETextBox3.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.ETextBox3.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.ETextBox3.CriteriaColumnName = "ElectricityGaugeNo"
-        Me.ETextBox3.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
+        Me.ETextBox3.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.ETextBox3.Location = New System.Drawing.Point(8, 72)
         Me.ETextBox3.Name = "ETextBox3"
         Me.ETextBox3.QueryManager = Me.qymBuildings
@@ -467,9 +467,9 @@ Partial Class frmLookupBuildings
         '
         'ETextBox4
         '
-        Me.ETextBox4.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.String
+        Me.ETextBox4.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.ETextBox4.CriteriaColumnName = "PhoneExchangeNo"
-        Me.ETextBox4.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
+        Me.ETextBox4.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.ETextBox4.Location = New System.Drawing.Point(8, 104)
         Me.ETextBox4.Name = "ETextBox4"
         Me.ETextBox4.QueryManager = Me.qymBuildings

@@ -138,7 +138,7 @@ Partial Class frmLookupBuildings
 
         Try
             ' If building the criteria fails, the error is shown and Nothing is returned.
-            GetCriteria = qymBuildings.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.SQLStatementBuilder)
+            GetCriteria = qymBuildings.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere)
         Catch ex
             SharedLibraryShared.ErrorMessage(ex, True)
         End Try
@@ -208,7 +208,7 @@ Partial Class frmLookupBuildings
         Else
             ' Units are limited to the current type, using BType as the enum's integer value, and
             ' to the chosen parent building. PrepareValue formats the ID as an SQL literal.
-            cboUnitName.RowSource = "SELECT ID, Code, NameA FROM RCON0BLD WHERE BType = " & CInt(gBuildingType) & " AND RCON0BLD_ID = " & SharedLibraryData.PrepareValue(cboBuildingName.Value, SharedLibraryData.ConditionTargetEnum.eSQLObject) & " ORDER BY NameA"
+            cboUnitName.RowSource = "SELECT ID, Code, NameA FROM RCON0BLD WHERE BType = " & CInt(gBuildingType) & " AND RCON0BLD_ID = " & SharedLibraryData.PrepareValue(cboBuildingName.Value, SharedLibraryData.ConditionTargetEnum.ctMDB) & " ORDER BY NameA"
             cboUnitName.Enabled = True
             lblUnitName.Enabled = True
         End If

@@ -88,7 +88,7 @@ Partial Class frmLookupContracts
         '
         'qymContracts
         '
-        Me.qymContracts.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.Base
+        Me.qymContracts.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qymContracts.ParentForm = Me
         '
         'Label2
@@ -114,9 +114,9 @@ Partial Class frmLookupContracts
         '
         Me.txtFromNo.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
         Me.txtFromNo.CriteriaColumnName = "ContractNo"
-        Me.txtFromNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterOrEquals
+        Me.txtFromNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
         Me.txtFromNo.ExtraDisAllowedChars = "+-"
-        Me.txtFromNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Change
+        Me.txtFromNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromNo.Location = New System.Drawing.Point(512, 12)
         Me.txtFromNo.Name = "txtFromNo"
         Me.txtFromNo.QueryManager = Me.qymContracts
@@ -128,10 +128,10 @@ Partial Class frmLookupContracts
         'txtFromDate
         '
         Me.txtFromDate.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Date
+        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtFromDate.CriteriaColumnName = "FromDate"
-        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterOrEquals
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Change
+        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromDate.Location = New System.Drawing.Point(360, 12)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.QueryManager = Me.qymContracts
@@ -143,8 +143,8 @@ Partial Class frmLookupContracts
         '
         Me.txtToNo.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
         Me.txtToNo.CriteriaColumnName = "ContractNo"
-        Me.txtToNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEquals
-        Me.txtToNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Change
+        Me.txtToNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToNo.Location = New System.Drawing.Point(512, 41)
         Me.txtToNo.Name = "txtToNo"
         Me.txtToNo.QueryManager = Me.qymContracts
@@ -223,10 +223,10 @@ Partial Class frmLookupContracts
         'txtToDate
         '
         Me.txtToDate.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Date
+        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtToDate.CriteriaColumnName = "ToDate"
-        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEquals
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Change
+        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToDate.Location = New System.Drawing.Point(360, 41)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.QueryManager = Me.qymContracts
@@ -263,10 +263,10 @@ Partial Class frmLookupContracts
         '
         Me.grpContractState.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة العقد", "Contract state")
         Me.grpContractState.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoAll, Me.rdoClosed, Me.rdoOpened})
-        Me.grpContractState.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
+        Me.grpContractState.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpContractState.CriteriaColumnName = "IsClosed"
-        Me.grpContractState.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.grpContractState.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Server
+        Me.grpContractState.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpContractState.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpContractState.Location = New System.Drawing.Point(8, 8)
         Me.grpContractState.Name = "grpContractState"
         Me.grpContractState.NoCriteriaValue = 100
@@ -355,7 +355,7 @@ Partial Class frmLookupContracts
         '
         'ContractTypeComboBox1
         '
-        Me.ContractTypeComboBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
+        Me.ContractTypeComboBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.ContractTypeComboBox1.CriteriaColumnName = "ContractType"
         Me.ContractTypeComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ContractTypeComboBox1.ItemsIndexOffset = -1

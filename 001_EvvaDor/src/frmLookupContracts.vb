@@ -160,7 +160,7 @@ Public Class frmLookupContracts
 
                 ' The query manager is switched to the client target before the returned criteria
                 ' are built, and it stays that way afterwards.
-                qymContracts.CriteriaTarget = ConditionTargetEnum.Client
+                qymContracts.CriteriaTarget = ConditionTargetEnum.ctDataView
                 lReturnData.Criteria = GetCriteria()
 
                 ' When no row is selected, ContractID keeps its zero value, Guid.Empty.
@@ -185,15 +185,15 @@ Public Class frmLookupContracts
 
     Private Function GetCriteria() As String
         Try
-            GetCriteria = qymContracts.GetCriteria(CriteriaTypeEnum.Server)
+            GetCriteria = qymContracts.GetCriteria(CriteriaTypeEnum.ctWhere)
 
             If gOpenMode = OpenModesEnum.ByForm Then
                 ' Comparing with Nothing tests against the enum's zero value.
-                If gContractType <> Nothing Then GatherConditions(GetCriteria, "ContractType = " & gContractType, LogicalOperators.[And])
+                If gContractType <> Nothing Then GatherConditions(GetCriteria, "ContractType = " & gContractType, LogicalOperators.opAND)
 
                 ' TriState.True joins as "-1" and TriState.False as "0", the same values as the
                 ' Closed and Open option buttons.
-                If gIsClosed <> TriState.UseDefault Then GatherConditions(GetCriteria, "IsClosed = " & gIsClosed, LogicalOperators.[And])
+                If gIsClosed <> TriState.UseDefault Then GatherConditions(GetCriteria, "IsClosed = " & gIsClosed, LogicalOperators.opAND)
             End If
 
             ' Adding Realty browser conditions

@@ -46,7 +46,7 @@ Partial Class frmLookupPayments
         '
         'qymMeritingPayments
         '
-        Me.qymMeritingPayments.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.SelectInto
+        Me.qymMeritingPayments.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qymMeritingPayments.ParentForm = Me
         '
         'Label1
@@ -144,11 +144,11 @@ Partial Class frmLookupPayments
         'txtToDate
         '
         Me.txtToDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.eDate
+        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtToDate.CriteriaColumnName = "PayDate"
         Me.txtToDate.CriteriaExtra = " OR PayDate IS NULL"
-        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessThanOrEqualTo
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Column
+        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToDate.Location = New System.Drawing.Point(12, 40)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.QueryManager = Me.qymMeritingPayments
@@ -187,11 +187,11 @@ Partial Class frmLookupPayments
         'txtFromDate
         '
         Me.txtFromDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.eDate
+        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtFromDate.CriteriaColumnName = "PayDate"
         Me.txtFromDate.CriteriaExtra = " OR PayDate IS NULL"
-        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterThanOrEqualTo
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Column
+        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromDate.Location = New System.Drawing.Point(12, 12)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.QueryManager = Me.qymMeritingPayments

@@ -203,7 +203,7 @@ Public Class frmLookupPayments
     Private Function GetCriteria() As String
         Try
 
-            GetCriteria = qymMeritingPayments.GetCriteria(CriteriaTypeEnum.SQL)
+            GetCriteria = qymMeritingPayments.GetCriteria(CriteriaTypeEnum.ctWhere)
 
         Catch objException As Exception
             ErrorMessage(objException, True)
@@ -263,7 +263,7 @@ Public Class frmLookupPayments
             ' only rows whose own building is that building. It applies only when a building was
             ' picked, since otherwise Criteria is empty. The parentheses keep the OR from escaping
             ' the AND joins with the other criteria.
-            Criteria = "(" + Criteria + " OR Unit_RCON0BLD_ID = " + PrepareValue(cboBuildingName.Value, ConditionTargetEnum.SelectInto) + ")"
+            Criteria = "(" + Criteria + " OR Unit_RCON0BLD_ID = " + PrepareValue(cboBuildingName.Value, ConditionTargetEnum.ctMDB) + ")"
         End If
     End Sub
 End Class

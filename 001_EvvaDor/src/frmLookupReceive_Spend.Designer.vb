@@ -85,7 +85,7 @@ Partial Class frmLookupReceive_Spend
         '
         'qymReceive
         '
-        Me.qymReceive.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.Normal
+        Me.qymReceive.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qymReceive.ParentForm = Me
         Me.qymReceive.TrackChanges = True
         '
@@ -149,10 +149,10 @@ Partial Class frmLookupReceive_Spend
         Me.grpPaymentType.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.grpPaymentType.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("نوع الدفع", "Payment Type")
         Me.grpPaymentType.Controls.AddRange(New System.Windows.Forms.Control() {Me.ERadioButton2, Me.rdbCache, Me.rdbCheck})
-        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Number
+        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpPaymentType.CriteriaColumnName = "PaymentType"
-        Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.AND_Criteria
+        Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentType.Location = New System.Drawing.Point(10, 6)
         Me.grpPaymentType.Name = "grpPaymentType"
         Me.grpPaymentType.NoCriteriaValue = 100
@@ -201,10 +201,10 @@ Partial Class frmLookupReceive_Spend
         Me.grpIsPaid.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.grpIsPaid.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة الوصل", "Receipt State")
         Me.grpIsPaid.Controls.AddRange(New System.Windows.Forms.Control() {Me.ERadioButton1, Me.rdbPaid, Me.rdbUnPaid})
-        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Number
+        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpIsPaid.CriteriaColumnName = "IsPaid"
-        Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equal
-        Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.AND_Criteria
+        Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpIsPaid.Location = New System.Drawing.Point(139, 5)
         Me.grpIsPaid.Name = "grpIsPaid"
         Me.grpIsPaid.NoCriteriaValue = 100
@@ -266,10 +266,10 @@ Partial Class frmLookupReceive_Spend
         'txtToDate
         '
         Me.txtToDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[Date]
+        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtToDate.CriteriaColumnName = "BillDate"
-        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessThanOrEqual
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ShowMessage
+        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayMessageBox
         Me.txtToDate.Location = New System.Drawing.Point(4, 61)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.QueryManager = Me.qymReceive
@@ -280,10 +280,10 @@ Partial Class frmLookupReceive_Spend
         'txtFromDate
         '
         Me.txtFromDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[Date]
+        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtFromDate.CriteriaColumnName = "BillDate"
-        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterThanOrEqual
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ShowMessage
+        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayMessageBox
         Me.txtFromDate.Location = New System.Drawing.Point(4, 33)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.QueryManager = Me.qymReceive
@@ -314,8 +314,8 @@ Partial Class frmLookupReceive_Spend
         '
         Me.txtToNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtToNo.CriteriaColumnName = "BillNo"
-        Me.txtToNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessThanOrEqual
-        Me.txtToNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ShowMessage
+        Me.txtToNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayMessageBox
         Me.txtToNo.Location = New System.Drawing.Point(214, 61)
         Me.txtToNo.Name = "txtToNo"
         Me.txtToNo.QueryManager = Me.qymReceive
@@ -327,9 +327,9 @@ Partial Class frmLookupReceive_Spend
         '
         Me.txtFromNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtFromNo.CriteriaColumnName = "BillNo"
-        Me.txtFromNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreaterThanOrEqual
+        Me.txtFromNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
         Me.txtFromNo.ExtraDisAllowedChars = "+-"
-        Me.txtFromNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ShowMessage
+        Me.txtFromNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayMessageBox
         Me.txtFromNo.Location = New System.Drawing.Point(214, 33)
         Me.txtFromNo.Name = "txtFromNo"
         Me.txtFromNo.QueryManager = Me.qymReceive
@@ -414,9 +414,9 @@ Partial Class frmLookupReceive_Spend
         'chkIncludeChildBuildings
         '
         Me.chkIncludeChildBuildings.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("إظهار مصاريف الشقق والمحلات والمكاتب التابعة للبناء", "Show data for flats, shops and offices in the building")
-        Me.chkIncludeChildBuildings.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Number
-        Me.chkIncludeChildBuildings.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Contains
-        Me.chkIncludeChildBuildings.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.AND_Criteria
+        Me.chkIncludeChildBuildings.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.chkIncludeChildBuildings.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.chkIncludeChildBuildings.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.chkIncludeChildBuildings.Enabled = False
         Me.chkIncludeChildBuildings.Location = New System.Drawing.Point(58, 25)
         Me.chkIncludeChildBuildings.Name = "chkIncludeChildBuildings"

@@ -5,7 +5,6 @@ Imports SharedLibrary.SharedLibraryData.WildcardsEnum
 Imports SharedLibrary.SharedLibraryData.DataTypeConvertionEnum
 Imports SharedLibrary.SharedLibraryData.CriteriaTypeEnum
 Imports SharedLibrary.SharedLibraryShared
-Imports SharedLibrary.IEControl
 
 Public Class frmLookupReceive_Spend
 
@@ -137,7 +136,7 @@ Public Class frmLookupReceive_Spend
         Try
             ' Only controls bound to qymReceive contribute. The "All" buttons carry OptionValue
             ' 100, which equals their groups' NoCriteriaValue.
-            Return qymReceive.GetCriteria(AND_Criteria)
+            Return qymReceive.GetCriteria(CriteriaTypeEnum.ctWhere)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
@@ -173,19 +172,19 @@ Public Class frmLookupReceive_Spend
             If gOpenMode = OpenModesEnum.Spend Then
                 ' The building condition is added only in Spend mode; Receive mode hides the
                 ' building panel.
-                Dim BuildingCondition As String = AssembleCondition("RCON0BLD_ID", gidRCON0BLD_ID.Value, Equal, _
-                    NoWildcards, NoDataTypeConvertion, Normal, DataTypeEnum.Guid)
-                GatherConditions(AndCriteria, BuildingCondition, WithOperator:=AND_Operator)
+                Dim BuildingCondition As String = AssembleCondition("RCON0BLD_ID", gidRCON0BLD_ID.Value, ComparisonOperatorEnum.EqualTo, _
+                    WildcardsEnum.None, DataTypeConvertionEnum.tcNone, ConditionTargetEnum.ctMDB, DataTypeEnum.dtGUID)
+                GatherConditions(AndCriteria, BuildingCondition, pLogicalOperator:=LogicalOperators.opAND)
                 If AndCriteria <> "" Then
-                    GatherConditions(AndCriteria, RCVCriteria, WithOperator:=AND_Operator)
+                    GatherConditions(AndCriteria, RCVCriteria, pLogicalOperator:=LogicalOperators.opAND)
 
                     ' The check box is only enabled for a building, and it is cleared whenever it
                     ' is disabled, so a stale tick cannot add this condition.
                     If gBuildingType = BuildingTypeEnum.Building And chkIncludeChildBuildings.Checked Then
                         ' Adds the rows whose building's parent is the chosen building, joined
                         ' with OR.
-                        Dim ChildCriteria As String = " RCON0BLD_ID IN (SELECT ID FROM RCON0BLD WHERE (RCON0BLD_ID = " & PrepareValue(gidRCON0BLD_ID.Value, DataTypeEnum.Guid) & "))"
-                        GatherConditions(AndCriteria, ChildCriteria, WithOperator:=OR_Operator)
+                        Dim ChildCriteria As String = " RCON0BLD_ID IN (SELECT ID FROM RCON0BLD WHERE (RCON0BLD_ID = " & PrepareValue(gidRCON0BLD_ID.Value, DataTypeEnum.dtGUID) & "))"
+                        GatherConditions(AndCriteria, ChildCriteria, pLogicalOperator:=LogicalOperators.opOR)
                     End If
 
                     gSelectStatment = AddCondition(gBaseSelectStatment, AndCriteria)
@@ -196,7 +195,7 @@ Public Class frmLookupReceive_Spend
                 End If
             Else
                 If AndCriteria <> "" Then
-                    GatherConditions(AndCriteria, RCVCriteria, WithOperator:=AND_Operator)
+                    GatherConditions(AndCriteria, RCVCriteria, pLogicalOperator:=LogicalOperators.opAND)
                     gSelectStatment = AddCondition(gBaseSelectStatment, AndCriteria)
                 Else
                     gSelectStatment = AddCondition(gBaseSelectStatment, RCVCriteria)

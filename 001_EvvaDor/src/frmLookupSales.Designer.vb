@@ -55,7 +55,7 @@ Partial Class frmLookupSales
         '
         'qymContracts
         '
-        Me.qymContracts.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.dbrSelectStatement
+        Me.qymContracts.CriteriaTarget = SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB
         Me.qymContracts.ParentForm = Me
         '
         'Label2
@@ -81,24 +81,24 @@ Partial Class frmLookupSales
         '
         Me.txtFromNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtFromNo.CriteriaColumnName = "ContractNo"
-        Me.txtFromNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coWithWildCardsSOE
+        Me.txtFromNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
         Me.txtFromNo.ExtraDisAllowedChars = "+-"
-        Me.txtFromNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.inNotify
+        Me.txtFromNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromNo.Location = New System.Drawing.Point(416, 12)
         Me.txtFromNo.Name = "txtFromNo"
         Me.txtFromNo.QueryManager = Me.qymContracts
         Me.txtFromNo.Size = New System.Drawing.Size(53, 21)
         Me.txtFromNo.TabIndex = 1
         Me.txtFromNo.Text = ""
-        Me.txtFromNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Integer
+        Me.txtFromNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Integers
         '
         'txtFromDate
         '
         Me.txtFromDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.SharedDateTime
+        Me.txtFromDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtFromDate.CriteriaColumnName = "ContractFromDate"
-        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coWithWildCardsSOE
-        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.inNotify
+        Me.txtFromDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.GreatorOrEqualTo
+        Me.txtFromDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromDate.Location = New System.Drawing.Point(248, 12)
         Me.txtFromDate.Name = "txtFromDate"
         Me.txtFromDate.QueryManager = Me.qymContracts
@@ -110,8 +110,8 @@ Partial Class frmLookupSales
         '
         Me.txtToNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtToNo.CriteriaColumnName = "ContractNo"
-        Me.txtToNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coWithWildCardsEOE
-        Me.txtToNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.inNotify
+        Me.txtToNo.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToNo.Location = New System.Drawing.Point(416, 41)
         Me.txtToNo.Name = "txtToNo"
         Me.txtToNo.QueryManager = Me.qymContracts
@@ -188,10 +188,10 @@ Partial Class frmLookupSales
         'txtToDate
         '
         Me.txtToDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.SharedDateTime
+        Me.txtToDate.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtDate
         Me.txtToDate.CriteriaColumnName = "ContractToDate"
-        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.coWithWildCardsEOE
-        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.inNotify
+        Me.txtToDate.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LessOrEqualTo
+        Me.txtToDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtToDate.Location = New System.Drawing.Point(248, 41)
         Me.txtToDate.Name = "txtToDate"
         Me.txtToDate.QueryManager = Me.qymContracts

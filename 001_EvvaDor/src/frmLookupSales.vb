@@ -74,7 +74,7 @@ Public Class frmLookupSales
 
     Private Function GetCriteria() As String
         Try
-            Dim lCriteria As String = qymContracts.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctSQL)
+            Dim lCriteria As String = qymContracts.GetCriteria(SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere)
             ' The realty browser has no query manager link, so its building filter is added here
             ' by hand.
             If Not IsVoid(rbMain.BuildingID) Then

@@ -86,7 +86,7 @@ Partial Public Class frmMain
             ' On success the demo limits are checked. If they are exceeded, the emergency dialog
             ' is shown and login is still offered. The Return here still runs the Finally that
             ' resets the cursor.
-            If pEstablishConnectionResult = EstablishOleConnectionResultsEnum.EstablishOleConnectionSuccess Then
+            If pEstablishConnectionResult = EstablishOleConnectionResultsEnum.Success Then
                 If Not ManageDemoModeLimitationsWhenConnectingToDatabase() Then
                     ' True here makes the message builder report the demo limit no matter what
                     ' pEstablishConnectionResult says.
@@ -94,7 +94,7 @@ Partial Public Class frmMain
                 End If
                 ShowLoginForm()
                 Return
-            ElseIf pEstablishConnectionResult = EstablishOleConnectionResultsEnum.ReadOnlyFile Then
+            ElseIf pEstablishConnectionResult = EstablishOleConnectionResultsEnum.DatabaseReadOnly Then
                 Me.Show()
                 Application.DoEvents()
                 If MsgBoxEx(SwitchStrings("قاعدة البيانات للقراءة فقط", "Database file is marked as readonly") & vbNewLine & _
@@ -109,7 +109,7 @@ Partial Public Class frmMain
                     EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.Exclusive)
                 Else
                     MsgBoxEx("لن يكون بإمكانك إضافة أو حذف أو تعديل أية بيانات", "You will not be able to Add, modify or delete data", MsgBoxStyle.Exclamation)
-                    EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.ReadOnlyShared)
+                    EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.Read)
                 End If
 
             Else
@@ -134,7 +134,7 @@ Partial Public Class frmMain
         Dim wMessageInfo As MessageInfo = GetConnectionFailedMessageInfo(pEstablishConnectionResult, pDatabaseFileName, pDemoModeLimitationExceeded)
         ' The last argument is True only for WrongDatabaseVersion, the case mapped to a database
         ' older than the application.
-        frmDatabaseDialog.ShowDialog(wMessageInfo.Message, wMessageInfo.MessageStyle, pEstablishConnectionResult = EstablishOleConnectionResultsEnum.WrongDatabaseVersion)
+        frmDatabaseDialog.ShowDialog(wMessageInfo.Message, wMessageInfo.MessageStyle, pEstablishConnectionResult = EstablishOleConnectionResultsEnum.DatabaseVersionOlderThanApplication)
     End Sub
 
     ''' <summary>
@@ -272,22 +272,22 @@ Partial Public Class frmMain
                         SwitchStrings("قد يكون الملف نُقل أو تم إعادة تسميته أو حذف", "it might be moved, renamed or deleted") & vbNewLine & _
                         SwitchStrings("أو إذا كان الملف موجوداً على حاسب أخر على الشبكة فقد يكون هناك ما أعاق الوصول إلى الملف", "If the file is on a remote computer, the network might be inaccessable"), MsgBoxStyle.Critical)
 
-            Case EstablishOleConnectionResultsEnum.EstablishOleConnectionFirstTime
+            Case EstablishOleConnectionResultsEnum.BlankFileName
                 Return New MessageInfo(SwitchStrings("هذه هي المرة الأولى التي تشغل فيها البرنامج بعد تنزيله", "This is the first time you run the application") & vbNewLine & _
                 SwitchStrings("يمكنك أن تنشأ قاعدة بيانات جديدة أو أن تختار قاعدة بيانات موجودة مسبقاً", "You can create a new database, or connect to an existing database"), MsgBoxStyle.Information)
 
             ' The three version-related results first map to a DatabaseVersionState. For example,
             ' DifferentDatabaseVersion becomes NewerThanApplication, and its message tells the
             ' user to get a newer application.
-            Case EstablishOleConnectionResultsEnum.WrongDatabaseVersion, EstablishOleConnectionResultsEnum.DifferentDatabaseVersion, EstablishOleConnectionResultsEnum.Unknown
+            Case EstablishOleConnectionResultsEnum.DatabaseVersionOlderThanApplication, EstablishOleConnectionResultsEnum.DatabaseVersionNewerThanApplication, EstablishOleConnectionResultsEnum.DatabaseNotEvvaDor
                 Dim wDatabaseVersionState As DatabaseVersionState
 
                 Select Case pEstablishConnectionResult
-                    Case EstablishOleConnectionResultsEnum.Unknown
+                    Case EstablishOleConnectionResultsEnum.DatabaseNotEvvaDor
                         wDatabaseVersionState = DatabaseVersionState.NotEvvaDor
-                    Case EstablishOleConnectionResultsEnum.DifferentDatabaseVersion
+                    Case EstablishOleConnectionResultsEnum.DatabaseVersionNewerThanApplication
                         wDatabaseVersionState = DatabaseVersionState.NewerThanApplication
-                    Case EstablishOleConnectionResultsEnum.WrongDatabaseVersion
+                    Case EstablishOleConnectionResultsEnum.DatabaseVersionOlderThanApplication
                         wDatabaseVersionState = DatabaseVersionState.OlderThanApplication
                 End Select
 
@@ -311,11 +311,11 @@ Partial Public Class frmMain
                         SwitchStrings("ليست قاعدة بيانات لبرنامج الميزان للعقارات", "is not a EvvaDor database"), MsgBoxStyle.Critical)
                 End Select
 
-            Case EstablishOleConnectionResultsEnum.InvalidDatabase
+            Case EstablishOleConnectionResultsEnum.UnrecognizedDatabaseFormat
                 Return New MessageInfo(SwitchStrings("قاعدة البيانات", "Database:") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                             SwitchStrings("ليست قاعدة بيانات صالحة", "Is not a valid database"), MsgBoxStyle.Critical)
 
-            Case EstablishOleConnectionResultsEnum.ExclusiveLock
+            Case EstablishOleConnectionResultsEnum.DatabaseOpenedExclusively
                 Return New MessageInfo(SwitchStrings("قاعدة البيانات", "Database:") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                             SwitchStrings("مفتوحة من قبل مستخدم آخر بل حصري", "opened exclusivley by another user"), MsgBoxStyle.Critical)
 
@@ -323,7 +323,7 @@ Partial Public Class frmMain
                 Return New MessageInfo(SwitchStrings("سماحيات غير كافية للتعامل مع ملف قاعدة البيانات", "Insufficient permissions for using database file") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                 SwitchStrings("تأكد من أن مستخدم ويندوز الحالي لديه سماحيات قراءة وكتابة على هذا الملف", "Make sure current Windows user has read and write permissions on this file"), MsgBoxStyle.Critical)
 
-            Case EstablishOleConnectionResultsEnum.ReadOnlyFile
+            Case EstablishOleConnectionResultsEnum.DatabaseReadOnly
                 Return New MessageInfo(SwitchStrings("ملف قاعدة البيانات", "Database file:") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                 SwitchStrings("له خاصية للقراءة فقط, أزل هذه الخاصية أولاً", "Cannot be opened because it is marked as readonly"), MsgBoxStyle.Critical)
 

@@ -111,13 +111,13 @@ Partial Class frmOwners
         Me.txtCode.BoundColumnName = "Code"
         Me.txtCode.DataBinder = Me.dbOwners
         Me.txtCode.ExtraDisAllowedChars = "+-"
-        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCode.Location = New System.Drawing.Point(219, 8)
         Me.txtCode.Name = "txtCode"
         Me.txtCode.Size = New System.Drawing.Size(111, 21)
         Me.txtCode.TabIndex = 0
         Me.txtCode.Text = ""
-        Me.txtCode.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric_TextStyle
+        Me.txtCode.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Numeric
         '
         'dbOwners
         '
@@ -135,7 +135,7 @@ Partial Class frmOwners
         '
         Me.txtNameA.BoundColumnName = "NameA"
         Me.txtNameA.DataBinder = Me.dbOwners
-        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNameA.Location = New System.Drawing.Point(219, 35)
         Me.txtNameA.Name = "txtNameA"
         Me.txtNameA.Size = New System.Drawing.Size(112, 21)
@@ -146,7 +146,7 @@ Partial Class frmOwners
         '
         Me.txtID_No.BoundColumnName = "ID_No"
         Me.txtID_No.DataBinder = Me.dbOwners
-        Me.txtID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtID_No.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtID_No.Location = New System.Drawing.Point(219, 62)
         Me.txtID_No.Name = "txtID_No"
         Me.txtID_No.Size = New System.Drawing.Size(112, 21)
@@ -157,7 +157,7 @@ Partial Class frmOwners
         '
         Me.txtZIPCode.BoundColumnName = "POBox"
         Me.txtZIPCode.DataBinder = Me.dbOwners
-        Me.txtZIPCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtZIPCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtZIPCode.Location = New System.Drawing.Point(12, 89)
         Me.txtZIPCode.Name = "txtZIPCode"
         Me.txtZIPCode.Size = New System.Drawing.Size(112, 21)
@@ -168,7 +168,7 @@ Partial Class frmOwners
         '
         Me.txtPOBox.BoundColumnName = "ZIPCODE"
         Me.txtPOBox.DataBinder = Me.dbOwners
-        Me.txtPOBox.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtPOBox.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPOBox.Location = New System.Drawing.Point(13, 48)
         Me.txtPOBox.Name = "txtPOBox"
         Me.txtPOBox.Size = New System.Drawing.Size(112, 21)
@@ -179,7 +179,7 @@ Partial Class frmOwners
         '
         Me.txtAddress.BoundColumnName = "Address"
         Me.txtAddress.DataBinder = Me.dbOwners
-        Me.txtAddress.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtAddress.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAddress.Location = New System.Drawing.Point(12, 129)
         Me.txtAddress.Name = "txtAddress"
         Me.txtAddress.Size = New System.Drawing.Size(320, 21)
@@ -190,7 +190,7 @@ Partial Class frmOwners
         '
         Me.txtPhone1.BoundColumnName = "Phone1"
         Me.txtPhone1.DataBinder = Me.dbOwners
-        Me.txtPhone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtPhone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPhone1.Location = New System.Drawing.Point(218, 161)
         Me.txtPhone1.Name = "txtPhone1"
         Me.txtPhone1.Size = New System.Drawing.Size(114, 21)
@@ -201,7 +201,7 @@ Partial Class frmOwners
         '
         Me.txtPhone2.BoundColumnName = "Phone2"
         Me.txtPhone2.DataBinder = Me.dbOwners
-        Me.txtPhone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtPhone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPhone2.Location = New System.Drawing.Point(12, 161)
         Me.txtPhone2.Name = "txtPhone2"
         Me.txtPhone2.Size = New System.Drawing.Size(112, 21)
@@ -212,7 +212,7 @@ Partial Class frmOwners
         '
         Me.txtMobil.BoundColumnName = "Mobile"
         Me.txtMobil.DataBinder = Me.dbOwners
-        Me.txtMobil.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtMobil.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtMobil.Location = New System.Drawing.Point(218, 185)
         Me.txtMobil.Name = "txtMobil"
         Me.txtMobil.Size = New System.Drawing.Size(114, 21)
@@ -223,7 +223,7 @@ Partial Class frmOwners
         '
         Me.txtFax.BoundColumnName = "Fax"
         Me.txtFax.DataBinder = Me.dbOwners
-        Me.txtFax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtFax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFax.Location = New System.Drawing.Point(12, 185)
         Me.txtFax.Name = "txtFax"
         Me.txtFax.Size = New System.Drawing.Size(112, 21)
@@ -235,7 +235,7 @@ Partial Class frmOwners
         Me.txtRemarks.AutoSize = False
         Me.txtRemarks.BoundColumnName = "Remarks"
         Me.txtRemarks.DataBinder = Me.dbOwners
-        Me.txtRemarks.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.txtRemarks.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtRemarks.Location = New System.Drawing.Point(12, 225)
         Me.txtRemarks.Multiline = True
         Me.txtRemarks.Name = "txtRemarks"
@@ -387,7 +387,7 @@ Partial Class frmOwners
         '
         Me.cboNationality.AddEmptyRow = True
         Me.cboNationality.BoundColumnName = "RCON0NAT_ID"
-        Me.cboNationality.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Number_DataType
+        Me.cboNationality.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboNationality.DataBinder = Me.dbOwners
         Me.cboNationality.DisplayMember = "NameA"
         Me.cboNationality.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -455,7 +455,7 @@ Partial Class frmOwners
         '
         Me.ETextBox2.BoundColumnName = "EMail"
         Me.ETextBox2.DataBinder = Me.dbOwners
-        Me.ETextBox2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.Changed
+        Me.ETextBox2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.ETextBox2.Location = New System.Drawing.Point(13, 8)
         Me.ETextBox2.Name = "ETextBox2"
         Me.ETextBox2.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -484,9 +484,9 @@ Partial Class frmOwners
         '
         Me.picAgent.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.picAgent.BoundColumnName = "Picture_ID"
-        Me.picAgent.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Text_DataType
+        Me.picAgent.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.picAgent.CriteriaColumnName = Nothing
-        Me.picAgent.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo_ComparisonOperatorWithWildCards
+        Me.picAgent.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.picAgent.DataBinder = Me.dbOwners
         Me.picAgent.Location = New System.Drawing.Point(117, 17)
         Me.picAgent.Name = "picAgent"

@@ -28,13 +28,13 @@ Public Class frmOwners
     Private Sub dbOwners_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean) Handles dbOwners.DataExceptionOccured
         Try
             Select Case SharedLibrary.DataExceptionServer.GetExceptionType(DataException)
-                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ForeignKey_DataExceptionType
-                    If DataOperation = SharedLibrary.SharedLibraryData.DataOperationsEnum.DeleteOperation Then
+                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.ReferentialIntegrityViolation
+                    If DataOperation = SharedLibrary.SharedLibraryData.DataOperationsEnum.Delete Then
                         ' On delete, a foreign-key error means the owner is still referenced by at
                         ' least one property.
                         MsgBoxEx(SharedLibrary.SharedLibraryShared.SwitchStrings("المالك", "You cannot delete the landlord") & " (" & txtNameA.Text & ") " & SharedLibrary.SharedLibraryShared.SwitchStrings("يملك عقاراً أو أكثر لذا لا يمكن حذفه", "because he has one or more realties"), 48)
                     End If
-                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.PrimaryKey_DataExceptionType
+                Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation
                     MsgBoxEx("رقم المالك يجب أن لا يتكرر, هناك مالك يحمل هذا الرقم", "Code must be unique, there is already a landlord having this code", 48)
                     txtCode.Focus()
             End Select

@@ -41,7 +41,7 @@ Partial Class frmPaymentsDistribution
         'cboDateUnit
         '
         Me.cboDateUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboDateUnit.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.AllWindows
+        Me.cboDateUnit.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboDateUnit.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("يوم", "Day")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("شهر", "Month")), New SharedLibrary.eComboBox.ValueItem(2, New SharedLibrary.SharedLibraryShared.DualStrings("سنة", "Year"))})
         Me.cboDateUnit.Location = New System.Drawing.Point(16, 18)
         Me.cboDateUnit.Name = "cboDateUnit"
@@ -59,13 +59,13 @@ Partial Class frmPaymentsDistribution
         'txtPaymentsInterval
         '
         Me.txtPaymentsInterval.AutoSize = False
-        Me.txtPaymentsInterval.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.AllWindows
+        Me.txtPaymentsInterval.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPaymentsInterval.Location = New System.Drawing.Point(148, 18)
         Me.txtPaymentsInterval.Name = "txtPaymentsInterval"
         Me.txtPaymentsInterval.Size = New System.Drawing.Size(40, 21)
         Me.txtPaymentsInterval.TabIndex = 3
         Me.txtPaymentsInterval.Text = "1"
-        Me.txtPaymentsInterval.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.linkColumnData_NotAllowNullZeros
+        Me.txtPaymentsInterval.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Integers
         '
         'btnOK
         '
@@ -99,9 +99,9 @@ Partial Class frmPaymentsDistribution
         '
         Me.grpPeriods.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("فترات الدفع", "Payment Period")
         Me.grpPeriods.Controls.AddRange(New System.Windows.Forms.Control() {Me.cboDateUnit, Me.Label2, Me.txtPaymentsInterval})
-        Me.grpPeriods.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.LongInteger
-        Me.grpPeriods.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equals
-        Me.grpPeriods.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.NoWildCards
+        Me.grpPeriods.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPeriods.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpPeriods.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPeriods.Location = New System.Drawing.Point(14, 10)
         Me.grpPeriods.Name = "grpPeriods"
         Me.grpPeriods.NoCriteriaValue = 100
@@ -113,9 +113,9 @@ Partial Class frmPaymentsDistribution
         '
         Me.grpPaymentTypes.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("تاريخ استحقاق الدفعة", "Payment Due Date")
         Me.grpPaymentTypes.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblPeriodDaysOffset, Me.txtPeriodDaysOffset, Me.rdoBeginOfPeriod, Me.rdoEndOfPeriod, Me.rdoBeforeBeginOfPeriod, Me.Label1, Me.rdoAfterBeginOfPeriod, Me.rdoBeforeEndOfPeriod, Me.rdoAfterEndOfPeriod})
-        Me.grpPaymentTypes.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.LongInteger
-        Me.grpPaymentTypes.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Equals
-        Me.grpPaymentTypes.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.NoWildCards
+        Me.grpPaymentTypes.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPaymentTypes.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpPaymentTypes.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentTypes.Location = New System.Drawing.Point(14, 69)
         Me.grpPaymentTypes.Name = "grpPaymentTypes"
         Me.grpPaymentTypes.NoCriteriaValue = 100
@@ -140,7 +140,7 @@ Partial Class frmPaymentsDistribution
         Me.txtPeriodDaysOffset.Size = New System.Drawing.Size(57, 20)
         Me.txtPeriodDaysOffset.TabIndex = 8
         Me.txtPeriodDaysOffset.Text = ""
-        Me.txtPeriodDaysOffset.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.linkColumnData_NotAllowNullZeros
+        Me.txtPeriodDaysOffset.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Integers
         '
         'rdoBeginOfPeriod
         '

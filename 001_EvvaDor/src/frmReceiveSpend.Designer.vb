@@ -117,13 +117,13 @@ Partial Class frmReceiveSpend
         '
         Me.txtBillNo.BoundColumnName = "BillNo"
         Me.txtBillNo.DataBinder = Me.dbMain
-        Me.txtBillNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtBillNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBillNo.Location = New System.Drawing.Point(264, 12)
         Me.txtBillNo.Name = "txtBillNo"
         Me.txtBillNo.Size = New System.Drawing.Size(64, 21)
         Me.txtBillNo.TabIndex = 0
         Me.txtBillNo.Text = ""
-        Me.txtBillNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Integer
+        Me.txtBillNo.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Integers
         '
         'dbMain
         '
@@ -143,7 +143,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtTheValue.BoundColumnName = "TheValue"
         Me.txtTheValue.DataBinder = Me.dbMain
-        Me.txtTheValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtTheValue.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtTheValue.Location = New System.Drawing.Point(229, 144)
         Me.txtTheValue.Name = "txtTheValue"
         Me.txtTheValue.Size = New System.Drawing.Size(99, 21)
@@ -171,7 +171,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtFromAgentName.BoundColumnName = "FromAgentName"
         Me.txtFromAgentName.DataBinder = Me.dbMain
-        Me.txtFromAgentName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtFromAgentName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFromAgentName.Location = New System.Drawing.Point(16, 115)
         Me.txtFromAgentName.Name = "txtFromAgentName"
         Me.txtFromAgentName.Size = New System.Drawing.Size(312, 21)
@@ -182,7 +182,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtBillDate.BoundColumnName = "BillDate"
         Me.txtBillDate.DataBinder = Me.dbMain
-        Me.txtBillDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtBillDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBillDate.Location = New System.Drawing.Point(56, 12)
         Me.txtBillDate.Name = "txtBillDate"
         Me.txtBillDate.Size = New System.Drawing.Size(112, 21)
@@ -203,9 +203,9 @@ Partial Class frmReceiveSpend
         Me.grpPaymentType.BoundColumnName = "PaymentType"
         Me.grpPaymentType.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("نوع الدفع", "Payment Type")
         Me.grpPaymentType.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdbCache, Me.rdbCheck})
-        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.MR_Numeric
-        Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualsToDefault
-        Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.TextEquals
+        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentType.DataBinder = Me.dbMain
         Me.grpPaymentType.Location = New System.Drawing.Point(208, 260)
         Me.grpPaymentType.Name = "grpPaymentType"
@@ -242,7 +242,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtCheckNo.BoundColumnName = "CheckNo"
         Me.txtCheckNo.DataBinder = Me.dbMain
-        Me.txtCheckNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtCheckNo.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCheckNo.Location = New System.Drawing.Point(229, 12)
         Me.txtCheckNo.Name = "txtCheckNo"
         Me.txtCheckNo.Size = New System.Drawing.Size(99, 21)
@@ -261,7 +261,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtCheckDate.BoundColumnName = "CheckDate"
         Me.txtCheckDate.DataBinder = Me.dbMain
-        Me.txtCheckDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtCheckDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCheckDate.Location = New System.Drawing.Point(11, 11)
         Me.txtCheckDate.Name = "txtCheckDate"
         Me.txtCheckDate.Size = New System.Drawing.Size(128, 21)
@@ -280,7 +280,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtBankName.BoundColumnName = "BankName"
         Me.txtBankName.DataBinder = Me.dbMain
-        Me.txtBankName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtBankName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtBankName.Location = New System.Drawing.Point(11, 45)
         Me.txtBankName.Name = "txtBankName"
         Me.txtBankName.Size = New System.Drawing.Size(317, 21)
@@ -316,12 +316,12 @@ Partial Class frmReceiveSpend
         '
         Me.cboAgent.BoundColumnName = "RCON0AGN_ID"
         Me.cboAgent.ColumnWidths = "0;30;200"
-        Me.cboAgent.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.MR_Numeric
+        Me.cboAgent.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboAgent.DataBinder = Me.dbMain
         Me.cboAgent.DisplayMember = "NameA"
         Me.cboAgent.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.cboAgent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboAgent.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.cboAgent.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboAgent.Location = New System.Drawing.Point(56, 42)
         Me.cboAgent.MaxDropDownItems = 12
         Me.cboAgent.Name = "cboAgent"
@@ -425,7 +425,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtDescription.BoundColumnName = "Description"
         Me.txtDescription.DataBinder = Me.dbMain
-        Me.txtDescription.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtDescription.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtDescription.Location = New System.Drawing.Point(16, 208)
         Me.txtDescription.Multiline = True
         Me.txtDescription.Name = "txtDescription"
@@ -446,9 +446,9 @@ Partial Class frmReceiveSpend
         Me.grpIsPaid.BoundColumnName = "IsPaid"
         Me.grpIsPaid.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة الوصل", "Recept State")
         Me.grpIsPaid.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdbPaid, Me.rdbUnPaid})
-        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.MR_Numeric
-        Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualsToDefault
-        Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.TextEquals
+        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
+        Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpIsPaid.DataBinder = Me.dbMain
         Me.grpIsPaid.Location = New System.Drawing.Point(16, 260)
         Me.grpIsPaid.Name = "grpIsPaid"
@@ -485,7 +485,7 @@ Partial Class frmReceiveSpend
         '
         Me.txtTheValueText.BoundColumnName = "TheValueText"
         Me.txtTheValueText.DataBinder = Me.dbMain
-        Me.txtTheValueText.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.RunTimeCritera
+        Me.txtTheValueText.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtTheValueText.Location = New System.Drawing.Point(16, 144)
         Me.txtTheValueText.Name = "txtTheValueText"
         Me.txtTheValueText.ReadOnly = True

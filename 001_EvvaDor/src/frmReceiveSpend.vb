@@ -218,7 +218,7 @@ Public Class frmReceiveSpend
             If IsNothing(pPaymentRow) Then Return Nothing
             'Get the building name:
             Dim lBuildingID As Guid = CType(nz(DLookUp("SELECT RCON0BLD_ID FROM RDAT0CNT WHERE ID = " & _
-                        PrepareValue(pPaymentRow("RDAT0CNT_ID"), ConditionTargetEnum.Name))), Guid)
+                        PrepareValue(pPaymentRow("RDAT0CNT_ID"), ConditionTargetEnum.ctMDB))), Guid)
             Dim lFromDate As Date = CDate(pPaymentRow("FromDate"))
             Dim lToDate As Date = CDate(pPaymentRow("ToDate"))
             ' When SubtractDates gives a months part of 1, the period prints as "for month 3 -
@@ -437,7 +437,7 @@ Public Class frmReceiveSpend
                 ' Only unpaid payments with no receipt are offered, from open contracts of this
                 ' receipt type that belong to the selected agent. gReceiptType goes into the SQL
                 ' as its number, so Rent 0 and Sell 1 must match RDAT0CNT.Type.
-                Dim lStatement As String = "SELECT Q_RDAT0PAY.ID, Q_RDAT0PAY.RDAT0CNT_ID, Q_RDAT0PAY.PayNo, Q_RDAT0PAY.PayValue, Q_RDAT0PAY.PayDate, Q_RDAT0PAY.ToDate, Q_RDAT0PAY.FromDate, RDAT0CNT.ContractNo, RCON0BLD.NameA AS BuildingName FROM RCON0BLD RIGHT JOIN (RDAT0CNT RIGHT JOIN Q_RDAT0PAY ON RDAT0CNT.ID = Q_RDAT0PAY.RDAT0CNT_ID) ON RCON0BLD.ID = RDAT0CNT.RCON0BLD_ID WHERE RDAT0CNT_ID IN (SELECT ID AS ContractID FROM RDAT0CNT WHERE Type = " & gReceiptType & " AND IsClosed = 0 AND RCON0AGN_ID = " & PrepareValue(cboAgent.Value, ConditionTargetEnum.Name) & ") AND ((IsPaid = 0) AND RDAT0RCV_ID IS NULL)"
+                Dim lStatement As String = "SELECT Q_RDAT0PAY.ID, Q_RDAT0PAY.RDAT0CNT_ID, Q_RDAT0PAY.PayNo, Q_RDAT0PAY.PayValue, Q_RDAT0PAY.PayDate, Q_RDAT0PAY.ToDate, Q_RDAT0PAY.FromDate, RDAT0CNT.ContractNo, RCON0BLD.NameA AS BuildingName FROM RCON0BLD RIGHT JOIN (RDAT0CNT RIGHT JOIN Q_RDAT0PAY ON RDAT0CNT.ID = Q_RDAT0PAY.RDAT0CNT_ID) ON RCON0BLD.ID = RDAT0CNT.RCON0BLD_ID WHERE RDAT0CNT_ID IN (SELECT ID AS ContractID FROM RDAT0CNT WHERE Type = " & gReceiptType & " AND IsClosed = 0 AND RCON0AGN_ID = " & PrepareValue(cboAgent.Value, ConditionTargetEnum.ctMDB) & ") AND ((IsPaid = 0) AND RDAT0RCV_ID IS NULL)"
                 Dim lArabicColumns As String() = New String() {"رقم الدفعة", "قيمة الدفعة", "تاريخ الاستحقاق", "من تاريخ", "إلى تاريخ", "رقم العقد", "اسم العقار"}
                 Dim lEnglishColumns As String() = New String() {"Payment No", "Payment Value", "Due Date", "From Date", "To Date", "Contract No", "Realty"}
                 'Include the payment already selected for this receipt:
@@ -445,7 +445,7 @@ Public Class frmReceiveSpend
                     ' This OR comes after the AND conditions, and AND binds tighter. So the
                     ' payment already on this receipt is listed even when it fails the unpaid,
                     ' no-receipt, open-contract or agent conditions.
-                    lStatement = lStatement & " OR (Q_RDAT0PAY.ID = " & PrepareValue(gidRDAT0PAY_ID.Value, ConditionTargetEnum.Name) & ")"
+                    lStatement = lStatement & " OR (Q_RDAT0PAY.ID = " & PrepareValue(gidRDAT0PAY_ID.Value, ConditionTargetEnum.ctMDB) & ")"
                 End If
                 ' Sorting by length first puts text contract numbers in numeric order, e.g. "9"
                 ' before "10", where plain text order would put "10" first. Payments are then
@@ -476,21 +476,21 @@ Public Class frmReceiveSpend
 #Region " Get Values "
     Private Function GetPaymentRow(ByVal pPaymentID As Guid) As DataRow
         Try
-            Return DLookUpRow("SELECT * FROM RDAT0PAY WHERE ID = " & PrepareValue(pPaymentID, DataTypeEnum.MR_Guid))
+            Return DLookUpRow("SELECT * FROM RDAT0PAY WHERE ID = " & PrepareValue(pPaymentID, DataTypeEnum.dtGUID))
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
     End Function
     Private Shared Function GetBuildingRow(ByVal pContractID As Guid) As DataRow
         Try
-            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID IN (SELECT RCON0BLD_ID FROM RDAT0CNT WHERE ID = " & PrepareValue(pContractID, DataTypeEnum.MR_Guid) & ")")
+            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID IN (SELECT RCON0BLD_ID FROM RDAT0CNT WHERE ID = " & PrepareValue(pContractID, DataTypeEnum.dtGUID) & ")")
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
     End Function
     Private Shared Function GetParentBuildingRow(ByVal pBuildingID As Guid) As DataRow
         Try
-            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & PrepareValue(pBuildingID, DataTypeEnum.MR_Guid))
+            Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & PrepareValue(pBuildingID, DataTypeEnum.dtGUID))
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
@@ -598,7 +598,7 @@ Public Class frmReceiveSpend
                 Dim lReceiveReport As New crpReceiveCardReport
                 Dim lFrmReportViewer As New frmReportViewer
                 lFrmReportViewer.MdiParent = Me.MdiParent
-                Dim lStatement As String = "SELECT RDAT0RCV.ID, RDAT0RCV.BillNo, RDAT0RCV.BillDate, RDAT0RCV.TheValue, RDAT0RCV.TheValueText, RDAT0RCV.IsPaid, RDAT0RCV.FromAgentName, RDAT0RCV.IsRCV, RDAT0RCV.PaymentType, RCON0BLD.ID AS RCON0BLD_ID, RCON0BLD.CODE AS RCON0BLD_CODE, RCON0BLD.BType, RCON0BLD.RCON0BLD_ID AS RCON0BLD_Building_ID, RCON0BLD.NameA AS RCON0BLD_NameA, RCON0LVL.NameA AS Floor, RCON0BLD_Building.NameA AS RCON0BLD_Building_NameA, RDAT0RCV.RCON0AGN_ID AS AgentID, RDAT0RCV.Description, RCON0AGN.NameA AS AgentName, RCON0AGN_1.NameA AS OwnerName, RDAT0PAY.PayNo, RDAT0CNT.ContractNo, RDAT0RCV.CheckNo, RDAT0RCV.CheckDate, RDAT0RCV.BankName FROM RCON0AGN INNER JOIN ((((RCON0LVL RIGHT JOIN (RCON0BLD AS RCON0BLD_Building RIGHT JOIN (RCON0BLD RIGHT JOIN RDAT0CNT ON RCON0BLD.ID = RDAT0CNT.RCON0BLD_ID) ON RCON0BLD_Building.ID = RCON0BLD.RCON0BLD_ID) ON RCON0LVL.ID = RCON0BLD.RCON0LVL_ID) LEFT JOIN RCON0AGN AS RCON0AGN_1 ON RCON0BLD.RCON0OWN_ID = RCON0AGN_1.ID) RIGHT JOIN RDAT0PAY ON RDAT0CNT.ID = RDAT0PAY.RDAT0CNT_ID) RIGHT JOIN RDAT0RCV ON RDAT0PAY.ID = RDAT0RCV.RDAT0PAY_ID) ON RCON0AGN.ID = RDAT0RCV.RCON0AGN_ID WHERE RDAT0RCV.ID = " & PrepareValue(gidID.Value, ConditionTargetEnum.Name)
+                Dim lStatement As String = "SELECT RDAT0RCV.ID, RDAT0RCV.BillNo, RDAT0RCV.BillDate, RDAT0RCV.TheValue, RDAT0RCV.TheValueText, RDAT0RCV.IsPaid, RDAT0RCV.FromAgentName, RDAT0RCV.IsRCV, RDAT0RCV.PaymentType, RCON0BLD.ID AS RCON0BLD_ID, RCON0BLD.CODE AS RCON0BLD_CODE, RCON0BLD.BType, RCON0BLD.RCON0BLD_ID AS RCON0BLD_Building_ID, RCON0BLD.NameA AS RCON0BLD_NameA, RCON0LVL.NameA AS Floor, RCON0BLD_Building.NameA AS RCON0BLD_Building_NameA, RDAT0RCV.RCON0AGN_ID AS AgentID, RDAT0RCV.Description, RCON0AGN.NameA AS AgentName, RCON0AGN_1.NameA AS OwnerName, RDAT0PAY.PayNo, RDAT0CNT.ContractNo, RDAT0RCV.CheckNo, RDAT0RCV.CheckDate, RDAT0RCV.BankName FROM RCON0AGN INNER JOIN ((((RCON0LVL RIGHT JOIN (RCON0BLD AS RCON0BLD_Building RIGHT JOIN (RCON0BLD RIGHT JOIN RDAT0CNT ON RCON0BLD.ID = RDAT0CNT.RCON0BLD_ID) ON RCON0BLD_Building.ID = RCON0BLD.RCON0BLD_ID) ON RCON0LVL.ID = RCON0BLD.RCON0LVL_ID) LEFT JOIN RCON0AGN AS RCON0AGN_1 ON RCON0BLD.RCON0OWN_ID = RCON0AGN_1.ID) RIGHT JOIN RDAT0PAY ON RDAT0CNT.ID = RDAT0PAY.RDAT0CNT_ID) RIGHT JOIN RDAT0RCV ON RDAT0PAY.ID = RDAT0RCV.RDAT0PAY_ID) ON RCON0AGN.ID = RDAT0RCV.RCON0AGN_ID WHERE RDAT0RCV.ID = " & PrepareValue(gidID.Value, ConditionTargetEnum.ctMDB)
                 Dim lReportData As DataTable = DlookupTable(lStatement)
                 Dim lDataView As DataView
                 If Not lReportData Is Nothing Then lDataView = lReportData.DefaultView
@@ -617,7 +617,7 @@ Public Class frmReceiveSpend
         Try
             ' A uniqueness violation is reported as a duplicate bill number for this agent, and
             ' the focus returns to txtBillNo.
-            If DataExceptionServer.GetExceptionType(DataException) = DataExceptionServer.DataExceptionTypesEnum.UniquenessConstraintViolation Then
+            If DataExceptionServer.GetExceptionType(DataException) = DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation Then
                 MsgBoxEx(SwitchStrings("هناك وصل إيجار/ بيع أو سند صرف آخر يحمل الرقم ", "There is already a receipt or voucher with number: ") & txtBillNo.Text & SwitchStrings(" للعميل ", " for agent: ") & cboAgent.Text & SwitchStrings(", الرجاء اختيار رقم أخر للسند", ", please use another number"), 48)
                 txtBillNo.Focus() 'Focus on the receive No.
             End If

@@ -1586,8 +1586,8 @@ Public Class frmReportViewer
 
         mSelectStatment &= " FROM (RCON0AGN INNER JOIN RDAT0CNT ON RCON0AGN.ID = RDAT0CNT.RCON0AGN_ID) INNER JOIN Q_BuildingInfo ON " & _
         "RDAT0CNT.RCON0BLD_ID = Q_BuildingInfo.BuildingID WHERE TRUE " & _
-         " AND " & AssembleCondition("RCON0AGN.ID", pAgentID, ComparisonOperatorEnum.Equal, WildcardsEnum.Default, _
-         DataTypeConvertionEnum.Normal, ConditionTargetEnum.LeftTable, DataTypeEnum.Unknown) & " ORDER BY RDAT0CNT.IsClosed DESC, RDAT0CNT.FromDate"
+         " AND " & AssembleCondition("RCON0AGN.ID", pAgentID, ComparisonOperatorEnum.EqualTo, WildcardsEnum.None, _
+         DataTypeConvertionEnum.tcNone, ConditionTargetEnum.ctMDB, DataTypeEnum.None) & " ORDER BY RDAT0CNT.IsClosed DESC, RDAT0CNT.FromDate"
 
 
         mDataTable = DlookupTable(mSelectStatment)

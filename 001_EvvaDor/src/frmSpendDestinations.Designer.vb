@@ -126,7 +126,7 @@ Partial Class frmSpendDestinations
         '
         Me.txtNameA.BoundColumnName = "NameA"
         Me.txtNameA.DataBinder = Me.dbSpendDestination
-        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNameA.Location = New System.Drawing.Point(20, 14)
         Me.txtNameA.Name = "txtNameA"
         Me.txtNameA.Size = New System.Drawing.Size(330, 21)
@@ -138,7 +138,7 @@ Partial Class frmSpendDestinations
         Me.txtCode.BoundColumnName = "Code"
         Me.txtCode.DataBinder = Me.dbSpendDestination
         Me.txtCode.ExtraDisAllowedChars = "+-"
-        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCode.Location = New System.Drawing.Point(288, 42)
         Me.txtCode.Name = "txtCode"
         Me.txtCode.Size = New System.Drawing.Size(62, 21)
@@ -211,7 +211,7 @@ Partial Class frmSpendDestinations
         'cboDegree
         '
         Me.cboDegree.BoundColumnName = "Degree"
-        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.Numeric
+        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboDegree.DataBinder = Me.dbSpendDestination
         Me.cboDegree.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDegree.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
@@ -320,7 +320,7 @@ Partial Class frmSpendDestinations
         Me.txtFax.BoundColumnName = "Fax"
         Me.txtFax.DataBinder = Me.dbSpendDestination
         Me.txtFax.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtFax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtFax.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtFax.Location = New System.Drawing.Point(238, 139)
         Me.txtFax.Name = "txtFax"
         Me.txtFax.Size = New System.Drawing.Size(112, 21)
@@ -332,7 +332,7 @@ Partial Class frmSpendDestinations
         Me.txtMobile.BoundColumnName = "Mobile"
         Me.txtMobile.DataBinder = Me.dbSpendDestination
         Me.txtMobile.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtMobile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtMobile.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtMobile.Location = New System.Drawing.Point(224, 196)
         Me.txtMobile.Name = "txtMobile"
         Me.txtMobile.Size = New System.Drawing.Size(126, 21)
@@ -344,7 +344,7 @@ Partial Class frmSpendDestinations
         Me.txtPhone2.BoundColumnName = "Phone2"
         Me.txtPhone2.DataBinder = Me.dbSpendDestination
         Me.txtPhone2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtPhone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtPhone2.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPhone2.Location = New System.Drawing.Point(30, 166)
         Me.txtPhone2.Name = "txtPhone2"
         Me.txtPhone2.Size = New System.Drawing.Size(116, 21)
@@ -356,7 +356,7 @@ Partial Class frmSpendDestinations
         Me.txtPhone1.BoundColumnName = "Phone1"
         Me.txtPhone1.DataBinder = Me.dbSpendDestination
         Me.txtPhone1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtPhone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtPhone1.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPhone1.Location = New System.Drawing.Point(238, 166)
         Me.txtPhone1.Name = "txtPhone1"
         Me.txtPhone1.Size = New System.Drawing.Size(112, 21)
@@ -368,7 +368,7 @@ Partial Class frmSpendDestinations
         Me.txtAddress.BoundColumnName = "Address"
         Me.txtAddress.DataBinder = Me.dbSpendDestination
         Me.txtAddress.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtAddress.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtAddress.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtAddress.Location = New System.Drawing.Point(20, 80)
         Me.txtAddress.Name = "txtAddress"
         Me.txtAddress.Size = New System.Drawing.Size(330, 21)
@@ -380,7 +380,7 @@ Partial Class frmSpendDestinations
         Me.txtCity.BoundColumnName = "City"
         Me.txtCity.DataBinder = Me.dbSpendDestination
         Me.txtCity.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtCity.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtCity.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtCity.Location = New System.Drawing.Point(52, 140)
         Me.txtCity.Name = "txtCity"
         Me.txtCity.Size = New System.Drawing.Size(94, 21)
@@ -392,7 +392,7 @@ Partial Class frmSpendDestinations
         Me.txtPOBox.BoundColumnName = "ZIPCODE"
         Me.txtPOBox.DataBinder = Me.dbSpendDestination
         Me.txtPOBox.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtPOBox.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtPOBox.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtPOBox.Location = New System.Drawing.Point(20, 114)
         Me.txtPOBox.Name = "txtPOBox"
         Me.txtPOBox.Size = New System.Drawing.Size(126, 21)
@@ -404,7 +404,7 @@ Partial Class frmSpendDestinations
         Me.txtZIPCode.BoundColumnName = "POBox"
         Me.txtZIPCode.DataBinder = Me.dbSpendDestination
         Me.txtZIPCode.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
-        Me.txtZIPCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ErrorProvider
+        Me.txtZIPCode.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtZIPCode.Location = New System.Drawing.Point(224, 112)
         Me.txtZIPCode.Name = "txtZIPCode"
         Me.txtZIPCode.Size = New System.Drawing.Size(126, 21)

@@ -129,8 +129,8 @@ Public Class frmSpendDestinations
         Try
             Dim TableName As String
             Select Case GetExceptionType(DataException)
-                Case DataExceptionTypesEnum.DataRestriction
-                    If DataOperation = DataOperationsEnum.DeleteRow Then
+                Case DataExceptionTypesEnum.ReferentialIntegrityViolation
+                    If DataOperation = DataOperationsEnum.Delete Then
                         TableName = GetRelatedTableName(DataException)
                         Select Case TableName
                             ' A custom message is shown only when payment vouchers block the
@@ -143,7 +143,7 @@ Public Class frmSpendDestinations
                         End Select
                     End If
 
-                Case DataExceptionTypesEnum.Duplication
+                Case DataExceptionTypesEnum.UniqueConstraintViolation
                     MsgBoxEx("هناك جهة صرف تحمل هذا الرقم", "There is already a spend destination with this number", MsgBoxStyle.Exclamation)
                     txtCode.Focus()
 

@@ -68,24 +68,24 @@ Partial Class frmUsers
 		'
 		Me.txtUserName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
 		Me.txtUserName.BoundColumnName = "UserName"
-		Me.txtUserName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.GUID
-		Me.txtUserName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.None
-		Me.txtUserName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-		Me.txtUserName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.GUID
+		Me.txtUserName.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtGUID
+		Me.txtUserName.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+		Me.txtUserName.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+		Me.txtUserName.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
 		Me.txtUserName.DataBinder = dbMain
 		Me.txtUserName.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.LongDate
-		Me.txtUserName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.None
+		Me.txtUserName.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
 		Me.txtUserName.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
 		Me.txtUserName.Location = New System.Drawing.Point(304, 16)
 		Me.txtUserName.Name = "txtUserName"
 		Me.txtUserName.Size = New System.Drawing.Size(112, 21)
 		Me.txtUserName.TabIndex = 1
 		Me.txtUserName.Text = ""
-		Me.txtUserName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Word
+		Me.txtUserName.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
 		'
 		'dbMain
 		'
-		Me.dbMain.AutoFill = SharedLibrary.DataBinder.AutoFillEnum.OnComponentLaunch
+		Me.dbMain.AutoFill = SharedLibrary.DataBinder.AutoFillEnum.OnInitialize
 		Me.dbMain.ContainerForm = Me
 		Me.dbMain.Dock = System.Windows.Forms.DockStyle.Bottom
 		Me.dbMain.Location = New System.Drawing.Point(0, 402)
@@ -98,12 +98,12 @@ Partial Class frmUsers
 		'txtPassword
 		'
 		Me.txtPassword.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-		Me.txtPassword.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.GUID
-		Me.txtPassword.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.None
-		Me.txtPassword.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-		Me.txtPassword.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.GUID
+		Me.txtPassword.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtGUID
+		Me.txtPassword.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+		Me.txtPassword.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+		Me.txtPassword.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
 		Me.txtPassword.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.LongDate
-		Me.txtPassword.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.None
+		Me.txtPassword.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
 		Me.txtPassword.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
 		Me.txtPassword.Location = New System.Drawing.Point(304, 48)
 		Me.txtPassword.Name = "txtPassword"
@@ -111,7 +111,7 @@ Partial Class frmUsers
 		Me.txtPassword.Size = New System.Drawing.Size(112, 21)
 		Me.txtPassword.TabIndex = 4
 		Me.txtPassword.Text = ""
-		Me.txtPassword.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Word
+		Me.txtPassword.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
 		'
 		'lblPassword
 		'
@@ -125,12 +125,12 @@ Partial Class frmUsers
 		'txtPasswordConfirmation
 		'
 		Me.txtPasswordConfirmation.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-		Me.txtPasswordConfirmation.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.GUID
-		Me.txtPasswordConfirmation.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.None
-		Me.txtPasswordConfirmation.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Like
-		Me.txtPasswordConfirmation.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.GUID
+		Me.txtPasswordConfirmation.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtGUID
+		Me.txtPasswordConfirmation.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+		Me.txtPasswordConfirmation.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+		Me.txtPasswordConfirmation.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
 		Me.txtPasswordConfirmation.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.LongDate
-		Me.txtPasswordConfirmation.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.None
+		Me.txtPasswordConfirmation.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
 		Me.txtPasswordConfirmation.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
 		Me.txtPasswordConfirmation.Location = New System.Drawing.Point(304, 80)
 		Me.txtPasswordConfirmation.Name = "txtPasswordConfirmation"
@@ -138,7 +138,7 @@ Partial Class frmUsers
 		Me.txtPasswordConfirmation.Size = New System.Drawing.Size(112, 21)
 		Me.txtPasswordConfirmation.TabIndex = 6
 		Me.txtPasswordConfirmation.Text = ""
-		Me.txtPasswordConfirmation.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Word
+		Me.txtPasswordConfirmation.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
 		'
 		'lblPasswordConfrmation
 		'

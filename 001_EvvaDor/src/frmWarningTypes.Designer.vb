@@ -51,7 +51,7 @@ Partial Class frmWarningTypes
         '
         'dbWarningTypes
         '
-        Me.dbWarningTypes.AutoFill = SharedLibrary.DataBinder.AutoFillEnum.AllAutoFillAllowed
+        Me.dbWarningTypes.AutoFill = SharedLibrary.DataBinder.AutoFillEnum.OnInitialize
         Me.dbWarningTypes.ContainerForm = Me
         Me.dbWarningTypes.DisplaySearch = False
         Me.dbWarningTypes.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -78,20 +78,20 @@ Partial Class frmWarningTypes
         '
         Me.txtNameA.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtNameA.BoundColumnName = "NameA"
-        Me.txtNameA.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[String]
-        Me.txtNameA.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.NoConvertion
-        Me.txtNameA.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Wildcard_StartsWith
-        Me.txtNameA.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Text
+        Me.txtNameA.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.txtNameA.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+        Me.txtNameA.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisStarted
+        Me.txtNameA.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.txtNameA.DataBinder = Me.dbWarningTypes
-        Me.txtNameA.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.Arabic_DateOnly
-        Me.txtNameA.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.None
-        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.BindingMangerCurrentChanged
+        Me.txtNameA.DateFormat = SharedLibrary.SharedLibraryShared.DateTimeFormatEnum.ShortDate
+        Me.txtNameA.DisplayCalendarButton = SharedLibrary.eTextBox.DisplayCalendarDropDownButtonEnum.Never
+        Me.txtNameA.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtNameA.Location = New System.Drawing.Point(276, 14)
         Me.txtNameA.Name = "txtNameA"
         Me.txtNameA.Size = New System.Drawing.Size(184, 21)
         Me.txtNameA.TabIndex = 0
         Me.txtNameA.Text = ""
-        Me.txtNameA.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Normal
+        Me.txtNameA.TextStyle = SharedLibrary.eTextBox.TextStyleEnum.Any
         '
         'Label1
         '
@@ -143,11 +143,11 @@ Partial Class frmWarningTypes
         'cboParameters
         '
         Me.cboParameters.Anchor = System.Windows.Forms.AnchorStyles.Right
-        Me.cboParameters.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.AllAutoFillAllowed
-        Me.cboParameters.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[Integer]
-        Me.cboParameters.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Wildcard_EndsWith
-        Me.cboParameters.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Text
-        Me.cboParameters.DisplayComboButton = SharedLibrary.eComboBox.DisplayComboButtonEnum.Whenever
+        Me.cboParameters.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.OnLoad
+        Me.cboParameters.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboParameters.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisEnded
+        Me.cboParameters.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
+        Me.cboParameters.DisplayComboButton = SharedLibrary.eComboBox.DisplayComboButtonEnum.Always
         Me.cboParameters.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboParameters.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
         Me.cboParameters.Location = New System.Drawing.Point(352, 56)
@@ -175,10 +175,10 @@ Partial Class frmWarningTypes
         'rtbSubject
         '
         Me.rtbSubject.BoundColumnName = "Subject"
-        Me.rtbSubject.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.[String]
-        Me.rtbSubject.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.NoConvertion
-        Me.rtbSubject.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.Wildcard_StartsWith
-        Me.rtbSubject.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.Text
+        Me.rtbSubject.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.rtbSubject.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+        Me.rtbSubject.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisStarted
+        Me.rtbSubject.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.rtbSubject.DataBinder = Me.dbWarningTypes
         Me.rtbSubject.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
         Me.rtbSubject.IsParameterized = True
@@ -189,7 +189,7 @@ Partial Class frmWarningTypes
         Me.rtbSubject.Size = New System.Drawing.Size(508, 260)
         Me.rtbSubject.TabIndex = 22
         Me.rtbSubject.Text = ""
-        Me.rtbSubject.TextStyle = SharedLibrary.eRichTextBox.TextStyleEnum.Normal
+        Me.rtbSubject.TextStyle = SharedLibrary.eRichTextBox.TextStyleEnum.Any
         '
         'frmWarningTypes
         '

@@ -113,7 +113,7 @@ Partial Public Class frmWarningTypes
         Select Case DataOperation
 
             ' Every failed delete gets this message, whatever the exception was.
-            Case DataOperationsEnum.DeleteCurrentEntry
+            Case DataOperationsEnum.Delete
                 MsgBoxEx("لا يمكن حذف نوع الإنذار هذا لأن هناك إنذارات تنتمي لهذا النوع, احذف تلك الإنذارات أولاً", _
                                     "You cannot delete this warning type because it has one or more warnings, " & _
                                     "you must delete theme first", MsgBoxStyle.Critical)
@@ -122,7 +122,7 @@ Partial Public Class frmWarningTypes
             Case DataOperationsEnum.Insert, DataOperationsEnum.Update
 
                 ' Other insert or update failures get no message of their own here.
-                If SharedLibrary.DataExceptionServer.GetExceptionType(DataException) = SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.DuplicatedData Then
+                If SharedLibrary.DataExceptionServer.GetExceptionType(DataException) = SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation Then
                     MsgBoxEx("هناك نوع من الإنذارات يحمل هذا الاسم مسبقاً", "There is already a warning type with this name, use another name", MsgBoxStyle.Critical)
                 End If
 

@@ -78,7 +78,7 @@ Partial Public Class frmWarnings
         '
         Me.txtWDate.BoundColumnName = "WDate"
         Me.txtWDate.DataBinder = Me.dbWarnings
-        Me.txtWDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ControlChangedEvents
+        Me.txtWDate.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.txtWDate.Location = New System.Drawing.Point(44, 12)
         Me.txtWDate.Name = "txtWDate"
         Me.txtWDate.Size = New System.Drawing.Size(112, 21)
@@ -99,7 +99,7 @@ Partial Public Class frmWarnings
         Me.cboRCON0WRN_ID.DataBinder = Me.dbWarnings
         Me.cboRCON0WRN_ID.DisplayMember = "NameA"
         Me.cboRCON0WRN_ID.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboRCON0WRN_ID.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.ControlChangedEvents
+        Me.cboRCON0WRN_ID.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
         Me.cboRCON0WRN_ID.Location = New System.Drawing.Point(226, 12)
         Me.cboRCON0WRN_ID.Name = "cboRCON0WRN_ID"
         Me.cboRCON0WRN_ID.RowSource = "SELECT ID, NameA FROM RCON0WRN"
@@ -271,10 +271,10 @@ Partial Public Class frmWarnings
         'rtbSubject
         '
         Me.rtbSubject.BoundColumnName = ""
-        Me.rtbSubject.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.DEString
-        Me.rtbSubject.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.NoConvertion
-        Me.rtbSubject.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.copLike
-        Me.rtbSubject.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.AND_With
+        Me.rtbSubject.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.rtbSubject.CriteriaConvertion = SharedLibrary.SharedLibraryData.DataTypeConvertionEnum.tcNone
+        Me.rtbSubject.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
+        Me.rtbSubject.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.rtbSubject.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.None
         Me.rtbSubject.IsParameterized = True
         Me.rtbSubject.Location = New System.Drawing.Point(12, 148)
@@ -284,7 +284,7 @@ Partial Public Class frmWarnings
         Me.rtbSubject.Size = New System.Drawing.Size(372, 132)
         Me.rtbSubject.TabIndex = 79
         Me.rtbSubject.Text = ""
-        Me.rtbSubject.TextStyle = SharedLibrary.eRichTextBox.TextStyleEnum.AllowParemeters
+        Me.rtbSubject.TextStyle = SharedLibrary.eRichTextBox.TextStyleEnum.Any
         '
         'frmWarnings
         '

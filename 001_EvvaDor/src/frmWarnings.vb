@@ -86,7 +86,7 @@ Public Class frmWarnings
                 " RCON0BLD.NameA & IIf(Not RCON0BLD.CODE Is Null,"" رقم "" & RCON0BLD.CODE,NULL) AS Building_Name" & _
             " FROM RCON0BLD INNER JOIN (RCON0AGN INNER JOIN RDAT0CNT ON RCON0AGN.ID = RDAT0CNT.RCON0AGN_ID) ON RCON0BLD.ID = RDAT0CNT.RCON0BLD_ID"
 
-            lSQL &= " WHERE RDAT0CNT.ID = " & PrepareValue(pContractID, ConditionTargetEnum.Database)
+            lSQL &= " WHERE RDAT0CNT.ID = " & PrepareValue(pContractID, ConditionTargetEnum.ctMDB)
 
             Return DLookUpRow(lSQL)
 
@@ -121,7 +121,7 @@ Public Class frmWarnings
     Private Function GetSubject(ByVal pWarningTypeID As Guid) As String
         Try
             If Not IsVoid(pWarningTypeID) Then
-                Dim lRow As DataRow = DLookUpRow("SELECT Subject FROM RCON0WRN WHERE ID = " & PrepareValue(pWarningTypeID, ConditionTargetEnum.Database))
+                Dim lRow As DataRow = DLookUpRow("SELECT Subject FROM RCON0WRN WHERE ID = " & PrepareValue(pWarningTypeID, ConditionTargetEnum.ctMDB))
 
                 If Not IsNothing(lRow) Then
                     Return CType(lRow.Item("Subject"), String)
@@ -135,7 +135,7 @@ Public Class frmWarnings
     Private Function GetSubjectParameters(ByVal pContractID As Guid) As DataRow
         Try
             If Not IsVoid(pContractID) Then
-                Return DLookUpRow("SELECT * FROM Q_Warning_Parameters WHERE ContractID = " & PrepareValue(pContractID, ConditionTargetEnum.Database))
+                Return DLookUpRow("SELECT * FROM Q_Warning_Parameters WHERE ContractID = " & PrepareValue(pContractID, ConditionTargetEnum.ctMDB))
             End If
 
         Catch ex As Exception
@@ -148,7 +148,7 @@ Public Class frmWarnings
                 Cursor.Current = Cursors.WaitCursor
 
                 ' Report rows are filtered by this warning's ID.
-                Dim lSQL As String = "SELECT * FROM QR_Warning_Card WHERE RDAT0WRN_ID= " & PrepareValue(gidID.Value, ConditionTargetEnum.Database)
+                Dim lSQL As String = "SELECT * FROM QR_Warning_Card WHERE RDAT0WRN_ID= " & PrepareValue(gidID.Value, ConditionTargetEnum.ctMDB)
 
                 Dim mdiChild As frmReportViewer
 

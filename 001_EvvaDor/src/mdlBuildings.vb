@@ -38,7 +38,7 @@ Public Module mdlBuildings
                 Return Nothing
             End If
 
-            BuildingID = PrepareValue(pBuildingID, ConditionTargetEnum.EqualityString)
+            BuildingID = PrepareValue(pBuildingID, ConditionTargetEnum.ctMDB)
             RealtyDataTable = DlookupTable("SELECT * FROM Q_BuildingInfo WHERE BuildingID = " & BuildingID)
 
             If RealtyDataTable.Rows.Count <> 0 Then
