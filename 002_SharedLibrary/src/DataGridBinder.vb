@@ -15,7 +15,7 @@ Public Class DataGridBinder
     Private gOleDataAdapter As OleDbDataAdapter
     Private gSqlDataAdapter As SqlDataAdapter
     Private gSqlConnection As SqlConnection = SharedLibrarySharedComponents.SharedLibraryResourcesManager.SqlMainConnection
-    Private gOleConnection As Data.OleDb.OleDbConnection = SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection
+    Private gOleConnection As OleDb.OleDbConnection = SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection
     Private gWhereClause As String
     Private gDataEntry As Boolean
     Private gMasterDataBinder As DataBinder
@@ -284,8 +284,8 @@ Public Class DataGridBinder
     Private Sub AssignOleDataCommand(ByVal pDestOleCommand As OleDbCommand, ByVal pSourceOleCommand As OleDbCommand)
         Dim iPar As Integer
         Dim iVia As Integer = pSourceOleCommand.Parameters.Count - 1
-        Dim oNewParameter As Data.OleDb.OleDbParameter
-        Dim oSourceParameter As Data.OleDb.OleDbParameter
+        Dim oNewParameter As OleDb.OleDbParameter
+        Dim oSourceParameter As OleDb.OleDbParameter
         With pDestOleCommand
             .Connection = pSourceOleCommand.Connection
             .CommandText = pSourceOleCommand.CommandText
@@ -335,7 +335,7 @@ Public Class DataGridBinder
     Private Sub RepairOleUpdateCommand(ByVal pOleUpdateCommand As OleDbCommand, ByVal pPrimaryKeyColumn As String)
         Dim i As Integer
         Try
-            Dim oParameter As Data.OleDb.OleDbParameter
+            Dim oParameter As OleDb.OleDbParameter
             Dim count As Integer
             Dim sCommandText As String = pOleUpdateCommand.CommandText
             count = pOleUpdateCommand.Parameters.Count
