@@ -430,26 +430,31 @@ FROM RDAT0RCV AS R
 WHERE R.IsRCV = 0;
 
 -- All receipts (Debit) and vouchers (Credit) with their realty (frmAllReceive_Spend, Balance mode).
+-- Debit and Credit come through joins, not CASE, so that they keep their declared type.
 CREATE VIEW QR_Balance AS
-SELECT R.ID, R.BillNo, R.BillDate,
-    CASE WHEN R.IsRCV <> 0 THEN R.TheValue END AS Debit, CASE WHEN R.IsRCV = 0 THEN R.TheValue END AS Credit,
+SELECT R.ID, R.BillNo, R.BillDate, D.TheValue AS Debit, K.TheValue AS Credit,
     R.IsPaid, R.PaymentType, R.CheckNo, R.VoucherNo, R.VoucherDate, R.Description,
     R.RCON0AGN_ID AS AgentID, A.NameA AS AgentName, U.ID AS UnitID, U.NameA AS UnitName,
     P.ID AS BuildingID, P.NameA AS BuildingName
 FROM RDAT0RCV AS R
+    LEFT JOIN RDAT0RCV AS D ON D.ID = R.ID AND D.IsRCV <> 0
+    LEFT JOIN RDAT0RCV AS K ON K.ID = R.ID AND K.IsRCV = 0
     LEFT JOIN RDAT0PAY AS Y ON Y.ID = R.RDAT0PAY_ID
     LEFT JOIN RDAT0CNT AS C ON C.ID = Y.RDAT0CNT_ID
     LEFT JOIN RCON0AGN AS A ON A.ID = R.RCON0AGN_ID
     LEFT JOIN RCON0BLD AS U ON U.ID = coalesce(C.RCON0BLD_ID, R.RCON0BLD_ID)
     LEFT JOIN RCON0BLD AS P ON P.ID = U.RCON0BLD_ID;
 
--- Agent account: payments due (Debit) and receipts (Credit) (account statement report).
+-- Agent account: payments due (Debit) and receipts (Credit) (account statement report). Both
+-- SELECTs take the missing side from an empty join rather than NULL, to keep the column types.
 CREATE VIEW Q_AccStatment AS
-SELECT C.RCON0AGN_ID, Y.PayDate AS TransactionDate, Y.PayValue AS Debit, NULL AS Credit,
+SELECT C.RCON0AGN_ID, Y.PayDate AS TransactionDate, Y.PayValue AS Debit, R.TheValue AS Credit,
     C.ContractNo || ' / ' || Y.PayNo AS Description
-FROM RDAT0PAY AS Y INNER JOIN RDAT0CNT AS C ON C.ID = Y.RDAT0CNT_ID
+FROM RDAT0PAY AS Y INNER JOIN RDAT0CNT AS C ON C.ID = Y.RDAT0CNT_ID LEFT JOIN RDAT0RCV AS R ON 0
 UNION ALL
-SELECT RCON0AGN_ID, BillDate, NULL, TheValue, Description FROM RDAT0RCV WHERE IsRCV <> 0;
+SELECT R.RCON0AGN_ID, R.BillDate, Y.PayValue, R.TheValue, R.Description
+FROM RDAT0RCV AS R LEFT JOIN RDAT0PAY AS Y ON 0
+WHERE R.IsRCV <> 0;
 
 -- Warning text parameters of a contract (frmWarnings) and the warning card (report).
 CREATE VIEW Q_Warning_Parameters AS
