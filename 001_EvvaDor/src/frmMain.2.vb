@@ -2,4 +2,13 @@ Option Strict Off
 Option Explicit On
 Partial Public Class frmMain
 	Inherits SharedLibrary.eForm
+
+	''' <summary>
+	''' Builds the designer's controls and menus. The public constructor in frmMain.5 calls this
+	''' first.
+	''' </summary>
+	Public Sub New()
+		MyBase.New()
+		InitializeComponent()
+	End Sub
 End Class
