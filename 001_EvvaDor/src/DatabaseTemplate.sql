@@ -91,7 +91,8 @@ CREATE TABLE RCON0THL (
 CREATE TABLE RCON0RHT (
     ID GUID NOT NULL PRIMARY KEY,
     RCON0THH_ID GUID,
-    TextLine1 TEXT(255), TextLine2 TEXT(255), TextLine3 TEXT(255), TextLine4 TEXT(255), TextLine5 TEXT(255));
+    TextLine1 TEXT(255), TextLine2 TEXT(255), TextLine3 TEXT(255), TextLine4 TEXT(255), TextLine5 TEXT(255),
+    TextLine6 TEXT(255), TextLine7 TEXT(255), TextLine8 TEXT(255), TextLine9 TEXT(255), TextLine10 TEXT(255));
 
 -- Floors of a building (frmBuildings, frmBuildingsTree, frmDatabase insert rows without an ID).
 CREATE TABLE RCON0LVL (
