@@ -20,7 +20,7 @@ Public Class ContractTypeComboBox
 
         '================================================================
         Private Sub InitializeOnNew()
-            Me.CriteriaColumDataType = DataTypeEnum.dtNumeric
+            Me.CriteriaColumnDataType = DataTypeEnum.dtNumeric
             Me.CriteriaOperator = ComparisonOperatorWithWildCardsEnum.EqualTo
             Me.CriteriaType = CriteriaTypeEnum.ctWhere
             Me.DropDownStyle = ComboBoxStyle.DropDownList

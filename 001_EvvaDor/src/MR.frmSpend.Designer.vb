@@ -213,7 +213,7 @@ Partial Class frmSpend
         Me.grpPaymentType.BoundColumnName = "PaymentType"
         Me.grpPaymentType.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("نوع الدفع", "Payment Type")
         Me.grpPaymentType.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdbCache, Me.rdbCheck})
-        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpPaymentType.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentType.DataBinder = Me.dbSpend
@@ -345,7 +345,7 @@ Partial Class frmSpend
         '
         Me.cboAgent.BoundColumnName = "RCON0AGN_ID"
         Me.cboAgent.ColumnWidths = "0;30;200"
-        Me.cboAgent.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboAgent.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboAgent.DataBinder = Me.dbSpend
         Me.cboAgent.DisplayMember = "NameA"
         Me.cboAgent.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
@@ -458,7 +458,7 @@ Partial Class frmSpend
         Me.grpIsPaid.BoundColumnName = "IsPaid"
         Me.grpIsPaid.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة السند", "Voucher State")
         Me.grpIsPaid.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdbPaid, Me.rdbUnPaid})
-        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpIsPaid.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpIsPaid.DataBinder = Me.dbSpend

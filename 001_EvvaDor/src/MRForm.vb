@@ -25,7 +25,7 @@ Public Class MRForm
     ''' </summary>
     Protected Overridable ReadOnly Property MasterDataBinder() As DataBinder
         Get
-            If Not SLConstants.DesignTime() Then
+            If Not SLConstants.DesignTime Then
                 Throw New Exception("Execution should never reach this line")
             End If
         End Get
@@ -33,7 +33,7 @@ Public Class MRForm
 
     Protected Overridable ReadOnly Property FormType() As FormEnum
         Get
-            If Not SLConstants.DesignTime() Then
+            If Not SLConstants.DesignTime Then
                 Throw New Exception("Execution should never reach this line")
             End If
         End Get
@@ -54,7 +54,7 @@ Public Class MRForm
         ' A missing permission row is expected only in the designer. The binder's rights are
         ' then left unchanged.
         If lDataRow Is Nothing Then
-            Debug.Assert(SLConstants.DesignTime())
+            Debug.Assert(SLConstants.DesignTime)
             Exit Sub
         End If
 

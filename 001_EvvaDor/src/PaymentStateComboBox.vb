@@ -11,7 +11,7 @@ Public Class PaymentStateComboBox
         MyBase.new()
 
         ' In the designer the constructor stops here, so the items are only added at run time.
-        If SLConstants.DesignTime() Then
+        If SLConstants.DesignTime Then
             Exit Sub
         End If
 
@@ -27,7 +27,7 @@ Public Class PaymentStateComboBox
 
         SelectedIndex = 0
 
-        CriteriaColumDataType = SharedLibraryShared.DataTypeEnum.dtNumeric
+        CriteriaColumnDataType = SharedLibraryShared.DataTypeEnum.dtNumeric
         ItemsHaveValue = True
     End Sub
 End Class

@@ -15,7 +15,7 @@ Public Class PaymentTypeComboBox
 
         ' In the designer the constructor stops here, so the list and its settings are only
         ' set at run time.
-        If SLConstants.DesignTime() Then
+        If SLConstants.DesignTime Then
             Exit Sub
         End If
 
@@ -31,7 +31,7 @@ Public Class PaymentTypeComboBox
 
         SelectedIndex = 0
 
-        CriteriaColumDataType = SharedLibraryShared.DataTypeEnum.dtNumeric
+        CriteriaColumnDataType = SharedLibraryShared.DataTypeEnum.dtNumeric
         ItemsHaveValue = True
     End Sub
 End Class

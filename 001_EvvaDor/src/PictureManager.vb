@@ -619,15 +619,15 @@ Public Class PictureManager
 
 #Region " IEControl Not Implemented Issues "
 
-    Public Function IsDirty() As Boolean
+    Public Function IsDirty() As Boolean Implements SharedLibrary.IEControl.IsDirty
 
     End Function
 
-    Public Function IsValid() As SharedLibrary.SharedLibraryData.InvalidationTypeEnum
+    Public Function IsValid() As SharedLibrary.SharedLibraryData.InvalidationTypeEnum Implements SharedLibrary.IEControl.IsValid
 
     End Function
 
-    Public Function ShowInvalidationMessage() As System.Windows.Forms.DialogResult
+    Public Function ShowInvalidationMessage() As System.Windows.Forms.DialogResult Implements SharedLibrary.IEControl.ShowInvalidationMessage
 
     End Function
 

@@ -44,7 +44,7 @@ Public Class frmAboutEvvaDor_Melriren
         Dim vDatabaseVersion As String
         ' Without a connection the database version is never queried and stays Nothing, so its
         ' label shows blank.
-        If Not IsNothing(OleMainConnection) Then
+        If Not IsNothing(SharedLibraryResourcesManager.OleMainConnection) Then
             vDatabaseVersion = nvString(DLookUp("SELECT Version FROM RCON0VER"), _
                                         "غير معروف")
         End If

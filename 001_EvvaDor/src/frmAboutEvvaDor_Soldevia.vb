@@ -2,7 +2,7 @@ Imports SharedLibrary.SharedLibraryShared
 Imports SharedLibrary.SharedLibrarySharedComponents
 Imports SharedLibrary.SharedLibraryData
 Partial Public Class frmAboutEvvaDor_Soldevia
-    Inherits eForm
+    Inherits SharedLibrary.eForm
 
 #Region " Windows Form Designer generated code "
 

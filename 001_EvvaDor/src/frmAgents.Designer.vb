@@ -297,7 +297,7 @@ Partial Class frmAgents
         '
         Me.EGroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("جواز السفر", "Passport")
         Me.EGroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.EControlLabel4, Me.txtPassportExpDate, Me.EControlLabel3, Me.txtPassportIssueDate, Me.EControlLabel2, Me.txtPassportNo})
-        Me.EGroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.EGroupBox1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.EGroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.EGroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox1.Location = New System.Drawing.Point(7, 112)
@@ -376,7 +376,7 @@ Partial Class frmAgents
         '
         Me.cboNationality.AddEmptyRow = True
         Me.cboNationality.BoundColumnName = "RCON0NAT_ID"
-        Me.cboNationality.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboNationality.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboNationality.DataBinder = Me.dbAgents
         Me.cboNationality.DisplayMember = "NameA"
         Me.cboNationality.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -391,7 +391,7 @@ Partial Class frmAgents
         'cboDegree
         '
         Me.cboDegree.BoundColumnName = "Degree"
-        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboDegree.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboDegree.DataBinder = Me.dbAgents
         Me.cboDegree.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDegree.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("جيد", "Good")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("مقبول", "Acceptable")), New SharedLibrary.eComboBox.ValueItem(2, New SharedLibrary.SharedLibraryShared.DualStrings("غير جيد", "Inconvenient"))})
@@ -440,7 +440,7 @@ Partial Class frmAgents
         '
         Me.EGroupBox2.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("الإقامة", "Residency")
         Me.EGroupBox2.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtResidencyIssueDate, Me.EControlLabel5, Me.txtResidencyNo, Me.EControlLabel6})
-        Me.EGroupBox2.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.EGroupBox2.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.EGroupBox2.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.EGroupBox2.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox2.Location = New System.Drawing.Point(208, 216)
@@ -527,7 +527,7 @@ Partial Class frmAgents
         '
         Me.EGroupBox3.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("بطاقة تعريف إضافية", Nothing)
         Me.EGroupBox3.Controls.AddRange(New System.Windows.Forms.Control() {Me.EControlLabel7, Me.txtAdditionalIDNo, Me.EControlLabel12, Me.cboAdditionalIDType})
-        Me.EGroupBox3.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.EGroupBox3.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.EGroupBox3.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.EGroupBox3.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox3.Location = New System.Drawing.Point(6, 216)
@@ -568,7 +568,7 @@ Partial Class frmAgents
         '
         Me.cboAdditionalIDType.BoundColumnName = "RCON0IDT_ID"
         Me.cboAdditionalIDType.ColumnWidths = ""
-        Me.cboAdditionalIDType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboAdditionalIDType.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboAdditionalIDType.DataBinder = Me.dbAgents
         Me.cboAdditionalIDType.DisplayMember = "NameA"
         Me.cboAdditionalIDType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -584,7 +584,7 @@ Partial Class frmAgents
         '
         Me.EGroupBox5.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("بطاقات التعريف", "ID Cards")
         Me.EGroupBox5.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtID_No, Me.txtMilitaryIDNo, Me.Label3, Me.EControlLabel15})
-        Me.EGroupBox5.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.EGroupBox5.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.EGroupBox5.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.EGroupBox5.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox5.Location = New System.Drawing.Point(208, 112)
@@ -916,7 +916,7 @@ Partial Class frmAgents
         '
         Me.cboSPN_Nationality.AddEmptyRow = True
         Me.cboSPN_Nationality.BoundColumnName = "SPN_RCON0NAT_ID"
-        Me.cboSPN_Nationality.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboSPN_Nationality.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboSPN_Nationality.DataBinder = Me.dbAgents
         Me.cboSPN_Nationality.DisplayMember = "NameA"
         Me.cboSPN_Nationality.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList

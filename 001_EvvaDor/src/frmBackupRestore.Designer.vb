@@ -204,7 +204,7 @@ Partial Class frmBackupRestore
         '
         Me.cboCompressionRatio.Anchor = System.Windows.Forms.AnchorStyles.Bottom
         Me.cboCompressionRatio.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.OnLoad
-        Me.cboCompressionRatio.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboCompressionRatio.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboCompressionRatio.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.cboCompressionRatio.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.cboCompressionRatio.DisplayComboButton = SharedLibrary.eComboBox.DisplayComboButtonEnum.Always

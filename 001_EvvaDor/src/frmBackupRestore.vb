@@ -4,6 +4,7 @@ Imports SharedLibrary.SharedLibraryData
 Imports SharedLibrary.SharedLibrarySharedComponents
 Imports System.Diagnostics
 Imports System.IO
+Imports EvvaDor.MRConstants
 
 Public Class frmBackupRestore
     Inherits SharedLibrary.eForm

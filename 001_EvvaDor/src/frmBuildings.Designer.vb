@@ -460,7 +460,7 @@ Partial Class frmBuildings
         Me.cboTheView.AddEmptyRow = True
         Me.cboTheView.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboTheView.BoundColumnName = "TheView"
-        Me.cboTheView.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboTheView.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboTheView.DataBinder = Me.dbBuilding
         Me.cboTheView.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboTheView.InvalidationNotification = SharedLibrary.IEControl.InvalidationNotification.DisplayErrorIcon
@@ -582,7 +582,7 @@ Partial Class frmBuildings
         Me.cboRCON0OWN_ID.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboRCON0OWN_ID.BoundColumnName = "RCON0OWN_ID"
         Me.cboRCON0OWN_ID.ColumnWidths = "0;30;200"
-        Me.cboRCON0OWN_ID.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.cboRCON0OWN_ID.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.cboRCON0OWN_ID.DataBinder = Me.dbBuilding
         Me.cboRCON0OWN_ID.DisplayMember = "NameA"
         Me.cboRCON0OWN_ID.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
@@ -612,7 +612,7 @@ Partial Class frmBuildings
         Me.GroupBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("عقد الملكية", "Ownership Contract")
         Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblContractNo, Me.txtOwnContractDate, Me.lblOwnContractDate, Me.txtOwnContractNo})
-        Me.GroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.GroupBox1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.GroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisStarted
         Me.GroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.GroupBox1.Location = New System.Drawing.Point(5, 190)

@@ -1,5 +1,5 @@
 Imports SharedLibrary.SharedLibraryData
-Imports SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager
+Imports SharedLibrary.SharedLibrarySharedComponents
 Imports SharedLibrary.SharedLibraryShared
 
 Public Class frmBuildings
@@ -686,7 +686,7 @@ Public Class frmBuildings
             If gBuildingType = BuildingTypeEnum.Building Then
                 lParentBuildingID = CType(Me.gidID.Value, Guid)
             Else
-                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD FORM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
+                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD_ID FROM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
             End If
             lFloorsCount = GetFloorsCount(lParentBuildingID)
             lUndergoundFloorsCount = GetUndergroundFloorsCount(lParentBuildingID)
@@ -814,7 +814,7 @@ Public Class frmBuildings
             If gBuildingType = BuildingTypeEnum.Building Then
                 lParentBuildingID = CType(Me.gidID.Value, Guid)
             Else
-                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD FORM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
+                lParentBuildingID = CType(nz(DLookUp("SELECT RCON0BLD_ID FROM RCON0BLD WHERE ID = " & PrepareValue(Me.gidID.Value, ConditionTargetEnum.ctMDB))), Guid)
             End If
             lFloorsCount = GetFloorsCount(lParentBuildingID)
             lUndergoundFloorsCount = GetUndergroundFloorsCount(lParentBuildingID)
@@ -919,7 +919,7 @@ Public Class frmBuildings
                 & PrepareValue(pParentBuildingID, DataTypeEnum.dtGUID) & " , " _
                 & pLevel & " , " _
                 & PrepareValue(FormatLevelName(pLevel), DataTypeEnum.dtString) & ")"
-        RunSql(OleMainConnection, lSqlText)
+        RunSql(SharedLibraryResourcesManager.OleMainConnection, lSqlText)
     End Sub
 
     ''' <summary>
@@ -944,7 +944,7 @@ Public Class frmBuildings
     Private Sub DeleteLevels(ByVal pParentBuildingID As Guid, ByVal pDeletedLevelsCount As Integer, ByVal pLevelType As FloorTypesEnum)
         Dim lSqlText As String
         lSqlText = "DELETE FROM RCON0LVL WHERE ID IN (" & GetLevelsQueryStatment(pParentBuildingID, pDeletedLevelsCount, pLevelType) & ")"
-        RunSql(OleMainConnection, lSqlText)
+        RunSql(SharedLibraryResourcesManager.OleMainConnection, lSqlText)
     End Sub
 
     ''' <summary>
@@ -1063,7 +1063,7 @@ Public Class frmBuildings
     Private Sub ManageDeletingFloors()
         'Delete the related floors
         If gBuildingType = BuildingTypeEnum.Building Then
-            RunSql(OleMainConnection, "DELETE FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(Me.gDeletedBuildingID, ConditionTargetEnum.ctMDB))
+            RunSql(SharedLibraryResourcesManager.OleMainConnection, "DELETE FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(Me.gDeletedBuildingID, ConditionTargetEnum.ctMDB))
         End If
     End Sub
 

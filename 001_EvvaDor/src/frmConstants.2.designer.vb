@@ -160,7 +160,7 @@ Partial Class frmConstants
         '
         Me.grpBackgroundImage.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("صورة الخلفية", "Background Picture")
         Me.grpBackgroundImage.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnBrowseBackgroundImage, Me.Label6, Me.cboBackgroundImageStyle, Me.btnApplyBackgoundPicture})
-        Me.grpBackgroundImage.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpBackgroundImage.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpBackgroundImage.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.grpBackgroundImage.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpBackgroundImage.Location = New System.Drawing.Point(12, 127)
@@ -405,7 +405,7 @@ Partial Class frmConstants
         '
         Me.grpLeases.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("الإيجار", "Lease")
         Me.grpLeases.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtRentReceiptTemplate, Me.btnBrowseRentReceiptTemplate, Me.EControlLabel2, Me.btnBrowseContractTemplateFile, Me.txtContractTemplateFile, Me.txtContractFilesPath, Me.Label2, Me.btnBrowseContractFilesPath, Me.Label1})
-        Me.grpLeases.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpLeases.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpLeases.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.grpLeases.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpLeases.Location = New System.Drawing.Point(5, 2)
@@ -509,7 +509,7 @@ Partial Class frmConstants
         '
         Me.grpSellContracts.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("البيع", "Sell")
         Me.grpSellContracts.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnBrowseSellContractTemplateFile, Me.txtSellContractTemplateFile, Me.txtSellContractFilesPath, Me.EControlLabel8, Me.EControlLabel6, Me.btnBrowseSellContractFilesPath, Me.txtSellReceiptTemplate, Me.EControlLabel1, Me.btnBrowseSellReceiptTemplate})
-        Me.grpSellContracts.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpSellContracts.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpSellContracts.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.grpSellContracts.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpSellContracts.Location = New System.Drawing.Point(5, 95)
@@ -583,7 +583,7 @@ Partial Class frmConstants
         '
         Me.grpAlienatons.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("التنازل", "Alienation")
         Me.grpAlienatons.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtAlienationFilesPath, Me.Label21, Me.Label20, Me.btnBrowseAlienationTemplateFile, Me.btnBrowseAlienationFilesPath, Me.txtAlienationTemplateFile})
-        Me.grpAlienatons.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpAlienatons.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpAlienatons.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.grpAlienatons.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpAlienatons.Location = New System.Drawing.Point(5, 258)
@@ -657,7 +657,7 @@ Partial Class frmConstants
         '
         Me.grpDatabase.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("قواعد البيانات", "Database")
         Me.grpDatabase.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnBrowseDatabasesBackupPath, Me.btnBrowseNewDatabasesPath, Me.txtDatabasesBackupPath, Me.txtNewDatabasesPath, Me.Label9, Me.Label10})
-        Me.grpDatabase.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpDatabase.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpDatabase.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.grpDatabase.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpDatabase.Location = New System.Drawing.Point(4, 189)
@@ -849,7 +849,7 @@ Partial Class frmConstants
         '
         Me.grpReportPictureDimension.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("موضع (مم)", "Position (mm)")
         Me.grpReportPictureDimension.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtReportPictureLeft, Me.Label11, Me.txtReportPictureTop, Me.Label12})
-        Me.grpReportPictureDimension.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.grpReportPictureDimension.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.grpReportPictureDimension.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.grpReportPictureDimension.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpReportPictureDimension.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
@@ -912,7 +912,7 @@ Partial Class frmConstants
         '
         Me.GroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("أبعاد (مم)", "Dimensions (mm)")
         Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtReportPictureWidth, Me.Label15, Me.txtReportPictureHeight, Me.Label18})
-        Me.GroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
+        Me.GroupBox1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtString
         Me.GroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisSurrounded
         Me.GroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.GroupBox1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))

@@ -254,7 +254,7 @@ Partial Public Class frmContracts
         '
         Me.cboRCON0AGN_ID.BoundColumnName = "RCON0AGN_ID"
         Me.cboRCON0AGN_ID.ColumnWidths = "0;30;200"
-        Me.cboRCON0AGN_ID.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboRCON0AGN_ID.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboRCON0AGN_ID.DataBinder = Me.dbContracts
         Me.cboRCON0AGN_ID.DisplayMember = "NameA"
         Me.cboRCON0AGN_ID.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed

@@ -459,7 +459,7 @@ Partial Public Class frmContracts
   Private Sub dbContracts_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean) Handles dbContracts.DataExceptionOccured
     Try
       Select Case DataOperation
-        Case AddNew, Update
+        Case DataOperationsEnum.Insert, DataOperationsEnum.Update
           ' A unique-key violation on add or update means the contract number is already in use.
           If SharedLibrary.DataExceptionServer.GetExceptionType(DataException) = SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation Then
             MsgBoxEx("هناك عقد يحمل هذا الرقم. رقم العقد يجب ألا يتكرر", "Contract number must be unique, there is already a lease with the same number", MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation)

@@ -268,7 +268,7 @@ Partial Public Class frmContracts
                             ' Only a receipt paid by cheque needs both CheckNo and BankName on its
                             ' payment. For any other payment type, the UPDATE below still copies
                             ' whatever is in the row, including empty values.
-                            If CInt(nz(pdrReceipt("PaymentType"))) = PaymentTypes.Cheque Then
+                            If CInt(nz(pdrReceipt("PaymentType"))) = frmReceiveSpend.PaymentTypesEnum.Check Then
                                 If IsVoid(pdrPayment.Item("CheckNo")) Then
                                     MsgBoxEx("الرجاء إدخال رقم الشيك", "Please enter check no", MsgBoxStyle.Exclamation)
                                     ' Puts the grid cursor on the missing cell so the user lands

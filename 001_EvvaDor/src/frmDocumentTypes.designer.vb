@@ -156,7 +156,7 @@ Partial Class frmDocumentTypes
         '
         Me.EGroupBox1.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("أسماء الحقول المخصصة", Nothing)
         Me.EGroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtFieldCaption1, Me.EControlLabel4, Me.EControlLabel5, Me.txtFieldCaption2, Me.txtFieldCaption3, Me.EControlLabel6, Me.EControlLabel7, Me.txtFieldCaption4, Me.EControlLabel8, Me.txtFieldCaption5, Me.EControlLabel9, Me.txtFieldCaption6, Me.EControlLabel10, Me.EControlLabel11, Me.txtFieldCaption9, Me.txtFieldCaption7, Me.EControlLabel12, Me.EControlLabel13, Me.txtFieldCaption10, Me.txtFieldCaption8})
-        Me.EGroupBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.EGroupBox1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.EGroupBox1.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.None
         Me.EGroupBox1.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.EGroupBox1.Location = New System.Drawing.Point(8, 112)

@@ -411,7 +411,7 @@ Public Class frmEditReportHeader
 #Region " Form Size Constraint "
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Select Case m.Msg
-            Case SharedLibrary.SharedLibraryAPI.WindowsMessagesEnum.WM_GETMINMAXINFO
+            Case SharedLibrary.SharedLibraryAPI.WM_GETMINMAXINFO
                 ' This prevents the window from becoming too small.
 
                 Dim lMINMAXINFO As SharedLibrary.SharedLibraryAPI.MINMAXINFO = _

@@ -72,7 +72,7 @@ Partial Public Class frmGenerateReceiptsForPayments
         '
         Me.grpGenerationOptions.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("خيارات التوليد", "Generation Options")
         Me.grpGenerationOptions.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoGenerateForUnreceiptedPayments, Me.rdoGenerateForAllPayments})
-        Me.grpGenerationOptions.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpGenerationOptions.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpGenerationOptions.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpGenerationOptions.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpGenerationOptions.Location = New System.Drawing.Point(8, 8)
@@ -86,7 +86,7 @@ Partial Public Class frmGenerateReceiptsForPayments
         '
         Me.grpPaymentType.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("طريقة الدفع", "Payment Type")
         Me.grpPaymentType.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblFirstCheckNo, Me.txtFirstCheckNo, Me.rdoCash, Me.rdoChecks, Me.txtBankName, Me.lblBankName})
-        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPaymentType.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentType.Location = New System.Drawing.Point(8, 88)

@@ -158,7 +158,7 @@ Partial Class frmLookupAgent
         '
         Me.cboDegree.AddEmptyRow = True
         Me.cboDegree.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
-        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboDegree.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboDegree.CriteriaColumnName = "Degree"
         Me.cboDegree.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDegree.Items.AddRange(New Object() {New SharedLibrary.eComboBox.ValueItem(0, New SharedLibrary.SharedLibraryShared.DualStrings("", "")), New SharedLibrary.eComboBox.ValueItem(1, New SharedLibrary.SharedLibraryShared.DualStrings("جيد", "Good")), New SharedLibrary.eComboBox.ValueItem(2, New SharedLibrary.SharedLibraryShared.DualStrings("مقبول", "Acceptable")), New SharedLibrary.eComboBox.ValueItem(3, New SharedLibrary.SharedLibraryShared.DualStrings("غير جيد", "Inconvenient"))})

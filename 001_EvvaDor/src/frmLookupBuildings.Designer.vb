@@ -171,7 +171,7 @@ Partial Class frmLookupBuildings
         '
         Me.grbBuildingState.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة العقار", "Realty state")
         Me.grbBuildingState.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoAll, Me.rdoHired, Me.rdoEmpty})
-        Me.grbBuildingState.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grbBuildingState.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grbBuildingState.CriteriaColumnName = ""
         Me.grbBuildingState.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grbBuildingState.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere

@@ -263,7 +263,7 @@ Partial Class frmLookupContracts
         '
         Me.grpContractState.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة العقد", "Contract state")
         Me.grpContractState.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoAll, Me.rdoClosed, Me.rdoOpened})
-        Me.grpContractState.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpContractState.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpContractState.CriteriaColumnName = "IsClosed"
         Me.grpContractState.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpContractState.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
@@ -355,7 +355,7 @@ Partial Class frmLookupContracts
         '
         'ContractTypeComboBox1
         '
-        Me.ContractTypeComboBox1.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.ContractTypeComboBox1.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.ContractTypeComboBox1.CriteriaColumnName = "ContractType"
         Me.ContractTypeComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ContractTypeComboBox1.ItemsIndexOffset = -1

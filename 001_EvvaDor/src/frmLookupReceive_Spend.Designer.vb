@@ -149,7 +149,7 @@ Partial Class frmLookupReceive_Spend
         Me.grpPaymentType.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.grpPaymentType.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("نوع الدفع", "Payment Type")
         Me.grpPaymentType.Controls.AddRange(New System.Windows.Forms.Control() {Me.ERadioButton2, Me.rdbCache, Me.rdbCheck})
-        Me.grpPaymentType.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPaymentType.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpPaymentType.CriteriaColumnName = "PaymentType"
         Me.grpPaymentType.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpPaymentType.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
@@ -201,7 +201,7 @@ Partial Class frmLookupReceive_Spend
         Me.grpIsPaid.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.grpIsPaid.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("حالة الوصل", "Receipt State")
         Me.grpIsPaid.Controls.AddRange(New System.Windows.Forms.Control() {Me.ERadioButton1, Me.rdbPaid, Me.rdbUnPaid})
-        Me.grpIsPaid.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpIsPaid.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpIsPaid.CriteriaColumnName = "IsPaid"
         Me.grpIsPaid.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpIsPaid.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere

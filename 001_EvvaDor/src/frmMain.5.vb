@@ -2,6 +2,7 @@ Imports SharedLibrary.SharedLibraryData
 Imports SharedLibrary.SharedLibraryShared
 Imports SharedLibrary.SharedLibrarySharedComponents
 Imports SharedLibrary.SharedLibraryAPI
+Imports EvvaDor.MRConstants
 
 Partial Public Class frmMain
     Inherits SharedLibrary.eForm
@@ -495,9 +496,9 @@ Partial Public Class frmMain
         Try
             Cursor.Current = Cursors.WaitCursor
             Dim wSpendDestinationsForm As New frmSpendDestinations(False)
-            ' This parent comes from mdlShared.MainForm rather than Me, unlike the other report
+            ' This parent comes from EntryPoint.MainForm rather than Me, unlike the other report
             ' screens.
-            wSpendDestinationsForm.MdiParent = mdlShared.MainForm
+            wSpendDestinationsForm.MdiParent = EntryPoint.MainForm
 
             wSpendDestinationsForm.Show()
         Catch ex As Exception

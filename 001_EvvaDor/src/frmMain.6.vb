@@ -169,10 +169,10 @@ Partial Public Class frmMain
 	Private Sub mnuTest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuChangeLanguage.Click
 
 		' Flips IsArabic. This handler is bound to mnuChangeLanguage despite its name.
-		If IsArabic Then
-			IsArabic = False
+		If SharedLibrary.SLConstants.IsArabic Then
+			SharedLibrary.SLConstants.IsArabic = False
 		Else
-			IsArabic = True
+			SharedLibrary.SLConstants.IsArabic = True
 		End If
 
 	End Sub

@@ -387,7 +387,7 @@ Partial Class frmOwners
         '
         Me.cboNationality.AddEmptyRow = True
         Me.cboNationality.BoundColumnName = "RCON0NAT_ID"
-        Me.cboNationality.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboNationality.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboNationality.DataBinder = Me.dbOwners
         Me.cboNationality.DisplayMember = "NameA"
         Me.cboNationality.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList

@@ -99,7 +99,7 @@ Partial Class frmPaymentsDistribution
         '
         Me.grpPeriods.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("فترات الدفع", "Payment Period")
         Me.grpPeriods.Controls.AddRange(New System.Windows.Forms.Control() {Me.cboDateUnit, Me.Label2, Me.txtPaymentsInterval})
-        Me.grpPeriods.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPeriods.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpPeriods.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpPeriods.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPeriods.Location = New System.Drawing.Point(14, 10)
@@ -113,7 +113,7 @@ Partial Class frmPaymentsDistribution
         '
         Me.grpPaymentTypes.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("تاريخ استحقاق الدفعة", "Payment Due Date")
         Me.grpPaymentTypes.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblPeriodDaysOffset, Me.txtPeriodDaysOffset, Me.rdoBeginOfPeriod, Me.rdoEndOfPeriod, Me.rdoBeforeBeginOfPeriod, Me.Label1, Me.rdoAfterBeginOfPeriod, Me.rdoBeforeEndOfPeriod, Me.rdoAfterEndOfPeriod})
-        Me.grpPaymentTypes.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.grpPaymentTypes.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.grpPaymentTypes.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.EqualTo
         Me.grpPaymentTypes.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.grpPaymentTypes.Location = New System.Drawing.Point(14, 69)

@@ -211,7 +211,7 @@ Partial Class frmSpendDestinations
         'cboDegree
         '
         Me.cboDegree.BoundColumnName = "Degree"
-        Me.cboDegree.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboDegree.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboDegree.DataBinder = Me.dbSpendDestination
         Me.cboDegree.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDegree.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))

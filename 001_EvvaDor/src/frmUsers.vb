@@ -7,7 +7,7 @@ Imports SharedLibrary
 Imports SharedLibrary.SharedLibraryShared
 Imports SharedLibrary.SharedLibraryData
 Imports SharedLibrary.SharedLibraryDataStructures
-Imports SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager
+Imports SharedLibrary.SharedLibrarySharedComponents
 
 
 ''' <summary>
@@ -380,7 +380,7 @@ Public Class frmUsers
 		For Each vRow In gGridTable.Rows
 			' CInt(True) is -1 in Visual Basic, so a granted privilege is written as -1 and a
 			' denied one as 0.
-			RunSql(OleMainConnection, "INSERT INTO RCON0PRV(RCON0USR_ID, Form, ShowAllowed, DeleteAllowed, AdditionAllowed, UpdateAllowed) VALUES (" & vUserID & ", " & CStr(vRow("Form")) & ", " & CInt(vRow("ShowAllowed")) & ", " & CInt(vRow("DeleteAllowed")) & "," & CInt(vRow("AdditionAllowed")) & ", " & CInt(vRow("UpdateAllowed")) & ")")
+			RunSql(SharedLibraryResourcesManager.OleMainConnection, "INSERT INTO RCON0PRV(RCON0USR_ID, Form, ShowAllowed, DeleteAllowed, AdditionAllowed, UpdateAllowed) VALUES (" & vUserID & ", " & CStr(vRow("Form")) & ", " & CInt(vRow("ShowAllowed")) & ", " & CInt(vRow("DeleteAllowed")) & "," & CInt(vRow("AdditionAllowed")) & ", " & CInt(vRow("UpdateAllowed")) & ")")
 		Next
 	End Sub
 
@@ -390,7 +390,7 @@ Public Class frmUsers
 		Select Case dbMain.CurrentRowView.Row.RowState
 			Case DataRowState.Modified, DataRowState.Unchanged
 				' delete the old privileges
-				RunSql(OleMainConnection, "DELETE FROM RCON0PRV WHERE RCON0USR_ID = " & PrepareValue(pID))
+				RunSql(SharedLibraryResourcesManager.OleMainConnection, "DELETE FROM RCON0PRV WHERE RCON0USR_ID = " & PrepareValue(pID))
 		End Select
 	End Sub
 

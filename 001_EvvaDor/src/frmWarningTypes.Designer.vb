@@ -144,7 +144,7 @@ Partial Class frmWarningTypes
         '
         Me.cboParameters.Anchor = System.Windows.Forms.AnchorStyles.Right
         Me.cboParameters.AutoFill = SharedLibrary.eComboBox.AutoFillEnum.OnLoad
-        Me.cboParameters.CriteriaColumDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
+        Me.cboParameters.CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric
         Me.cboParameters.CriteriaOperator = SharedLibrary.SharedLibraryData.ComparisonOperatorWithWildCardsEnum.LikeThisEnded
         Me.cboParameters.CriteriaType = SharedLibrary.SharedLibraryData.CriteriaTypeEnum.ctWhere
         Me.cboParameters.DisplayComboButton = SharedLibrary.eComboBox.DisplayComboButtonEnum.Always

@@ -21,7 +21,7 @@ Public Class frmWarnings
     ''' Grey read-only placeholder shown when there is no template or no contract. It is stored as
     ''' NULL and never saved as a subject.
     ''' </summary>
-    Private Shared ReadOnly cEmptySubject As DualStrings = "السادة/ إدارة المرفق"
+    Private Shared ReadOnly cEmptySubject As DualStrings = New DualStrings("السادة/ إدارة المرفق")
 #End Region
 
 #Region " Windows Form Designer generated code "

@@ -1431,7 +1431,7 @@ Public Class eDataGrid
     ''' A width of 0 hides a column but keeps its style and data. Unknown names raise an alert in
     ''' debug mode and are otherwise skipped.
     ''' </summary>
-    Sub SetColumnsHidden(ByVal pColumnNames As String())
+    Sub SetColumnsHidden(ByVal ParamArray pColumnNames As String())
         Dim pColumnIndex As Integer
         Dim pUBound As Integer
 
