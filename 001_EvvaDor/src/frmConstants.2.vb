@@ -498,26 +498,6 @@ Partial Public Class frmConstants
 
 #End Region
 
-    ''' <summary>
-    ''' The member order must match cboReportPictureViewMode's items, because SelectedIndex is cast
-    ''' to this enum.
-    ''' </summary>
-    Private Enum ReportPictureViewModesEnum
-        FitHeight
-        FitWidth
-        UseSpecific
-    End Enum
-
-    ''' <summary>
-    ''' The member order must match cboReportPictureAlignment's items, for the same reason.
-    ''' </summary>
-    Private Enum ReportPictureAlignmentsEnum
-        Right
-        Left
-        Center
-        UseSpecific
-    End Enum
-
     Private Sub btnBrowseAlienationTemplateFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseAlienationTemplateFile.Click
         Dim lFileName As String = ShowOpenFileDialog(txtAlienationTemplateFile.Text, OpenFileType.RTF)
         If lFileName <> "" Then txtAlienationTemplateFile.Text = lFileName

@@ -8,13 +8,11 @@ Partial Public Class frmContracts
     Inherits EvvaDor.MRForm
 
 
-    Private Property ContractType() As EvvaDor.mdlShared.ContractTypesEnum
-
     Public Sub New(ByVal pContractID As Guid)
         Me.New()
         Try
             With Me
-                .dbContracts.WhereClause = " ID = " & PrepareValue(pContractID, SharedLibraryData.ConditionTargetEnum.ctMDB)
+                .dbContracts.WhereClause = " ID = " & PrepareValue(pContractID, SharedLibrary.SharedLibraryData.ConditionTargetEnum.ctMDB)
                 .dbContracts.IsInstantCommit = False
                 .dbContracts.PerformCloseActions = False
                 ' The type is read once when the form opens.
