@@ -998,10 +998,10 @@ Public Class frmAllReceive_Spend
     Private Sub SaveReceiveChangedRows()
         Dim vOleAdapter As New Data.OleDb.OleDbDataAdapter
         With vOleAdapter
-            .UpdateCommand = New Data.OleDb.OleDbCommand("UPDATE RDAT0RCV SET IsPaid = ? WHERE ID = ?", SharedLibraryShared.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
+            .UpdateCommand = New OleDb.OleDbCommand("UPDATE RDAT0RCV SET IsPaid = ? WHERE ID = ?", SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
             .UpdateCommand.Parameters.Add(New Data.OleDb.OleDbParameter("?", Data.OleDb.OleDbType.Boolean, 0, cIsReceivePaidColumnName))
             .UpdateCommand.Parameters.Add(New Data.OleDb.OleDbParameter("?", Data.OleDb.OleDbType.Guid, 0, "ID"))
-            .DeleteCommand = New Data.OleDb.OleDbCommand("DELETE FROM RDAT0RCV WHERE ID = ?", SharedLibraryShared.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
+            .DeleteCommand = New OleDb.OleDbCommand("DELETE FROM RDAT0RCV WHERE ID = ?", SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
             .DeleteCommand.Parameters.Add(New Data.OleDb.OleDbParameter("?", Data.OleDb.OleDbType.Guid, 0, "ID"))
         End With
         Dim vReceiveTable As DataTable = SharedLibraryData.GetDataTable(Me.dgResults.DataSource)
