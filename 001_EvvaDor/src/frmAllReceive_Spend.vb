@@ -996,13 +996,13 @@ Public Class frmAllReceive_Spend
     ''' stay enabled.
     ''' </summary>
     Private Sub SaveReceiveChangedRows()
-        Dim vOleAdapter As New Data.OleDb.OleDbDataAdapter
+        Dim vOleAdapter As New OleDb.OleDbDataAdapter
         With vOleAdapter
             .UpdateCommand = New OleDb.OleDbCommand("UPDATE RDAT0RCV SET IsPaid = ? WHERE ID = ?", SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-            .UpdateCommand.Parameters.Add(New Data.OleDb.OleDbParameter("?", Data.OleDb.OleDbType.Boolean, 0, cIsReceivePaidColumnName))
-            .UpdateCommand.Parameters.Add(New Data.OleDb.OleDbParameter("?", Data.OleDb.OleDbType.Guid, 0, "ID"))
+            .UpdateCommand.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.Boolean, 0, cIsReceivePaidColumnName))
+            .UpdateCommand.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.Guid, 0, "ID"))
             .DeleteCommand = New OleDb.OleDbCommand("DELETE FROM RDAT0RCV WHERE ID = ?", SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-            .DeleteCommand.Parameters.Add(New Data.OleDb.OleDbParameter("?", Data.OleDb.OleDbType.Guid, 0, "ID"))
+            .DeleteCommand.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.Guid, 0, "ID"))
         End With
         Dim vReceiveTable As DataTable = SharedLibraryData.GetDataTable(Me.dgResults.DataSource)
         vOleAdapter.Update(vReceiveTable)
