@@ -12,7 +12,7 @@ Public Class JetEngine
         Using lConnection As New OleDbConnection(pSourceConnection)
             lConnection.Open()
             Using lCommand As New SqliteCommand("VACUUM INTO @p1", lConnection.SqliteConnection)
-                lCommand.Parameters.AddWithValue("@p1", OleDbConnection.GetSetting(pDestConnection, "Data Source"))
+                lCommand.Parameters.AddWithValue("@p1", OleDbConnection.GetFileName(pDestConnection))
                 Try
                     lCommand.ExecuteNonQuery()
                 Catch ex As SqliteException

@@ -72,11 +72,19 @@ Public Class OleDbConnection
     End Function
 
     ''' <summary>
+    ''' The file of "Data Source=": the program's paths may hold Windows separators, which Mono
+    ''' maps for its own file calls (MONO_IOMAP) but SQLite would not.
+    ''' </summary>
+    Friend Shared Function GetFileName(ByVal pConnectionString As String) As String
+        Return GetSetting(pConnectionString, "Data Source").Replace("\"c, IO.Path.DirectorySeparatorChar)
+    End Function
+
+    ''' <summary>
     ''' A missing file is not created, and a file that is not an SQLite database (an empty one
     ''' included) fails as Jet's "Unrecognized database format".
     ''' </summary>
     Public Overrides Sub Open()
-        Dim lFileName As String = DataSource
+        Dim lFileName As String = GetFileName(gConnectionString)
         Dim lMode As String = GetSetting(gConnectionString, "Mode").Trim()
         Dim lBuilder As New DbConnectionStringBuilder()
 
