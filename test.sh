@@ -19,6 +19,8 @@ packages_root=$(dotnet nuget locals global-packages -l | sed 's/^global-packages
 runner="$packages_root/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 mkdir -p tests/results
 export MONO_IOMAP=all
+# The tests write the program's settings into a registry of their own.
+export MONO_REGISTRY_PATH=$(mktemp -d)
 set +e
 xvfb-run -a mono "$runner" tests/bin/Debug/net48/EvvaDor.Tests.dll -noappdomain -parallel none -xml tests/results/results.xml
 set -e

@@ -1,0 +1,100 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Runs the program's own code in the tests: a fresh database made from the template script, the
+''' program's settings pointed at it, and a driver that answers the program's dialogs (message boxes,
+''' the login, any form a test names) while a modal loop or Application.Run waits for them.
+''' </summary>
+Public Module ProgramHarness
+
+    Public ReadOnly Property SourceFolder() As String
+        Get
+            Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(ProgramHarness).Assembly.Location), "..", "..", "..", ".."))
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A new database file built by the sqlite3 shell from the template script that the build
+    ''' turns into "Database Template".
+    ''' </summary>
+    Public Function NewDatabaseFile() As String
+        Dim lFolder As String = Path.Combine(Path.GetTempPath(), "EvvaDorTest_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(lFolder)
+        Dim lFileName As String = Path.Combine(lFolder, "EvvaDor.rdf")
+        Dim lStart As New ProcessStartInfo("sqlite3", "-bail """ & lFileName & """")
+        lStart.UseShellExecute = False
+        lStart.RedirectStandardInput = True
+        Using lShell As Process = Process.Start(lStart)
+            lShell.StandardInput.Write(File.ReadAllText(Path.Combine(SourceFolder, "001_EvvaDor", "src", "DatabaseTemplate.sql")))
+            lShell.StandardInput.Close()
+            lShell.WaitForExit()
+            Assert.Equal(0, lShell.ExitCode)
+        End Using
+        Return lFileName
+    End Function
+
+    ''' <summary>
+    ''' Answers every dialog that shows while it is alive. Message boxes are recorded and answered
+    ''' with MessageAnswer (OK/Yes by default); any other form is handed to FormAnswer once, which
+    ''' returns True when it has dealt with the form.
+    ''' </summary>
+    Public Class DialogDriver : Implements IDisposable
+        Private WithEvents gTimer As New Timer
+        Private ReadOnly gSeen As New ArrayList
+        Public ReadOnly Messages As New List(Of String)
+        Public MessageAnswer As Func(Of String, DialogResult) = Function(pText) DialogResult.Yes
+        Public FormAnswer As Func(Of Form, Boolean) = Function(pForm) False
+        ' Past this time every open form is closed, so that a dialog nobody answers fails the test
+        ' instead of hanging it.
+        Private ReadOnly gDeadline As Date = Date.Now.AddSeconds(60)
+
+        Public Sub New()
+            gTimer.Interval = 100
+            gTimer.Start()
+        End Sub
+
+        Private Sub gTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles gTimer.Tick
+            If Date.Now > gDeadline Then
+                For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    lForm.DialogResult = DialogResult.Cancel
+                    lForm.Close()
+                Next
+                Return
+            End If
+            For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                If Not lForm.Visible OrElse gSeen.Contains(lForm) Then Continue For
+                If lForm.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" Then
+                    Dim lText As String = CStr(lForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lForm))
+                    gSeen.Add(lForm)
+                    Messages.Add(lText)
+                    Dim lAnswer As DialogResult = MessageAnswer(lText)
+                    If lAnswer = DialogResult.Yes AndAlso Not lForm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes) Then lAnswer = DialogResult.OK
+                    lForm.DialogResult = lAnswer
+                ElseIf FormAnswer(lForm) Then
+                    gSeen.Add(lForm)
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            gTimer.Stop()
+            gTimer.Dispose()
+        End Sub
+    End Class
+
+    Public Function FindControl(Of T As Control)(ByVal pParent As Control, ByVal pName As String) As T
+        Return CType(pParent.Controls.Find(pName, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' Fills the login form with the user and password and confirms it.
+    ''' </summary>
+    Public Function LogIn(ByVal pForm As Form, ByVal pUserName As String, ByVal pPassword As String) As Boolean
+        If Not TypeOf pForm Is EvvaDor.frmLogin Then Return False
+        FindControl(Of TextBox)(pForm, "txtUserName").Text = pUserName
+        FindControl(Of TextBox)(pForm, "txtPassword").Text = pPassword
+        FindControl(Of Button)(pForm, "btnOK").PerformClick()
+        Return True
+    End Function
+
+End Module
