@@ -68,7 +68,11 @@ Public Class MRRichTextBox
             ' The library is loaded at most once per instance and never freed. If loading
             ' fails the handle stays zero, and the next read of CreateParams tries again.
             If gModuleHandle = IntPtr.Zero Then
-                gModuleHandle = LoadLibrary(cRichEdit4LibraryName)
+                Try
+                    gModuleHandle = LoadLibrary(cRichEdit4LibraryName)
+                Catch ex As Exception
+                    ErrorMessage(ex)
+                End Try
             End If
 
             Dim lParams As CreateParams = MyBase.CreateParams

@@ -188,8 +188,7 @@ Public Class frmLookupContracts
             GetCriteria = qymContracts.GetCriteria(CriteriaTypeEnum.ctWhere)
 
             If gOpenMode = OpenModesEnum.ByForm Then
-                ' Comparing with Nothing tests against the enum's zero value.
-                If gContractType <> Nothing Then GatherConditions(GetCriteria, "ContractType = " & gContractType, LogicalOperators.opAND)
+                If gContractType <> ContractTypesEnum.None Then GatherConditions(GetCriteria, "ContractType = " & gContractType, LogicalOperators.opAND)
 
                 ' TriState.True joins as "-1" and TriState.False as "0", the same values as the
                 ' Closed and Open option buttons.

@@ -358,7 +358,7 @@ Partial Public Class frmMain
 		Me.mnuFlatsReport.Form = EvvaDor.mdlShared.FormEnum.FlatsReport
 		Me.mnuFlatsReport.Index = 7
 		Me.mnuShopsReport.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("المحلات", "Shops")
-		Me.mnuShopsReport.Form = EvvaDor.mdlShared.FormEnum.FlatsReport
+		Me.mnuShopsReport.Form = EvvaDor.mdlShared.FormEnum.ShopsReport
 		Me.mnuShopsReport.Index = 8
 		Me.mnuOfficesReport.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("المكاتب", "Offices")
 		Me.mnuOfficesReport.Form = EvvaDor.mdlShared.FormEnum.OfficesReport

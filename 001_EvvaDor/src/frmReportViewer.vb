@@ -1191,7 +1191,7 @@ Public Class frmReportViewer
 
                 AddValueColumnToDataTable(DataSets.DsFlats1.Q_Flats, "BState", "FlatStatus", _
                 New RealAndVisibleValues(1, "خالي", "Free"), _
-                New RealAndVisibleValues(1, "مؤجر", "Leased"))
+                New RealAndVisibleValues(2, "مؤجر", "Leased"))
 
                 Dim mReport As ReportClass
 
@@ -1229,7 +1229,7 @@ Public Class frmReportViewer
 
                 AddValueColumnToDataTable(DataSets.DsOffices1.Q_Offices, "BState", "OfficeStatus", _
                 New RealAndVisibleValues(1, "خالي", "Free"), _
-                New RealAndVisibleValues(1, "مؤجر", "Leased"))
+                New RealAndVisibleValues(2, "مؤجر", "Leased"))
 
                 Dim mReport As ReportClass
 
@@ -1266,7 +1266,7 @@ Public Class frmReportViewer
 
                 AddValueColumnToDataTable(DataSets.DsShops1.Q_Shops, "BState", "ShopStatus", _
                 New RealAndVisibleValues(1, "خالي", "Free"), _
-                New RealAndVisibleValues(1, "مؤجر", "Leased"))
+                New RealAndVisibleValues(2, "مؤجر", "Leased"))
 
                 Dim mReport As New ReportClass
                 If SLConstants.IsArabic Then
