@@ -1838,7 +1838,11 @@ Partial Public Class eComboBox
         ' Initializer, at construction.
         If Me.DropDownStyle <> ComboBoxStyle.DropDownList Then
             ' the edit part of the combo is taken as its first child window of class "EDIT".
-            lTextBoxHandle = SharedLibraryAPI.FindWindowEx(Me.Handle.ToInt32, 0, "EDIT", "")
+            Try
+                lTextBoxHandle = SharedLibraryAPI.FindWindowEx(Me.Handle.ToInt32, 0, "EDIT", "")
+            Catch ex As Exception
+                SharedLibraryShared.ErrorMessage(ex, True)
+            End Try
             Return lTextBoxHandle
         End If
     End Function

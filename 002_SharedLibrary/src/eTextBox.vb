@@ -998,9 +998,13 @@ Public Class eTextBox
         If Not IsNothing(btnCalendar) Then
             ' GWL_STYLE (-16). The bit set is WS_THICKFRAME (&H40000), which gives the label a
             ' raised frame. It is re-applied when RightToLeft changes.
-            Dim vStyle As Integer = SharedLibraryAPI.GetWindowLong(btnCalendar.Handle.ToInt32, -16)
-            vStyle = vStyle Or &H40000
-            SharedLibraryAPI.SetWindowLong(btnCalendar.Handle.ToInt32, -16, vStyle)
+            Try
+                Dim vStyle As Integer = SharedLibraryAPI.GetWindowLong(btnCalendar.Handle.ToInt32, -16)
+                vStyle = vStyle Or &H40000
+                SharedLibraryAPI.SetWindowLong(btnCalendar.Handle.ToInt32, -16, vStyle)
+            Catch ex As Exception
+                SharedLibraryShared.ErrorMessage(ex, True)
+            End Try
         End If
     End Sub
     Private Sub ManageCriteriaCreating()
