@@ -46,7 +46,7 @@ Public Module ProgramHarness
         Public FormAnswer As Func(Of Form, Boolean) = Function(pForm) False
         ' Past this time every open form is closed, so that a dialog nobody answers fails the test
         ' instead of hanging it.
-        Private ReadOnly gDeadline As Date = Date.Now.AddSeconds(60)
+        Public Deadline As Date = Date.Now.AddSeconds(60)
 
         Public Sub New()
             gTimer.Interval = 100
@@ -54,7 +54,7 @@ Public Module ProgramHarness
         End Sub
 
         Private Sub gTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles gTimer.Tick
-            If Date.Now > gDeadline Then
+            If Date.Now > Deadline Then
                 For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
                     lForm.DialogResult = DialogResult.Cancel
                     lForm.Close()

@@ -542,8 +542,12 @@ Public Class eDataGrid
         End Set
     End Property
 
+    ''' <summary>
+    ''' Mono's grid adds a style of its own for a new data source, so the generated style goes in
+    ''' through SetTableStyle(pTableStyle), which clears the styles first.
+    ''' </summary>
     Private Sub SetTableStyle()
-        Me.TableStyles.Add(gTableStyle)
+        SetTableStyle(gTableStyle)
     End Sub
 
     Private gCriteriaImageList As ImageList
@@ -1599,7 +1603,7 @@ Public Class eDataGrid
     End Function
 
     Private gRowHeaderRectangle As RectangleF
-    Private gRowHeaderFormat As StringFormat
+    Private gRowHeaderFormat As New StringFormat
     Private gXOrigin As Integer
     Private gYOrigin As Integer
 
