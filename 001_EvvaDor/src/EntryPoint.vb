@@ -20,6 +20,10 @@ Public Module EntryPoint
         Dim ManageWibu As Boolean = True
         Dim ConnectMainTables As Boolean = False
 
+        ' Mono without a locale (LANG=C) runs in the invariant culture, month first, while the date
+        ' boxes (DateBox) write the day first and read their text back through the culture.
+        If Globalization.CultureInfo.CurrentCulture.Name = "" Then Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+
         ' The splash is shown before the dongle check, and ManageSeekingForDongle hides it before
         ' showing its message box.
         ShowSplashScreen(True, IsEvaluationVersion)
