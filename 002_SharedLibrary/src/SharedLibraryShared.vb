@@ -1842,7 +1842,11 @@ Public Module SharedLibraryShared
     End Sub
 
     Public Sub UnLockLayout()
-        LockWindowUpdate(0)
+        Try
+            LockWindowUpdate(0)
+        Catch ex As Exception
+            ErrorMessage(ex)
+        End Try
     End Sub
 
     Public Sub SetRedraw(ByVal pControl As Control, ByVal pRedrawState As Boolean)
