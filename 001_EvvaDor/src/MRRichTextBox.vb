@@ -179,6 +179,15 @@ Public Class MRRichTextBox
         End If
     End Function
 
+    ''' <summary>
+    ''' Writes the text as RTF, as .NET's SaveFile(path) does. Mono's SaveFile(path) writes plain
+    ''' text, and its RTF writes each Arabic letter as \'6xx, which RTF readers do not take; here
+    ''' those letters are written as \uN? instead.
+    ''' </summary>
+    Public Overloads Sub SaveFile(ByVal pPath As String)
+        IO.File.WriteAllText(pPath, System.Text.RegularExpressions.Regex.Replace(Me.Rtf, "\\'(6[0-9A-F]{2})", Function(m) "\u" & Convert.ToInt32(m.Groups(1).Value, 16) & "?"), System.Text.Encoding.ASCII)
+    End Sub
+
     '==========================================================
     '==========================================================
     Public Function ReplaceText(ByVal pSearchFor As String, ByVal pReplaceBy As String) As Boolean
@@ -197,7 +206,8 @@ Public Class MRRichTextBox
                     ' Searching resumes after the inserted text, so text inside a replacement
                     ' is not matched again.
                     lIndex = lIndex + Len(pReplaceBy)
-                    lIndex = .Find(pSearchFor, lIndex, RichTextBoxFinds.WholeWord)
+                    ' No whole-word option: Mono's search never matches a "<Name>" token with it.
+                    lIndex = .Find(pSearchFor, lIndex, RichTextBoxFinds.None)
                 End While
             End With
 

@@ -120,8 +120,8 @@ Public Class frmAlienations
         ValidatePaths = True
 
         If MRConstants.AlienationFilesPath <> "" Then
-            ' PathIsDirectory returns 0 when the path is missing or is not a folder.
-            If PathIsDirectory(MRConstants.AlienationFilesPath) = 0 Then
+            ' The folder must exist (shlwapi's PathIsDirectory is absent under Mono).
+            If Not Directory.Exists(MRConstants.AlienationFilesPath) Then
                 MsgBoxEx("المسار الإفتراضي لحفظ ملفات التنازلات غير موجود, قد يكون نقل أو حُذِف أو تم تغيير اسمه, الرجاء تحديد مسار لملفات التنازلات", "The default path of alienation files does not exist, it might be moved, deleted or renamed. please specify a valid default path for the alienation files in the Options window", MsgBoxStyle.Exclamation)
                 Return cFailedValidation
             End If
@@ -274,20 +274,11 @@ Retry:
     End Sub
     Private Sub OpenAlienationFile(ByVal pAlienationFilePath As String)
         Try
-            Dim vActionResult As Int32
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-            ' The final 3 asks Windows to show the opened document maximized. ShellExecute returns
-            ' 2 for a missing file and 3 for a missing path. Other failure codes pass without a
-            ' message.
-            vActionResult = ShellExecute(0, "open", pAlienationFilePath, "", "", 3)
-            Select Case vActionResult
-                Case 2
-                    MsgBoxEx(SwitchStrings("لم يتم العثور على الملف", "File: ") + vbNewLine + _
-                     pAlienationFilePath + vbNewLine + SwitchStrings("قد يكون الملف المطلوب قد نقل أو غُيّر اسمه أو حذف", "was not found, it might be moved, renamed or deleted"), MsgBoxStyle.Exclamation)
-                Case 3
-                    MsgBoxEx("المسار المحدد للملف غير موجود", "Path not found", MsgBoxStyle.Exclamation)
-            End Select
+            ' shell32's ShellExecute is absent under Mono: the file opens with its associated
+            ' program through mdlShared.OpenRTFFile, which says so when the file is missing.
+            OpenRTFFile(pAlienationFilePath)
 
         Catch ex As Exception
             ErrorMessage(ex, True)
