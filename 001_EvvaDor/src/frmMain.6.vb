@@ -121,7 +121,11 @@ Partial Public Class frmMain
 		MyBase.OnPaint(e)
 		' Redraws the window's menu bar after each paint so menu changes made at run time are
 		' shown.
-		DrawMenuBar(Me.Handle.ToInt32)
+		Try
+			DrawMenuBar(Me.Handle.ToInt32)
+		Catch ex As Exception
+			ErrorMessage(ex)
+		End Try
 	End Sub
 
 	Private Sub PrepareMainMenuByDebugMode()

@@ -950,10 +950,12 @@ Public Module SharedLibraryShared
 
         If pException Is Nothing Then Exit Sub
 
+        ' Mono gives no TargetSite for a missing native library or entry point; reading it would
+        ' skip the whole line under On Error Resume Next and log an empty entry.
         lText = "Source : " & pException.Source & vbNewLine & _
                 "Type : " & pException.GetType().ToString & vbNewLine & _
                 "Description : " & pException.Message & vbNewLine & _
-                "Method : " & pException.TargetSite.Name & vbNewLine & _
+                "Method : " & If(pException.TargetSite Is Nothing, "", pException.TargetSite.Name) & vbNewLine & _
                 "Place : " & pException.StackTrace
 
         LogException(lText)
