@@ -313,6 +313,8 @@ Public Class frmDocuments
         End If
 
         AddAgentParameters(parameters, currentAgentID)
+        ' The agent's name also names the document file (CreateDocument).
+        gAgentName = SharedLibraryData.nvString(SharedLibraryData.DLookUp("SELECT NameA FROM RCON0AGN WHERE ID = " & SharedLibraryData.PrepareValue(currentAgentID)))
 
         Dim buildingRow As DataRow
         buildingRow = SharedLibraryData.DLookUpRow("SELECT NameA, RegCode, Area, Address, RCON0SIT_ID, TheView FROM RCON0BLD WHERE ID = " & SharedLibraryData.PrepareValue(currentBuildingID))

@@ -124,7 +124,7 @@ Public Class frmSpendDestinations
         Cancel = Not ValidateEntries()
     End Sub
 
-    Private Sub dbSpendDestination_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean)
+    Private Sub dbSpendDestination_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean) Handles dbSpendDestination.DataExceptionOccured
 
         Try
             Dim TableName As String
