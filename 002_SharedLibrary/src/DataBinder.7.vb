@@ -232,7 +232,11 @@ Partial Public Class DataBinder
         End If
     End Sub
 
-    Private Sub DataBinder_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ''' <summary>
+    ''' Mono loads the binder before its form counts as visible, when every panel reads hidden, so
+    ''' the panels are laid out again once the binder shows.
+    ''' </summary>
+    Private Sub DataBinder_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load, MyBase.VisibleChanged
         RepositionPanels()
     End Sub
 
