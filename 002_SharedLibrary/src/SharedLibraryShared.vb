@@ -1840,7 +1840,11 @@ Public Module SharedLibraryShared
 
     Public Sub LockLayout(ByVal pControl As Control)
         If IsNothing(pControl) Then Exit Sub
-        LockWindowUpdate(pControl.Handle.ToInt32)
+        Try
+            LockWindowUpdate(pControl.Handle.ToInt32)
+        Catch ex As Exception
+            ErrorMessage(ex)
+        End Try
     End Sub
 
     Public Sub UnLockLayout()
