@@ -288,9 +288,6 @@ Partial Public Class eForm
 
       ShowDialogCore = MyBase.ShowDialog()
 
-      ' The instance is disposed once the modal loop ends, so it cannot be shown again.
-      If Not Disposing Then Dispose()
-
    End Function
 
    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
