@@ -391,6 +391,7 @@ Public Class DataGridBinder
             gOleDataAdapter.SelectCommand.CommandText = SharedLibraryData.UpdateSqlClause(gOleDataAdapter.SelectCommand.CommandText, sCondition, SharedLibraryData.SqlClauseEnum.scWhere)
             gDataTable.Clear()
             gOleDataAdapter.Fill(gDataTable)
+            RefreshParentGridRows()
             RaiseEvent AfterLoadData(Me)
             Return True
         Catch ex As Exception
@@ -453,11 +454,21 @@ Public Class DataGridBinder
     Public Function LoadData() As Boolean
         Try
             gOleDataAdapter.Fill(gDataTable)
+            RefreshParentGridRows()
             Return True
         Catch ex As Exception
             SharedLibraryShared.ErrorMessage(ex, True)
         End Try
     End Function
+
+    ''' <summary>
+    ''' Mono's grid keeps its own list of rows and is not told of the rows a Fill adds while the
+    ''' table is in load mode (eDataGrid.SetDataSource); refreshing its list makes it read them.
+    ''' </summary>
+    Private Sub RefreshParentGridRows()
+        If gParentDataGrid Is Nothing OrElse gParentDataGrid.DataSource Is Nothing OrElse gParentDataGrid.BindingContext Is Nothing Then Return
+        CType(gParentDataGrid.BindingContext(gParentDataGrid.DataSource, gParentDataGrid.DataMember), CurrencyManager).Refresh()
+    End Sub
 
     ''' <summary>
     ''' Only OleDb and Sql exceptions are passed on. They come with the last operation type recorded
