@@ -996,6 +996,9 @@ Public Class frmAllReceive_Spend
     ''' stay enabled.
     ''' </summary>
     Private Sub SaveReceiveChangedRows()
+        ' The grid's pending edit of the current row (Mono's grid starts one on it) is ended first,
+        ' so a paid change made to that row is saved too.
+        Me.dgResults.BindingContext(dgResults.DataSource).EndCurrentEdit()
         Dim vOleAdapter As New OleDb.OleDbDataAdapter
         With vOleAdapter
             .UpdateCommand = New OleDb.OleDbCommand("UPDATE RDAT0RCV SET IsPaid = ? WHERE ID = ?", SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
@@ -1087,6 +1090,14 @@ Public Class frmAllReceive_Spend
             .DefaultValue = False
         End With
         pDataTable.Columns.Add(vNewColumn)
+        AddHandler pDataTable.ColumnChanging, AddressOf OnSelectionColumnChanging
+    End Sub
+    ''' <summary>
+    ''' Mono's grid writes DBNull into the current row's tick box when it leaves a cell whose state
+    ''' it has not read yet (after a reload); such a row stays unticked.
+    ''' </summary>
+    Private Sub OnSelectionColumnChanging(ByVal sender As Object, ByVal e As DataColumnChangeEventArgs)
+        If e.Column.ColumnName = cSelectionColumnName AndAlso IsDBNull(e.ProposedValue) Then e.ProposedValue = False
     End Sub
     Private Sub dgResults_AfterLoadData(ByVal sender As Object) Handles dgResults.AfterLoadData
 
