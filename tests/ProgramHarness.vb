@@ -68,7 +68,9 @@ Public Module ProgramHarness
                     gSeen.Add(lForm)
                     Messages.Add(lText)
                     Dim lAnswer As DialogResult = MessageAnswer(lText)
-                    If lAnswer = DialogResult.Yes AndAlso Not lForm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes) Then lAnswer = DialogResult.OK
+                    ' Mono's message box buttons carry no DialogResult; its buttons field tells a Yes from an OK.
+                    Dim lButtons As MessageBoxButtons = CType(lForm.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lForm), MessageBoxButtons)
+                    If lAnswer = DialogResult.Yes AndAlso lButtons <> MessageBoxButtons.YesNo AndAlso lButtons <> MessageBoxButtons.YesNoCancel Then lAnswer = DialogResult.OK
                     lForm.DialogResult = lAnswer
                 ElseIf FormAnswer(lForm) Then
                     gSeen.Add(lForm)

@@ -770,7 +770,9 @@ Public Class frmBuildingsTree
                         ' Floors and units default to No in the prompt; buildings and lands
                         ' default to Yes.
                         If MsgBoxEx("هل تريد بالتأكيد حذف هذا الدور؟", "Do you want to delete this floor?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
-                            If DeleteFloor(mNode.ID) Then tvwMain.Nodes.Remove(mNode)
+                            ' Mono's root collection removes only the nodes it holds itself, so the
+                            ' node removes itself from its building.
+                            If DeleteFloor(mNode.ID) Then mNode.Remove()
                         End If
                     Else
                         MsgBoxEx("هذا الدور يحوي عقارات, يجب حذفها أولاً", "This floor contains realities, delete them first", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
@@ -811,7 +813,9 @@ Public Class frmBuildingsTree
                     mSql = "DELETE FROM RCON0LVL WHERE RCON0BLD_ID  = " & PrepareValue(pNode.ID, SharedLibraryData.ConditionTargetEnum.ctMDB)
                     RunSql(SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, mSql)
                 End If
-                tvwMain.Nodes.Remove(pNode)
+                ' Mono's root collection removes only the nodes it holds itself; a unit sits under
+                ' its floor.
+                pNode.Remove()
                 If tvwMain.Nodes.Count = 0 Then ChangeEditToolBarBySelection(Nothing)
             Else
                 MsgBoxEx("هذا العقار له عقد أو أكثر, ينبغي حذف جميع العقود التابعة لهذا العقار أولاً (سواء أكانت مفتوحة أو مغلقة )", "This Realty has one or more contracts , you must delete them first", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
