@@ -51,10 +51,11 @@ Partial Public Class DataBinder
             If pCheckCurrentRow Then _
                 lPreChangePositionAction = PreChangePosition(gIsDirty)
 
-            ' Only ErrorOccured and WriteCanceled stop the insert; any other result goes
-            ' ahead.
+            ' ErrorOccured, WriteCanceled and InstantCommitFailed stop the insert, so a row that
+            ' could not be saved stays on screen (as MoveTo does); any other result goes ahead.
             If lPreChangePositionAction <> PreChangePositionActionEnum.ErrorOccured And
-             lPreChangePositionAction <> PreChangePositionActionEnum.WriteCanceled Then
+             lPreChangePositionAction <> PreChangePositionActionEnum.WriteCanceled And
+             lPreChangePositionAction <> PreChangePositionActionEnum.InstantCommitFailed Then
                 lNewRowView = gDataView.AddNew
 
                 'If no row has been fetched yet, get from db the indexes value
