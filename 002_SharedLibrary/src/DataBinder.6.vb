@@ -165,7 +165,7 @@ Partial Public Class DataBinder
                     "لا يمكن حفظ التعديلات على السجل الحالي لأن هناك أخطاء في بعض الإدخالات." & vbNewLine & _
                     "هل تريد ابقاء النافذة وتصحيح الأخطاء ؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight + _
                     MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRtlReading + _
-                    MsgBoxStyle.OkOnly, ApplicationTitle _
+                    MsgBoxStyle.OkOnly, ApplicationTitle.ToString() _
             )
     End Function
 
@@ -548,7 +548,7 @@ Partial Public Class DataBinder
             MsgBox( _
                 "Are you sure you want to undo all the changes you made?", _
             MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, _
-            ApplicationTitle _
+            ApplicationTitle.ToString() _
             )
         Else
             tResult = _
@@ -556,7 +556,7 @@ Partial Public Class DataBinder
                 "هل تريد بالتأكيد التراجع عن كل التغييرات التي أجريتها مؤخراً؟", _
                 MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + _
                 MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, _
-                ApplicationTitle _
+                ApplicationTitle.ToString() _
             )
         End If
 
