@@ -446,8 +446,9 @@ FROM RDAT0RCV AS R
     LEFT JOIN RCON0BLD AS U ON U.ID = coalesce(C.RCON0BLD_ID, R.RCON0BLD_ID)
     LEFT JOIN RCON0BLD AS P ON P.ID = U.RCON0BLD_ID;
 
--- Agent account: payments due (Debit) and receipts (Credit) (account statement report). Both
--- SELECTs take the missing side from an empty join rather than NULL, to keep the column types.
+-- Agent account: payments due (Debit) and paid receipts (Credit) (account statement report), as
+-- the payments report counts a payment paid by its receipt's IsPaid. Both SELECTs take the missing
+-- side from an empty join rather than NULL, to keep the column types.
 CREATE VIEW Q_AccStatment AS
 SELECT C.RCON0AGN_ID, Y.PayDate AS TransactionDate, Y.PayValue AS Debit, R.TheValue AS Credit,
     C.ContractNo || ' / ' || Y.PayNo AS Description
@@ -455,7 +456,7 @@ FROM RDAT0PAY AS Y INNER JOIN RDAT0CNT AS C ON C.ID = Y.RDAT0CNT_ID LEFT JOIN RD
 UNION ALL
 SELECT R.RCON0AGN_ID, R.BillDate, Y.PayValue, R.TheValue, R.Description
 FROM RDAT0RCV AS R LEFT JOIN RDAT0PAY AS Y ON 0
-WHERE R.IsRCV <> 0;
+WHERE R.IsRCV <> 0 AND R.IsPaid <> 0;
 
 -- Warning text parameters of a contract (frmWarnings) and the warning card (report).
 CREATE VIEW Q_Warning_Parameters AS

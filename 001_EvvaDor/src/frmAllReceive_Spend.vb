@@ -533,6 +533,9 @@ Public Class frmAllReceive_Spend
             If Me.dgResults.GridBinder.DataView.Count > 0 Then
                 Me.dgResults.CurrentRowIndex = 0
             End If
+            ' For Mono: its grid commits its untouched check box into the first row as it loads,
+            ' leaving that row in an edit (Selection null) that views miss; the loaded rows are reset.
+            Me.dgResults.GridBinder.DataTable.RejectChanges()
             If Me.gOpenMode <> OpenModesEnum.Spend Then
                 ' Shows PaymentType 1 as cash and 2 as check in a text column; its column style is
                 ' added once, and later reloads exit early.
