@@ -161,6 +161,10 @@ Partial Public Class frmEntry
         End Try
     End Function
 
+    Private Sub dbMain_BeforeUpdateRow(ByVal Row As System.Data.DataRowView, ByRef Cancel As Boolean) Handles dbMain.BeforeUpdateRow
+        Cancel = Not ValidateEntries()
+    End Sub
+
     ''' <summary>
     ''' Errors are routed by searching the exception message with a case-sensitive match.
     ''' "duplicate" is checked first, so a message holding both words gets the duplicate text,
