@@ -16,7 +16,8 @@ Public Class RealtyTests
         Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
         MRConstants.UserName = "Admin"
         MRConstants.IsAdmin = True
-        SharedLibrary.SLConstants.IsArabic = False
+        ' As EntryPoint.Main starts the library: English, no debug boxes.
+        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
         Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination) VALUES (?, ?, ?, ?, ?)", gOwnerID, 1, "Owner One", True, False)
     End Sub
 
@@ -158,6 +159,153 @@ Public Class RealtyTests
     Private Shared Sub PressKey(ByVal pForm As Form, ByVal pControl As String, ByVal pKey As Keys)
         Dim lHandler As Reflection.MethodInfo = pForm.GetType().GetMethod("Form_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         lHandler.Invoke(pForm, New Object() {FindControl(Of Control)(pForm, pControl), New KeyEventArgs(pKey)})
+    End Sub
+
+    <Fact>
+    Public Sub BuildingsAndFlatsForms_BinderAddsSavesRefusesAMissingFieldNavigatesUndoesAndDeletes()
+        Dim lSiteID As Guid = Guid.NewGuid()
+        Execute("INSERT INTO RCON0SIT (ID, NameA) VALUES (?, ?)", lSiteID, "North")
+        Using lDriver As New DialogDriver
+            ' Realties > Buildings: the list opens on a new row.
+            Dim lBuildings As New frmBuildings(BuildingTypeEnum.Building)
+            lBuildings.Show()
+            Dim lBinder As SharedLibrary.DataBinder = Member(Of SharedLibrary.DataBinder)(lBuildings, "dbBuilding")
+            Dim lName As SharedLibrary.eTextBox = FindControl(Of SharedLibrary.eTextBox)(lBuildings, "txtNameA")
+            Dim lFloors As SharedLibrary.eTextBox = FindControl(Of SharedLibrary.eTextBox)(lBuildings, "txtFloorNo")
+            lName.Value = "Tower A"
+            FindControl(Of SharedLibrary.eComboBox)(lBuildings, "cboRCON0OWN_ID").Value = gOwnerID
+            FindControl(Of SharedLibrary.eComboBox)(lBuildings, "BuildingSitesComboBox1").Value = lSiteID
+            lFloors.Text = "2"
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Dim lTowerA As Guid = CType(Lookup("SELECT ID FROM RCON0BLD WHERE NameA = 'Tower A' AND Code = '1'"), Guid)
+            Assert.Equal(lSiteID, Lookup("SELECT RCON0SIT_ID FROM RCON0BLD WHERE ID = " & PrepareValue(lTowerA)))
+            Assert.Equal(2, Lookup("SELECT COUNT(*) FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(lTowerA)))
+
+            ' A second one, first without floors: refused with a message, then saved.
+            Member(Of Button)(lBinder, "btnNew").PerformClick()
+            lName.Value = "Tower B"
+            FindControl(Of SharedLibrary.eComboBox)(lBuildings, "cboRCON0OWN_ID").Value = gOwnerID
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal({"Please enter floors count"}, lDriver.Messages)
+            Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE NameA = 'Tower B'"))
+            lFloors.Text = "1"
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal("2", Lookup("SELECT Code FROM RCON0BLD WHERE NameA = 'Tower B'"))
+
+            ' Navigate back and forth; an edit is undone; the second building is deleted with its floor.
+            Member(Of Button)(lBinder, "btnNavFirst").PerformClick()
+            Assert.Equal({"Tower A", "2"}, {lName.Text, lFloors.Text})
+            Member(Of Button)(lBinder, "btnNavNext").PerformClick()
+            Assert.Equal({"Tower B", "1"}, {lName.Text, lFloors.Text})
+            lName.Text = "Tower X"
+            Member(Of Button)(lBinder, "btnUndo").PerformClick()
+            Assert.Equal("Tower B", lName.Text)
+            Member(Of Button)(lBinder, "btnDelete").PerformClick()
+            Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE NameA = 'Tower B'"))
+            Assert.Equal(2, Lookup("SELECT COUNT(*) FROM RCON0LVL"))
+            Assert.Equal("Tower A", lName.Text)
+            lBuildings.Close()
+
+            ' Realties > Flats: a flat needs its building and floor.
+            Dim lFlats As New frmBuildings(BuildingTypeEnum.Flat)
+            lFlats.Show()
+            lBinder = Member(Of SharedLibrary.DataBinder)(lFlats, "dbBuilding")
+            FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboParentBuilding").Value = lTowerA
+            FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboRCON0OWN_ID").Value = gOwnerID
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal("Please specify the floor", lDriver.Messages.Last())
+            Dim lFloor1 As Guid = CType(Lookup("SELECT ID FROM RCON0LVL WHERE Lvl = 1"), Guid)
+            FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboFloor").Value = lFloor1
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal({lTowerA, lFloor1, "Flat 1"}, DlookupTable("SELECT RCON0BLD_ID, RCON0LVL_ID, NameA FROM RCON0BLD WHERE BType = 2").Rows(0).ItemArray)
+            lFlats.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Mono's own open-file dialog: the file name typed in its name box, then Open.
+    ''' </summary>
+    Private Shared Function ChooseFile(ByVal pForm As Form, ByVal pFileName As String) As Boolean
+        If Not pForm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then Return False
+        Dim lControls As New List(Of Control)
+        Dim lWalk As Action(Of Control) = Nothing
+        lWalk = Sub(pParent)
+                    For Each lChild As Control In pParent.Controls
+                        lControls.Add(lChild)
+                        lWalk(lChild)
+                    Next
+                End Sub
+        lWalk(pForm)
+        lControls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = pFileName
+        lControls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A click on a button of the picture's toolbar: a toggle button flips before the toolbar reports it.
+    ''' </summary>
+    Private Shared Sub PressButton(ByVal pPictures As PictureManager, ByVal pButton As String)
+        Dim lButton As ToolBarButton = Member(Of ToolBarButton)(pPictures, pButton)
+        If lButton.Style = ToolBarButtonStyle.ToggleButton Then lButton.Pushed = Not lButton.Pushed
+        Dim lHandler As Reflection.MethodInfo = GetType(PictureManager).GetMethod("tbMain_ButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        lHandler.Invoke(pPictures, New Object() {Nothing, New ToolBarButtonClickEventArgs(lButton)})
+    End Sub
+
+    <Fact>
+    Public Sub Pictures_BrowsedViewedAndStoredAsPathOrAsImageDataAsTheSettingSays()
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), "EvvaDorLand_" & Guid.NewGuid().ToString("N") & ".png")
+        Using lBitmap As New Drawing.Bitmap(120, 60)
+            lBitmap.Save(lFile, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim lViewed As New List(Of PictureBoxSizeMode)
+        Using lDriver As New DialogDriver
+            lDriver.FormAnswer = Function(pForm)
+                                     If ChooseFile(pForm, lFile) Then Return True
+                                     If Not TypeOf pForm Is frmImageViewer Then Return False
+                                     lViewed.Add(FindControl(Of PictureBox)(pForm, "picImage").SizeMode)
+                                     pForm.Close()
+                                     Return True
+                                 End Function
+
+            ' Realties > New Land, stored as a path (the setting's default).
+            MRConstants.ImageStorageType = ImageStorageTypesEnum.StorePath
+            Dim lCard As New frmBuildings(BuildingTypeEnum.Land, OpenBuildingsFormModesEnum.CardAddNew)
+            lCard.Show()
+            Dim lPictures As PictureManager = FindControl(Of PictureManager)(lCard, "PictureManager1")
+            PressButton(lPictures, "tbbBrowse")
+            Assert.Equal(New Drawing.Size(120, 60), lPictures.Image.Size)
+            PressButton(lPictures, "tbbView")
+            PressButton(lPictures, "tbbFitWidth")
+            PressButton(lPictures, "tbbView")
+            Assert.Equal(New PictureBoxSizeMode() {PictureBoxSizeMode.AutoSize, PictureBoxSizeMode.StretchImage}, lViewed.ToArray())
+            FillCard(lCard, "Field")
+            Dim lPictureID As Object = Lookup("SELECT Picture_ID FROM RCON0BLD WHERE BType = 7")
+            Assert.Equal({lFile, 1, 1}, DlookupTable("SELECT PicturePath, PictureStorageType, ViewMode FROM RCON0PPR WHERE ID = " & PrepareValue(lPictureID)).Rows(0).ItemArray)
+            Assert.True(IsVoid(Lookup("SELECT PictureData FROM RCON0PPR")))
+
+            ' Realties > Lands shows it again; stored again as image data once the setting says so.
+            MRConstants.ImageStorageType = ImageStorageTypesEnum.StoreImage
+            Dim lLands As New frmBuildings(BuildingTypeEnum.Land)
+            lLands.Show()
+            lPictures = FindControl(Of PictureManager)(lLands, "PictureManager1")
+            Assert.Equal({"Field", "120", "1"}, {FindControl(Of SharedLibrary.eTextBox)(lLands, "txtNameA").Text, CStr(lPictures.Image.Width), CStr(CInt(lPictures.ViewMode))})
+            PressButton(lPictures, "tbbActualSize")
+            PressButton(lPictures, "tbbBrowse")
+            lLands.Close()
+            Assert.Equal("Do you want to save changes ?", lDriver.Messages.Last())
+            Dim lStored As DataRow = DlookupTable("SELECT PictureData, PictureStorageType, ViewMode FROM RCON0PPR").Rows(0)
+            Assert.Equal({0, 0}, {lStored("PictureStorageType"), lStored("ViewMode")})
+            Using lImage As Drawing.Image = Drawing.Image.FromStream(New MemoryStream(CType(lStored("PictureData"), Byte())))
+                Assert.Equal(120, lImage.Width)
+            End Using
+
+            ' Cleared and saved: the picture row goes.
+            lLands = New frmBuildings(BuildingTypeEnum.Land)
+            lLands.Show()
+            PressButton(FindControl(Of PictureManager)(lLands, "PictureManager1"), "tbbEmpty")
+            lLands.Close()
+            Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0PPR"))
+        End Using
     End Sub
 
 End Class
