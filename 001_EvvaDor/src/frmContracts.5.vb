@@ -283,7 +283,8 @@ Partial Public Class frmContracts
         'Verifies ContractFilePath and ContractFileTemplate
         ValidatePaths = True
         If MRConstants.ContractFilesPath <> "" Then
-            If PathIsDirectory(MRConstants.ContractFilesPath) = False Then
+            ' The folder must exist (shlwapi's PathIsDirectory is absent under Mono).
+            If Not Directory.Exists(MRConstants.ContractFilesPath) Then
                 MsgBoxEx("المسار الإفتراضي لحفظ ملفات العقود غير موجود, قد يكون نقل أو تم تغيير اسمه أو حذف, " & _
                          "الرجاء تحديد مسار لملفات العقود", _
                          "You should specify the contract files path", vbExclamation)

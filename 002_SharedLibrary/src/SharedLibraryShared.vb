@@ -1930,7 +1930,12 @@ Public Module SharedLibraryShared
     End Function
 
     Public Function GetUserDefaultCultureInfo() As CultureInfo
-        Return New CultureInfo(GetUserDefaultLCID)
+        Try
+            Return New CultureInfo(GetUserDefaultLCID)
+        Catch ex As Exception
+            ' kernel32 is absent under Mono: Nothing then formats in the current culture.
+            ErrorMessage(ex)
+        End Try
     End Function
 
     ''' <summary>
