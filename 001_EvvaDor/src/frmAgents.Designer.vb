@@ -1146,7 +1146,6 @@ Partial Class frmAgents
         '
         Me.gidAgentPicture_ID.BackColor = System.Drawing.SystemColors.ControlDark
         Me.gidAgentPicture_ID.BoundColumnName = "Picture_ID"
-        Me.gidAgentPicture_ID.DataBinder = Me.dbAgents
         Me.gidAgentPicture_ID.Location = New System.Drawing.Point(144, 288)
         Me.gidAgentPicture_ID.Name = "gidAgentPicture_ID"
         Me.gidAgentPicture_ID.Size = New System.Drawing.Size(60, 20)
