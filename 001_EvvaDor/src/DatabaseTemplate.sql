@@ -397,7 +397,8 @@ SELECT Y.ID, Y.RDAT0CNT_ID, Y.PayNo, Y.PayValue, Y.PayDate, Y.FromDate, Y.ToDate
     coalesce(R.IsPaid, 0) AS IsPaid, R.ID AS RDAT0RCV_ID
 FROM RDAT0PAY AS Y LEFT JOIN RDAT0RCV AS R ON R.RDAT0PAY_ID = Y.ID;
 
--- Payments to make receipts for (frmGenerateReceive, frmGenerateReceiptsForPayments, GetDescription).
+-- Payments to make receipts for: none paid yet; an unpaid receipt, if any, is the one to replace
+-- (frmGenerateReceive, frmGenerateReceiptsForPayments, GetDescription).
 CREATE VIEW Q_Receipts AS
 SELECT Y.ID AS RDAT0PAY_ID, Y.PayNo, Y.PayDate, Y.PayValue, Y.FromDate, Y.ToDate,
     C.ID AS RDAT0CNT_ID, C.ContractNo, C.Type AS ContractType, C.RCON0AGN_ID, A.NameA AS AgentName,
@@ -408,7 +409,8 @@ FROM RDAT0PAY AS Y
     LEFT JOIN RDAT0RCV AS R ON R.RDAT0PAY_ID = Y.ID
     LEFT JOIN RCON0AGN AS A ON A.ID = C.RCON0AGN_ID
     LEFT JOIN RCON0BLD AS U ON U.ID = C.RCON0BLD_ID
-    LEFT JOIN RCON0BLD AS P ON P.ID = U.RCON0BLD_ID;
+    LEFT JOIN RCON0BLD AS P ON P.ID = U.RCON0BLD_ID
+WHERE coalesce(R.IsPaid, 0) = 0;
 
 -- Receipts and vouchers with the agent's name (frmLookupReceive_Spend, spend card report).
 CREATE VIEW QR_RDAT0RCV AS

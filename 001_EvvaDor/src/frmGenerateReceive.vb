@@ -6,7 +6,8 @@ Imports SharedLibrary.SharedLibraryData
 Partial Public Class frmGenerateReceive
     Inherits eForm
 
-    Private gBaseSelectStatment As String = "SELECT * FROM Q_Receipts"
+    ' Due payments with no receipt yet, so generating twice gives no payment a second receipt.
+    Private gBaseSelectStatment As String = "SELECT * FROM Q_Receipts WHERE RDAT0RCV_ID IS NULL"
     Private gSelectStatment As String
 
     Private Const cInsertStatment As String = _

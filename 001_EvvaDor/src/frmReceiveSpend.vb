@@ -293,7 +293,7 @@ Public Class frmReceiveSpend
         ' gives ShowCheckPanel the alternating calls it needs.
         ShowCheckPanel(rdbCheck.Checked)
     End Sub
-    Private Sub dbReceive_SearchRequested(ByVal sender As System.Object, ByRef Filter As String, ByRef KeyValue As System.Guid)
+    Private Sub dbReceive_SearchRequested(ByVal sender As System.Object, ByRef Filter As String, ByRef KeyValue As System.Guid) Handles dbMain.SearchRequested
         If Not dbMain.IsDirty Then
             LookupReceive(Filter, KeyValue)
         Else
@@ -322,7 +322,7 @@ Public Class frmReceiveSpend
             ErrorMessage(ex, True)
         End Try
     End Sub
-    Private Sub dbReceive_BeforeDeleteRow(ByVal Row As System.Data.DataRowView, ByRef Cancel As Boolean)
+    Private Sub dbReceive_BeforeDeleteRow(ByVal Row As System.Data.DataRowView, ByRef Cancel As Boolean) Handles dbMain.BeforeDeleteRow
         If MsgBoxEx("هل تريد بالتأكيد حذف هذا الوصل؟", "Are you sure you want to delete this receipt?", 308) = MsgBoxResult.No Then
             Cancel = True
         End If
@@ -356,8 +356,8 @@ Public Class frmReceiveSpend
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If ValidateEntries() Then
-            dbMain.CommitChanges()
-            Close()
+            ' A failed save (e.g. a duplicate number) keeps the card open.
+            If dbMain.CommitChanges() Then Close()
         Else
             DialogResult = DialogResult.None
         End If
@@ -613,7 +613,7 @@ Public Class frmReceiveSpend
     End Sub
 #End Region
 #Region " Errors handling "
-    Private Sub dbReceive_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean)
+    Private Sub dbReceive_DataExceptionOccured(ByVal DataException As System.Exception, ByVal DataOperation As SharedLibrary.SharedLibraryData.DataOperationsEnum, ByRef ShowDefaultMessage As Boolean) Handles dbMain.DataExceptionOccured
         Try
             ' A uniqueness violation is reported as a duplicate bill number for this agent, and
             ' the focus returns to txtBillNo.
