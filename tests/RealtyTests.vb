@@ -10,6 +10,7 @@ Imports SharedLibrary.SharedLibraryData
 Public Class RealtyTests
 
     Private ReadOnly gOwnerID As Guid = Guid.NewGuid()
+    Private gDialogShownAt As Date
 
     Public Sub New()
         MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
@@ -225,8 +226,13 @@ Public Class RealtyTests
     ''' <summary>
     ''' Mono's own open-file dialog: the file name typed in its name box, then Open.
     ''' </summary>
-    Private Shared Function ChooseFile(ByVal pForm As Form, ByVal pFileName As String) As Boolean
+    Private Function ChooseFile(ByVal pForm As Form, ByVal pFileName As String) As Boolean
         If Not pForm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then Return False
+        ' As a person would, the dialog is given time to list its folder first: its listing thread
+        ' reports to the dialog, which must still be open then.
+        If gDialogShownAt = Date.MinValue Then gDialogShownAt = Date.Now
+        If Date.Now < gDialogShownAt.AddSeconds(1.5) Then Return False
+        gDialogShownAt = Date.MinValue
         Dim lControls As New List(Of Control)
         Dim lWalk As Action(Of Control) = Nothing
         lWalk = Sub(pParent)
@@ -305,6 +311,43 @@ Public Class RealtyTests
             PressButton(FindControl(Of PictureManager)(lLands, "PictureManager1"), "tbbEmpty")
             lLands.Close()
             Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0PPR"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatsForm_SearchFiltersTheBinderByTheLookupsCriteriaAndGoesToTheChosenFlat()
+        Dim lTower As Guid = Guid.NewGuid()
+        Dim lFloor As Guid = Guid.NewGuid()
+        Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID) VALUES (?, ?, ?, ?, ?, ?)", lTower, "1", "Tower A", 1, 1, gOwnerID)
+        Execute("INSERT INTO RCON0LVL (ID, RCON0BLD_ID, Lvl, NameA) VALUES (?, ?, ?, ?)", lFloor, lTower, 1, "floor 1")
+        For Each lFlat As Object() In {New Object() {"1", "Flat 1", 100}, New Object() {"2", "Flat 2", 500}, New Object() {"3", "Flat 3", 900}}
+            Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID, RCON0BLD_ID, RCON0LVL_ID, BValue) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", Guid.NewGuid(), lFlat(0), lFlat(1), 2, 1, gOwnerID, lTower, lFloor, lFlat(2))
+        Next
+        Dim lFound As Integer
+        Using lDriver As New DialogDriver
+            ' The lookup: values from 300 up, shown, the second row of the result chosen.
+            lDriver.FormAnswer = Function(pForm)
+                                     If pForm.GetType().Name <> "frmLookupBuildings" Then Return False
+                                     FindControl(Of SharedLibrary.eTextBox)(pForm, "txtFromValue").Text = "300"
+                                     FindControl(Of Button)(pForm, "btnShow").PerformClick()
+                                     Dim lResults As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(pForm, "dgResults")
+                                     lFound = lResults.GridBinder.DataView.Count
+                                     lResults.Select(1)
+                                     FindControl(Of Button)(pForm, "btnOK").PerformClick()
+                                     Return True
+                                 End Function
+            Dim lFlats As New frmBuildings(BuildingTypeEnum.Flat)
+            lFlats.Show()
+            Dim lBinder As SharedLibrary.DataBinder = Member(Of SharedLibrary.DataBinder)(lFlats, "dbBuilding")
+            Member(Of Button)(lBinder, "btnSearch").PerformClick()
+            Assert.Equal(2, lFound)
+            Assert.Equal({"Flat 3", "2"}, {FindControl(Of SharedLibrary.eTextBox)(lFlats, "txtNameA").Text, Member(Of Label)(lBinder, "lblPosition").Text})
+            Assert.False(Member(Of Button)(lBinder, "btnNew").Enabled)
+
+            ' Pressed again, the search lets every flat show.
+            Member(Of Button)(lBinder, "btnSearch").PerformClick()
+            Assert.Equal("3", Member(Of Label)(lBinder, "lblPosition").Text)
+            lFlats.Close()
         End Using
     End Sub
 

@@ -580,7 +580,7 @@ Partial Public Class DataBinder
 
     Private Sub ManageSearch()
         Dim tOldFilter As String
-        Dim tNewKeyValue As Object
+        Dim tNewKeyValue As Guid
         Try
             ' The button toggles: with a filter active, a click clears it. Otherwise the
             ' handler may set a filter through the ByRef argument.
@@ -589,9 +589,10 @@ Partial Public Class DataBinder
                 ClearRowFilter()
                 SetSearchButtonImage(False)
             Else
-                ' create a new instance of the Guid as reference to pass it in ByRef mode
+                ' The key is passed as a Guid variable so the handler's ByRef value comes back; a
+                ' converted expression would pass a copy and lose it.
                 tOldFilter = gFilter
-                SearchRequestedEventRaiser(gFilter, CType(tNewKeyValue, System.Guid))
+                SearchRequestedEventRaiser(gFilter, tNewKeyValue)
                 If gFilter <> tOldFilter Then
                     If gFilter <> "" Then
                         ' A filter the view rejects is dropped entirely, so the view is never
