@@ -351,4 +351,36 @@ Public Class RealtyTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Tree_AFloorAddedBelowOrAboveShiftsOnlyItsOwnBuildingsFloors()
+        Dim lTowerA As Guid = Guid.NewGuid()
+        Dim lTowerB As Guid = Guid.NewGuid()
+        For Each lTower As Object() In {New Object() {lTowerA, "1", "Tower A"}, New Object() {lTowerB, "2", "Tower B"}}
+            Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID) VALUES (?, ?, ?, ?, ?, ?)", lTower(0), lTower(1), lTower(2), 1, 1, gOwnerID)
+            For lLevel As Integer = 0 To 2
+                Execute("INSERT INTO RCON0LVL (RCON0BLD_ID, Lvl, NameA) VALUES (?, ?, ?)", lTower(0), lLevel, lTower(2) & " " & lLevel)
+            Next
+        Next
+        Dim lTree As New frmBuildingsTree
+        lTree.Show()
+        Dim lTreeView As TreeView = FindControl(Of TreeView)(lTree, "tvwMain")
+        Using lDriver As New DialogDriver
+            lDriver.FormAnswer = Function(pForm) Rename(pForm, "Mezzanine " & lTreeView.SelectedNode.Text)
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "Tower A 1")
+            Click(lTree, "mnuAddLevelBelow")
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "Tower A 2")
+            Click(lTree, "mnuAddLevelAbove")
+        End Using
+        ' Tower A: the new floor below floor 1 takes the ground level and pushes the ground floor
+        ' down; the one above floor 2 goes on top. Tower B keeps its levels.
+        Assert.Equal("-1:Tower A 0 0:Mezzanine Tower A 1 1:Tower A 1 2:Tower A 2 3:Mezzanine Tower A 2", Levels(lTowerA))
+        Assert.Equal("0:Tower B 0 1:Tower B 1 2:Tower B 2", Levels(lTowerB))
+        Assert.Equal({"Mezzanine Tower A 2", "Tower A 2", "Tower A 1", "Mezzanine Tower A 1", "Tower A 0"}, Node(lTreeView, "Tower A").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        lTree.Close()
+    End Sub
+
+    Private Shared Function Levels(ByVal pBuildingID As Guid) As String
+        Return String.Join(" ", DlookupTable("SELECT Lvl, NameA FROM RCON0LVL WHERE RCON0BLD_ID = " & PrepareValue(pBuildingID) & " ORDER BY Lvl").Rows.Cast(Of DataRow).Select(Function(r) r("Lvl") & ":" & r("NameA")))
+    End Function
+
 End Class

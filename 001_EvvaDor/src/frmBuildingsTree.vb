@@ -1436,11 +1436,12 @@ Public Class frmBuildingsTree
 
     Private Function InsertNewLevel(ByVal pLevelName As String, ByVal pBuildingID As Guid, ByVal pLevel As Integer) As Guid
         Try
-            ' Existing floors are pushed away from zero to open a gap at pLevel. For a positive
-            ' level, every Lvl at or above it moves up by one. Otherwise, zero included, every Lvl
-            ' at or below it moves down by one. Example: adding above a floor with Lvl 2 gives
-            ' pLevel 3, floors 3 and 4 become 4 and 5, and the new floor takes 3.
-            Dim mSql As String = "UPDATE RCON0LVL SET Lvl = Lvl @Operator1@ 1 WHERE Lvl @Operator2@ " & pLevel
+            ' The building's existing floors are pushed away from zero to open a gap at pLevel;
+            ' other buildings' floors stay where they are. For a positive level, every Lvl at or
+            ' above it moves up by one. Otherwise, zero included, every Lvl at or below it moves
+            ' down by one. Example: adding above a floor with Lvl 2 gives pLevel 3, floors 3 and 4
+            ' become 4 and 5, and the new floor takes 3.
+            Dim mSql As String = "UPDATE RCON0LVL SET Lvl = Lvl @Operator1@ 1 WHERE Lvl @Operator2@ " & pLevel & " AND RCON0BLD_ID = " & PrepareValue(pBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB)
             Dim mSign1 As String
             Dim mSign2 As String
             If pLevel > 0 Then
