@@ -41,7 +41,8 @@ Public Class frmDocuments
 
         gDocumentTypeID = pDocumentTypeID
         gDocumentTypeName = SharedLibraryData.DLookUp("SELECT NameA FROM RCON0DTP WHERE ID = " & SharedLibraryData.PrepareValue(gDocumentTypeID))
-        Me.Text = gDocumentTypeName
+        ' The title is kept in Caption, which eForm writes back into Text when the direction changes.
+        Me.Caption = New DualStrings(gDocumentTypeName)
 
         PrepairAdditionalFieldsTable()
 
