@@ -496,8 +496,8 @@ Partial Public Class frmContracts
   Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
     ' Invalid entries keep the form open; DialogResult None stops a dialog from closing.
     If ValidateEntries() Then
-      dbContracts.CommitChanges()
-      Me.Close()
+      ' A failed save (e.g. a duplicate contract number) keeps the card open.
+      If dbContracts.CommitChanges() Then Me.Close() Else Me.DialogResult = Windows.Forms.DialogResult.None
     Else
       Me.DialogResult = Windows.Forms.DialogResult.None
     End If
