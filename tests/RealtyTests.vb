@@ -71,7 +71,7 @@ Public Class RealtyTests
     End Sub
 
     <Fact>
-    Public Sub Tree_AddsABuildingAFlatAndAFloorRenamesFindsOpensAContractDeletesAndKeepsItsPlace()
+    Public Sub Tree_AddsABuildingAFlatAndAFloorRenamesFindsEditsRefreshesOpensAContractDeletesAndKeepsItsPlace()
         Dim lTree As New frmBuildingsTree
         lTree.Show()
         Dim lTreeView As TreeView = FindControl(Of TreeView)(lTree, "tvwMain")
@@ -119,6 +119,19 @@ Public Class RealtyTests
             PressKey(lTree, "txtSearch", Keys.F3)
             Assert.Equal("Flat Blue", lTreeView.SelectedNode.Text)
 
+            ' Its card renames it again; a land added elsewhere shows after a refresh, the flat
+            ' still selected.
+            lAnswers.Enqueue(Function(pForm)
+                                 FillCard(pForm, "Flat Green")
+                                 Return True
+                             End Function)
+            Click(lTree, "mnuCard")
+            Assert.Equal("Flat Green", Lookup("SELECT NameA FROM RCON0BLD WHERE ID = " & PrepareValue(lFlatID)))
+            Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID) VALUES (?, ?, ?, ?, ?, ?)", Guid.NewGuid(), "1", "Field", 7, 1, gOwnerID)
+            Click(lTree, "mnuRefresh")
+            Assert.Equal({"Field", "Tower A"}, lTreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+            Assert.Equal("Flat Green", lTreeView.SelectedNode.Text)
+
             ' Its contract item opens a new lease for this flat.
             lAnswers.Enqueue(Function(pForm)
                                  lContractUnit = FindControl(Of RealtyBrowser)(pForm, "rbMain").BuildingID
@@ -132,7 +145,7 @@ Public Class RealtyTests
             lTreeView.SelectedNode = Node(lTreeView, "Tower A")
             Click(lTree, "mnuDelete")
             Assert.Contains(lDriver.Messages, Function(pText) pText = "This building contains realities, you must delete them first")
-            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "floor 1", "Flat Blue")
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "floor 1", "Flat Green")
             Click(lTree, "mnuDelete")
             Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE ID = " & PrepareValue(lFlatID)))
             Assert.Empty(Node(lTreeView, "Tower A", "floor 1").Nodes.Cast(Of TreeNode))
@@ -163,7 +176,7 @@ Public Class RealtyTests
     End Sub
 
     <Fact>
-    Public Sub BuildingsAndFlatsForms_BinderAddsSavesRefusesAMissingFieldNavigatesUndoesAndDeletes()
+    Public Sub BuildingsAndFlatsForms_BinderAddsSavesRefusesAMissingFieldAndADuplicateNavigatesUndoesAndDeletes()
         Dim lSiteID As Guid = Guid.NewGuid()
         Execute("INSERT INTO RCON0SIT (ID, NameA) VALUES (?, ?)", lSiteID, "North")
         Using lDriver As New DialogDriver
@@ -211,6 +224,7 @@ Public Class RealtyTests
             Dim lFlats As New frmBuildings(BuildingTypeEnum.Flat)
             lFlats.Show()
             lBinder = Member(Of SharedLibrary.DataBinder)(lFlats, "dbBuilding")
+            FindControl(Of SharedLibrary.eTextBox)(lFlats, "txtArea").Text = "80"
             FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboParentBuilding").Value = lTowerA
             FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboRCON0OWN_ID").Value = gOwnerID
             Member(Of Button)(lBinder, "btnCommit").PerformClick()
@@ -219,6 +233,16 @@ Public Class RealtyTests
             FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboFloor").Value = lFloor1
             Member(Of Button)(lBinder, "btnCommit").PerformClick()
             Assert.Equal({lTowerA, lFloor1, "Flat 1"}, DlookupTable("SELECT RCON0BLD_ID, RCON0LVL_ID, NameA FROM RCON0BLD WHERE BType = 2").Rows(0).ItemArray)
+
+            ' Another flat given the first one's code gets its name too: refused as a duplicate.
+            Member(Of Button)(lBinder, "btnNew").PerformClick()
+            FindControl(Of SharedLibrary.eTextBox)(lFlats, "txtCode").Value = "1"
+            FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboParentBuilding").Value = lTowerA
+            FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboFloor").Value = lFloor1
+            FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboRCON0OWN_ID").Value = gOwnerID
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal("There is already a Realty eith the same code and name", lDriver.Messages.Last())
+            Assert.Equal(1, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE BType = 2"))
             lFlats.Close()
         End Using
     End Sub
