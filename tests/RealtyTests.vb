@@ -234,6 +234,14 @@ Public Class RealtyTests
             Member(Of Button)(lBinder, "btnCommit").PerformClick()
             Assert.Equal({lTowerA, lFloor1, "Flat 1"}, DlookupTable("SELECT RCON0BLD_ID, RCON0LVL_ID, NameA FROM RCON0BLD WHERE BType = 2").Rows(0).ItemArray)
 
+            ' Read again, it shows its floor, and an edit saves without asking for the floor.
+            Member(Of Button)(lBinder, "btnNavFirst").PerformClick()
+            Assert.Equal(lFloor1, FindControl(Of SharedLibrary.eComboBox)(lFlats, "cboFloor").Value)
+            FindControl(Of SharedLibrary.eTextBox)(lFlats, "txtArea").Value = "95"
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal(95.0, Lookup("SELECT Area FROM RCON0BLD WHERE BType = 2"))
+            Assert.Equal(2, lDriver.Messages.Count)
+
             ' Another flat given the first one's code gets its name too: refused as a duplicate.
             Member(Of Button)(lBinder, "btnNew").PerformClick()
             FindControl(Of SharedLibrary.eTextBox)(lFlats, "txtCode").Value = "1"

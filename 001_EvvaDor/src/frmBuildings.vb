@@ -633,18 +633,14 @@ Public Class frmBuildings
     End Sub
 
     ''' <summary>
-    ''' In Normal mode, gBuildingRow follows the current record and the floor list follows its
-    ''' parent.
+    ''' In Normal mode, gBuildingRow follows the current record. The floor list already follows
+    ''' the row's parent (cboParentBuilding_SelectedIndexChanged runs while the binder reads the
+    ''' row, before the floor), so it is not refilled here: a refill clears the row's floor and
+    ''' every later save of the unit asked for its floor again.
     ''' </summary>
     Private Sub dbBuilding_Current(ByVal Row As System.Data.DataRowView) Handles dbBuilding.Current
         If Me.gOpenMode = OpenBuildingsFormModesEnum.Normal Then
             gBuildingRow = Row.Row
-            'Fill the floors combo.
-            If Me.gBuildingType <> BuildingTypeEnum.Building Then
-                If Me.cboParentBuilding.SelectedIndex > -1 Then
-                    Me.FillFloorsCombo()
-                End If
-            End If
         Else
             ' In card modes, loading the row alone must not count as an edit.
             Me.dbBuilding.SetDirty(False)
