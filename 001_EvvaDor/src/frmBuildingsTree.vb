@@ -247,7 +247,7 @@ Public Class frmBuildingsTree
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' btnOK carries DialogResult.OK. Setting None here keeps the dialog open when the
         ' selection is refused.
-        If Not ValidateSelection() Then Me.DialogResult = DialogResult.None
+        If Not ValidateSelection() Then Me.DialogResult = DialogResult.None Else gSelectedNode = CType(tvwMain.SelectedNode, BuildingTreeNode)
     End Sub
 
 #Region "Call Cards"
@@ -1073,8 +1073,8 @@ Public Class frmBuildingsTree
         Try
             'Form used in Cards ( Not the Main Form )
             If MyBase.ShowDialog = DialogResult.OK Then
-                'Selected Building
-                Return CType(tvwMain.SelectedNode, BuildingTreeNode).ID
+                ' The node kept on OK: Mono clears the tree's selection when the dialog closes.
+                Return gSelectedNode.ID
             End If
         Catch ex As Exception
             ErrorMessage(ex, True)
