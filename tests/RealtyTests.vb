@@ -356,10 +356,12 @@ Public Class RealtyTests
             Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID, RCON0BLD_ID, RCON0LVL_ID, BValue) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", Guid.NewGuid(), lFlat(0), lFlat(1), 2, 1, gOwnerID, lTower, lFloor, lFlat(2))
         Next
         Dim lFound As Integer
+        Dim lUnitLabel As String
         Using lDriver As New DialogDriver
             ' The lookup: values from 300 up, shown, the second row of the result chosen.
             lDriver.FormAnswer = Function(pForm)
                                      If pForm.GetType().Name <> "frmLookupBuildings" Then Return False
+                                     lUnitLabel = FindControl(Of Control)(pForm, "lblUnitName").Text
                                      FindControl(Of SharedLibrary.eTextBox)(pForm, "txtFromValue").Text = "300"
                                      FindControl(Of Button)(pForm, "btnShow").PerformClick()
                                      Dim lResults As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(pForm, "dgResults")
@@ -372,7 +374,7 @@ Public Class RealtyTests
             lFlats.Show()
             Dim lBinder As SharedLibrary.DataBinder = Member(Of SharedLibrary.DataBinder)(lFlats, "dbBuilding")
             Member(Of Button)(lBinder, "btnSearch").PerformClick()
-            Assert.Equal(2, lFound)
+            Assert.Equal({"Flat", "2"}, {lUnitLabel, CStr(lFound)})
             Assert.Equal({"Flat 3", "2"}, {FindControl(Of SharedLibrary.eTextBox)(lFlats, "txtNameA").Text, Member(Of Label)(lBinder, "lblPosition").Text})
             Assert.False(Member(Of Button)(lBinder, "btnNew").Enabled)
 

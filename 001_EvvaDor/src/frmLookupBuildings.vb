@@ -243,7 +243,7 @@ Partial Class frmLookupBuildings
                     ' left.
                     pnlBuilding.Top = pnlUnit.Top
                     grbBuildingState.Hide()
-                    Me.Text = SwitchStrings("اختيار أبنية", "Building")
+                    Me.Caption = New DualStrings("اختيار أبنية", "Building")
                     cboBuildingName.CriteriaColumnName = "ID"
 
                 Case BuildingTypeEnum.Land
@@ -251,24 +251,24 @@ Partial Class frmLookupBuildings
                     pnlUnit.Hide()
                     pnlBuilding.Top = pnlUnit.Top
                     grbBuildingState.Hide()
-                    Me.Text = SwitchStrings("اختيار أراضي", "Lands")
+                    Me.Caption = New DualStrings("اختيار أراضي", "Lands")
                     cboBuildingName.CriteriaColumnName = "ID"
 
                 Case BuildingTypeEnum.Flat
                     gBaseSelectStatment = "SELECT * FROM Q_Flats"
-                    lblUnitName.Text = SwitchStrings("الشقة", "Flat")
+                    lblUnitName.Caption = New DualStrings("الشقة", "Flat")
                     pnlBuilding.Hide()
-                    Me.Text = SwitchStrings("اختيار شقق", "Flats")
+                    Me.Caption = New DualStrings("اختيار شقق", "Flats")
                 Case BuildingTypeEnum.Shop
                     gBaseSelectStatment = "SELECT * FROM Q_Shops"
-                    lblUnitName.Text = SwitchStrings("المحل", "Shop")
+                    lblUnitName.Caption = New DualStrings("المحل", "Shop")
                     pnlBuilding.Hide()
-                    Me.Text = SwitchStrings("اختيار محلات", "Shops")
+                    Me.Caption = New DualStrings("اختيار محلات", "Shops")
                 Case BuildingTypeEnum.Office
                     gBaseSelectStatment = "SELECT * FROM Q_Offices"
-                    lblUnitName.Text = SwitchStrings("المكتب", "Office")
+                    lblUnitName.Caption = New DualStrings("المكتب", "Office")
                     pnlBuilding.Hide()
-                    Me.Text = SwitchStrings("اختيار مكاتب", "Offices")
+                    Me.Caption = New DualStrings("اختيار مكاتب", "Offices")
             End Select
 
             ' Flats, shops and offices pick their parent from Q_Buildings. Only lands list from
