@@ -251,7 +251,10 @@ Public Class RealtyTests
             Member(Of Button)(lBinder, "btnCommit").PerformClick()
             Assert.Equal("There is already a Realty eith the same code and name", lDriver.Messages.Last())
             Assert.Equal(1, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE BType = 2"))
+            ' Closed without saving the refused flat.
+            lDriver.MessageAnswer = Function(pText) If(pText = "Do you want to save changes ?", DialogResult.No, DialogResult.Yes)
             lFlats.Close()
+            Assert.False(lFlats.Visible)
         End Using
     End Sub
 
