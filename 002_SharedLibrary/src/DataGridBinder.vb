@@ -467,6 +467,9 @@ Public Class DataGridBinder
     ''' </summary>
     Private Sub RefreshParentGridRows()
         If gParentDataGrid Is Nothing OrElse gParentDataGrid.DataSource Is Nothing OrElse gParentDataGrid.BindingContext Is Nothing Then Return
+        ' Mono's grid refuses to move to a row before it has a window (e.g. on a hidden tab page) and
+        ' then keeps its old rows; reading Handle creates the window.
+        If Not gParentDataGrid.IsHandleCreated Then Dim lHandle As IntPtr = gParentDataGrid.Handle
         CType(gParentDataGrid.BindingContext(gParentDataGrid.DataSource, gParentDataGrid.DataMember), CurrencyManager).Refresh()
     End Sub
 
