@@ -109,28 +109,27 @@ Public Class RealtyTests
             Assert.Equal(3, Lookup("SELECT Lvl FROM RCON0LVL WHERE NameA = 'Roof'"))
             Assert.Equal("Roof", Node(lTreeView, "Tower A").Nodes(0).Text)
 
-            ' Rename the flat, then find it from the search box (F3).
-            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "floor 1", "Flat 1")
-            lAnswers.Enqueue(Function(pForm) Rename(pForm, "Flat Blue"))
+            ' Floor 1 renamed; the flat renamed through its card, then found from the search
+            ' box (F3); a land added elsewhere shows after a refresh, the flat still selected.
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "floor 1")
+            lAnswers.Enqueue(Function(pForm) Rename(pForm, "First floor"))
             Click(lTree, "mnuRename")
+            Assert.Equal("First floor", Lookup("SELECT NameA FROM RCON0LVL WHERE ID = " & PrepareValue(Lookup("SELECT RCON0LVL_ID FROM RCON0BLD WHERE ID = " & PrepareValue(lFlatID)))))
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "First floor", "Flat 1")
+            lAnswers.Enqueue(Function(pForm)
+                                 FillCard(pForm, "Flat Blue")
+                                 Return True
+                             End Function)
+            Click(lTree, "mnuCard")
             Assert.Equal("Flat Blue", Lookup("SELECT NameA FROM RCON0BLD WHERE ID = " & PrepareValue(lFlatID)))
             lTreeView.SelectedNode = Nothing
             FindControl(Of TextBox)(lTree, "txtSearch").Text = "blue"
             PressKey(lTree, "txtSearch", Keys.F3)
             Assert.Equal("Flat Blue", lTreeView.SelectedNode.Text)
-
-            ' Its card renames it again; a land added elsewhere shows after a refresh, the flat
-            ' still selected.
-            lAnswers.Enqueue(Function(pForm)
-                                 FillCard(pForm, "Flat Green")
-                                 Return True
-                             End Function)
-            Click(lTree, "mnuCard")
-            Assert.Equal("Flat Green", Lookup("SELECT NameA FROM RCON0BLD WHERE ID = " & PrepareValue(lFlatID)))
             Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID) VALUES (?, ?, ?, ?, ?, ?)", Guid.NewGuid(), "1", "Field", 7, 1, gOwnerID)
             Click(lTree, "mnuRefresh")
             Assert.Equal({"Field", "Tower A"}, lTreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
-            Assert.Equal("Flat Green", lTreeView.SelectedNode.Text)
+            Assert.Equal("Flat Blue", lTreeView.SelectedNode.Text)
 
             ' Its contract item opens a new lease for this flat.
             lAnswers.Enqueue(Function(pForm)
@@ -145,10 +144,10 @@ Public Class RealtyTests
             lTreeView.SelectedNode = Node(lTreeView, "Tower A")
             Click(lTree, "mnuDelete")
             Assert.Contains(lDriver.Messages, Function(pText) pText = "This building contains realities, you must delete them first")
-            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "floor 1", "Flat Green")
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "First floor", "Flat Blue")
             Click(lTree, "mnuDelete")
             Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE ID = " & PrepareValue(lFlatID)))
-            Assert.Empty(Node(lTreeView, "Tower A", "floor 1").Nodes.Cast(Of TreeNode))
+            Assert.Empty(Node(lTreeView, "Tower A", "First floor").Nodes.Cast(Of TreeNode))
         End Using
 
         ' The window comes back where it was left.
