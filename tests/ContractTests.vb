@@ -1,0 +1,202 @@
+Imports System.Windows.Forms
+Imports EvvaDor
+Imports SharedLibrary.SharedLibraryData
+
+''' <summary>
+''' Contracts, payments and receipts: frmContracts with frmPaymentsDistribution and
+''' frmGenerateReceiptsForPayments, frmGenerateReceive and frmReceiveSpend, on a fresh database
+''' connected the way the program connects, logged in as the administrator, with a landlord, three
+''' agents and a building of three flats.
+''' </summary>
+Public Class ContractTests
+
+    Private Shared ReadOnly Agent1 As New Guid("00000000-0000-0000-0000-0000000000a1")
+    Private Shared ReadOnly Agent2 As New Guid("00000000-0000-0000-0000-0000000000a2")
+    Private Shared ReadOnly Flat1 As New Guid("00000000-0000-0000-0000-0000000000b1")
+    Private Shared ReadOnly Flat3 As New Guid("00000000-0000-0000-0000-0000000000b3")
+    Private ReadOnly gFolder As String
+
+    Public Sub New()
+        ' As EntryPoint.Main: dates read day first, English, no debug boxes.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
+        Dim lDatabase As String = NewDatabaseFile()
+        gFolder = Path.GetDirectoryName(lDatabase)
+        Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(lDatabase, OleConnectionOpenModesEnum.ShareDenyNone))
+        MRConstants.UserName = "Admin"
+        MRConstants.IsAdmin = True
+        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
+        Dim lOwner As Guid = Guid.NewGuid(), lBuilding As Guid = Guid.NewGuid(), lFloor As Guid = Guid.NewGuid()
+        Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination, Address) VALUES (?, 1, 'Owner One', -1, 0, 'Owner street')", lOwner)
+        Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination, ID_No) VALUES (?, 1, 'Agent Alpha', 0, 0, 'ID-111')", Agent1)
+        Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination) VALUES (?, 2, 'Agent Beta', 0, 0)", Agent2)
+        Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0OWN_ID, Address) VALUES (?, '10', 'Tower A', 1, 1, ?, 'Main street 5')", lBuilding, lOwner)
+        Execute("INSERT INTO RCON0LVL (ID, RCON0BLD_ID, Lvl, NameA) VALUES (?, ?, 1, 'First')", lFloor, lBuilding)
+        For Each lFlat As Guid In {Flat1, New Guid("00000000-0000-0000-0000-0000000000b2"), Flat3}
+            Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0BLD_ID, RCON0LVL_ID, RCON0OWN_ID, Area) VALUES (?, ?, ?, 2, 1, ?, ?, ?, 90)", lFlat, Right(lFlat.ToString, 1), "Flat " & Right(lFlat.ToString, 1), lBuilding, lFloor, lOwner)
+        Next
+    End Sub
+
+    Private Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
+        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
+        For Each lValue As Object In pValues
+            Dim lParameter As New OleDb.OleDbParameter
+            lParameter.Value = lValue
+            lCommand.Parameters.Add(lParameter)
+        Next
+        lCommand.ExecuteNonQuery()
+    End Sub
+
+    Private Shared Function Column(ByVal pSql As String) As String()
+        Return DlookupTable(pSql).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' A saved contract (no payments) and its payments of 1000, one a month from January 2026.
+    ''' </summary>
+    Private Function AddContract(ByVal pNo As String, ByVal pType As Integer, ByVal pAgent As Guid, ByVal pFlat As Guid, ByVal pPayments As Integer) As Guid
+        Dim lID As Guid = Guid.NewGuid()
+        Execute("INSERT INTO RDAT0CNT (ID, ContractNo, Type, IsClosed, RCON0AGN_ID, RCON0BLD_ID, FromDate, ToDate, TheValue, Period, OwnershipType, Delegation) VALUES (?, ?, ?, 0, ?, ?, ?, ?, ?, 'p', 1, 'Delegate D')", lID, pNo, pType, pAgent, pFlat, #1/1/2026#, #3/31/2026#, pPayments * 1000)
+        For lPayNo As Integer = 1 To pPayments
+            Execute("INSERT INTO RDAT0PAY (ID, RDAT0CNT_ID, PayNo, PayDate, PayValue, FromDate, ToDate) VALUES (?, ?, ?, ?, 1000, ?, ?)", Guid.NewGuid(), lID, lPayNo, New Date(2026, lPayNo, 1), New Date(2026, lPayNo, 1), New Date(2026, lPayNo, 1).AddMonths(1).AddDays(-1))
+        Next
+        Return lID
+    End Function
+
+    Private Shared Sub SetValue(ByVal pForm As Control, ByVal pControl As String, ByVal pValue As Object)
+        CType(FindControl(Of Control)(pForm, pControl), SharedLibrary.IEControl).Value = pValue
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a button after the dialog answerer has returned, so the message boxes it raises are
+    ''' answered too.
+    ''' </summary>
+    Private Shared Sub ClickLater(ByVal pForm As Form, ByVal pButton As String)
+        pForm.BeginInvoke(New MethodInvoker(Sub() FindControl(Of Button)(pForm, pButton).PerformClick()))
+    End Sub
+
+    ''' <summary>
+    ''' Types a value into a box and leaves it, so that its AfterUpdate and the binder's write run.
+    ''' </summary>
+    Private Shared Sub Enter(ByVal pForm As Control, ByVal pControl As String, ByVal pValue As Object)
+        FindControl(Of Control)(pForm, pControl).Focus()
+        SetValue(pForm, pControl, pValue)
+        FindControl(Of Control)(pForm, "txtRemarks").Focus()
+    End Sub
+
+    Private Shared Sub FillContract(ByVal pForm As Form, ByVal pFlat As Guid, ByVal pValue As String, ByVal pToDate As String)
+        Enter(pForm, "txtTheValue", pValue)
+        CType(FindControl(Of Control)(pForm, "rbMain"), RealtyBrowser).BuildingID = pFlat
+        SetValue(pForm, "cboRCON0AGN_ID", Agent1)
+        Enter(pForm, "txtFromDate", "1/1/2026")
+        Enter(pForm, "txtToDate", pToDate)
+    End Sub
+
+    Private Function CopyTemplate(ByVal pShipped As String, ByVal pName As String) As String
+        ' The build ships the template beside EvvaDor.exe, where MRConstants copies it from.
+        Dim lFileName As String = Path.Combine(gFolder, pName)
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(frmContracts).Assembly.Location), pShipped), lFileName)
+        Return lFileName
+    End Function
+
+    <Fact>
+    Public Sub NewLease_IsSavedDistributedReceiptedWrittenToItsFileAndClosed()
+        MRConstants.ContractFilesPath = gFolder
+        MRConstants.ContractTemplateFileName = CopyTemplate("Contract Template", "ContractTemplate.rtf")
+        Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AddNewContract, mdlShared.ContractTypesEnum.Rent)
+        Using lDriver As New DialogDriver
+            lDriver.FormAnswer = Function(pForm)
+                                     If TypeOf pForm Is frmPaymentsDistribution Then ClickLater(pForm, "btnOK") : Return True
+                                     If TypeOf pForm Is frmGenerateReceiptsForPayments Then
+                                         CType(FindControl(Of Control)(pForm, "rdoCash"), RadioButton).Checked = True
+                                         ClickLater(pForm, "btnOK")
+                                         Return True
+                                     End If
+                                     If TypeOf pForm Is frmReceiveSpend Then
+                                         ' Paid is clicked and left, as a user does: the binder takes a value when its control is left.
+                                         FindControl(Of Control)(pForm, "rdbPaid").Focus()
+                                         CType(FindControl(Of Control)(pForm, "rdbPaid"), RadioButton).PerformClick()
+                                         FindControl(Of Control)(pForm, "btnOK").Focus()
+                                         ClickLater(pForm, "btnOK")
+                                         Return True
+                                     End If
+                                     Return False
+                                 End Function
+            lForm.Show()
+            Assert.Equal("1", FindControl(Of Control)(lForm, "txtContractNo").Text)
+            FillContract(lForm, Flat1, "3000", "31/12/2025")
+            FindControl(Of Button)(lForm, "btnCommit").PerformClick()
+            Assert.Contains("End date must bigger than start date", lDriver.Messages)
+            Enter(lForm, "txtToDate", "31/3/2026")
+            Assert.Equal("Three months", FindControl(Of Control)(lForm, "txtPeriod").Text)
+
+            FindControl(Of Button)(lForm, "btnCommit").PerformClick()
+            Assert.Equal({"1|0|3000|0"}, Column("SELECT ContractNo || '|' || Type || '|' || TheValue || '|' || IsClosed FROM RDAT0CNT"))
+            Assert.Equal({"2"}, Column("SELECT BState FROM RCON0BLD WHERE NameA = 'Flat 1'"))
+
+            ' Payments: one a month, due at the start of each month, then a cash receipt for each.
+            Dim lTabs As TabControl = FindControl(Of TabControl)(lForm, "tcContracts")
+            lTabs.SelectedIndex = 1
+            Application.DoEvents()
+            FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
+            FindControl(Of Button)(lForm, "btnCommit2").PerformClick()
+            Assert.Equal({"1|2026-01-01|1000", "2|2026-02-01|1000", "3|2026-03-01|1000"}, Column("SELECT PayNo || '|' || substr(PayDate, 1, 10) || '|' || PayValue FROM RDAT0PAY ORDER BY PayNo"))
+            FindControl(Of Button)(lForm, "btnGenerateReceipts").PerformClick()
+            Assert.Equal(3, Column("SELECT ID FROM RDAT0RCV WHERE IsRCV <> 0 AND IsPaid = 0 AND PaymentType = 1 AND TheValue = 1000 AND RDAT0PAY_ID IS NOT NULL").Length)
+            Dim lPayments As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgPayments")
+            Assert.True(lPayments.VisibleRowCount >= 3)
+
+            ' The first payment's receipt, marked paid; the grid follows it.
+            lPayments.CurrentRowIndex = 0
+            FindControl(Of Button)(lForm, "btnOpenReceive").PerformClick()
+            Assert.Equal({"True"}, Column("SELECT R.IsPaid FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID WHERE Y.PayNo = 1"))
+            Assert.True(CBool(lPayments.GridBinder.DataView(0)("IsPaid")))
+            FindControl(Of Button)(lForm, "btnPrintReceipt").PerformClick()
+            ' The payments receipt shows in the report viewer.
+            Dim lReportViewer As Form = Application.OpenForms.OfType(Of frmReportViewer).Single()
+            Assert.Equal("Receipt", lReportViewer.Text)
+            lReportViewer.Close()
+
+
+            ' The contract file from the rent template, its parameters replaced (the grid's receipt
+            ' update left the card to be saved first).
+            FindControl(Of SharedLibrary.DataBinder)(lForm, "dbContracts").CommitChanges()
+            lTabs.SelectedIndex = 0
+            Application.DoEvents()
+            FindControl(Of Button)(lForm, "btnBuildContractFile").PerformClick()
+            Dim lFileName As String = Column("SELECT ContractFilePath FROM RDAT0CNT")(0)
+            Assert.Equal(Path.Combine(gFolder, "Agent Alpha_Flat 1 - First - Tower A_1.rtf"), lFileName)
+            Dim lText As String = File.ReadAllText(lFileName)
+            Assert.Contains("No.: 1", lText)
+            Assert.Contains("Tenant: Agent Alpha, ___________________, ID ID-111", lText)
+            Assert.Contains("Landlord: Owner One", lText)
+            Assert.Contains("Value: 3000", lText)
+            Assert.DoesNotContain("<", lText)
+
+            lForm.Close()
+
+            ' Closing the open lease with unpaid payments deletes them with their receipts; the paid
+            ' one stays, and the flat is free again. Reopening clears the flag.
+            lForm = New frmContracts(frmContracts.OpenModesEnum.OnlyOpenedContracts, mdlShared.ContractTypesEnum.Rent)
+            lForm.Show()
+            Application.DoEvents()
+            ' Its payments, loaded on the hidden payments page, all show when the page is opened.
+            FindControl(Of TabControl)(lForm, "tcContracts").SelectedIndex = 1
+            Application.DoEvents()
+            Assert.True(FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgPayments").VisibleRowCount >= 3)
+            FindControl(Of TabControl)(lForm, "tcContracts").SelectedIndex = 0
+            Application.DoEvents()
+            FindControl(Of Button)(lForm, "btnCloseContract").PerformClick()
+            Assert.Contains("Do you want to delete unpaide payments with its receipts?", lDriver.Messages)
+            Assert.Equal({"True"}, Column("SELECT IsClosed FROM RDAT0CNT"))
+            Assert.Equal({"1"}, Column("SELECT PayNo FROM RDAT0PAY"))
+            Assert.Equal(1, Column("SELECT ID FROM RDAT0RCV").Length)
+            Assert.Equal({"1"}, Column("SELECT BState FROM RCON0BLD WHERE NameA = 'Flat 1'"))
+            FindControl(Of Button)(lForm, "btnCloseContract").PerformClick()
+            FindControl(Of SharedLibrary.DataBinder)(lForm, "dbContracts").CommitChanges()
+            Assert.Equal({"False"}, Column("SELECT IsClosed FROM RDAT0CNT"))
+            lForm.Close()
+        End Using
+    End Sub
+
+End Class
