@@ -199,4 +199,103 @@ Public Class ContractTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub GenerateReceive_GivesDuePaymentsWithoutAReceiptTheirReceiptsOnce()
+        Dim lRent As Guid = AddContract("1", 0, Agent1, Flat1, 3)
+        AddContract("2", 1, Agent2, Flat3, 2)
+        ' The first payment has a paid receipt (No. 1), the second an unpaid one (No. 2).
+        For lPayNo As Integer = 1 To 2
+            Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, RDAT0PAY_ID, RCON0AGN_ID, TheValue, IsPaid) SELECT ?, -1, PayNo, ID, ?, 1000, ? FROM RDAT0PAY WHERE RDAT0CNT_ID = ? AND PayNo = ?", Guid.NewGuid(), Agent1, lPayNo = 1, lRent, lPayNo)
+        Next
+        Using lDriver As New DialogDriver
+            For Each lType As mdlShared.ContractTypesEnum In {mdlShared.ContractTypesEnum.Rent, mdlShared.ContractTypesEnum.Sell}
+                Dim lForm As New frmGenerateReceive(lType)
+                lForm.Show()
+                FindControl(Of Button)(lForm, "btnShow").PerformClick()
+                Dim lRows As DataView = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgResults").GridBinder.DataView
+                Assert.Equal(If(lType = mdlShared.ContractTypesEnum.Rent, {"1/3"}, {"2/1", "2/2"}), lRows.Cast(Of DataRowView).Select(Function(r) r("ContractNo").ToString() & "/" & r("PayNo").ToString()).ToArray())
+                FindControl(Of Button)(lForm, "btnGenerate").PerformClick()
+                ' A second run finds nothing left to do.
+                FindControl(Of Button)(lForm, "btnGenerate").PerformClick()
+                lForm.Close()
+            Next
+            Assert.Equal({"All payments have receipts", "2  Successffly generated ", "All payments have "}, lDriver.Messages.Skip(1).ToArray())
+        End Using
+        Dim lNew() As String = Column("SELECT Y.PayNo || '|' || C.ContractNo || '|' || R.TheValue || '|' || R.IsPaid || '|' || R.Description || '|' || R.TheValueText FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID INNER JOIN RDAT0CNT C ON C.ID = Y.RDAT0CNT_ID WHERE R.BillNo > 2 ORDER BY R.BillNo")
+        Assert.Equal({"3|1|1000|0|Renting Flat 1 - First - Tower A for month 3 - 2026, receipt date: 01/03/2026|Only one thousand دينار no more",
+                      "1|2|1000|0|Selling Flat 3 - First - Tower A|Only one thousand دينار no more",
+                      "2|2|1000|0|Selling Flat 3 - First - Tower A|Only one thousand دينار no more"}, lNew)
+        ' Receipt numbers stay unique.
+        Assert.Equal(5, Column("SELECT DISTINCT BillNo FROM RDAT0RCV").Length)
+    End Sub
+
+    <Fact>
+    Public Sub NewRentReceipt_TakesAnUnpaidPaymentAndIsFoundPreviewedAndSetUp()
+        Dim lContract As Guid = AddContract("1", 0, Agent1, Flat1, 2)
+        Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, RDAT0PAY_ID, RCON0AGN_ID, TheValue, IsPaid) SELECT ?, -1, 1, ID, ?, 1000, 0 FROM RDAT0PAY WHERE PayNo = 1", Guid.NewGuid(), Agent1)
+        Dim lChoices As New List(Of String)
+        Dim lForm As New frmReceiveSpend(frmReceiveSpend.OpenModeEnum.NewReceive, frmReceiveSpend.ReceiptType.Rent)
+        Using lDriver As New DialogDriver
+            lDriver.FormAnswer = Function(pForm)
+                                     If TypeOf pForm Is SharedLibrary.frmValueList Then
+                                         ' The unpaid payments of the agent with no receipt yet, after a blank row.
+                                         Dim lGrid As DataGridView = FindControl(Of DataGridView)(pForm, "dgvValues")
+                                         lChoices.AddRange(lGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Skip(2).Take(2).Select(Function(c) c.FormattedValue.ToString()))))
+                                         lGrid.CurrentCell = lGrid.Rows(1).Cells(2)
+                                         pForm.DialogResult = DialogResult.OK
+                                         Return True
+                                     End If
+                                     If TypeOf pForm Is frmLookupReceive_Spend Then
+                                         SetValue(pForm, "txtFromNo", "2")
+                                         pForm.BeginInvoke(New MethodInvoker(Sub()
+                                                                                 FindControl(Of Button)(pForm, "btnShow").PerformClick()
+                                                                                 FindControl(Of SharedLibrary.eDataGrid)(pForm, "dgResults").Select(0)
+                                                                                 FindControl(Of Button)(pForm, "btnOK").PerformClick()
+                                                                             End Sub))
+                                         Return True
+                                     End If
+                                     Return False
+                                 End Function
+            lForm.Show()
+            Assert.Equal("2", FindControl(Of Control)(lForm, "txtBillNo").Text)
+            SetValue(lForm, "cboAgent", Agent1)
+            SetValue(lForm, "txtFromAgentName", "Agent Alpha")
+            FindControl(Of Button)(lForm, "btnPayments").PerformClick()
+            Assert.Equal({"|", "2|1000"}, lChoices.ToArray())
+            Assert.Equal("Only one thousand دينار no more", FindControl(Of Control)(lForm, "txtTheValueText").Text)
+            Assert.Equal("Renting Flat 1 - First - Tower A for month 2 - 2026, receipt date: 01/02/2026", FindControl(Of Control)(lForm, "txtDescription").Text)
+            ' A cheque needs its number.
+            FindControl(Of Control)(lForm, "rdbCheck").Focus()
+            CType(FindControl(Of Control)(lForm, "rdbCheck"), RadioButton).PerformClick()
+            FindControl(Of Control)(lForm, "btnOK").Focus()
+            FindControl(Of Button)(lForm, "btnOK").PerformClick()
+            Assert.Equal("You should enter check No.", lDriver.Messages.Last())
+            SetValue(lForm, "txtCheckNo", "777")
+            SetValue(lForm, "txtCheckDate", "5/2/2026")
+            SetValue(lForm, "txtBankName", "Bank B")
+            FindControl(Of Button)(lForm, "btnOK").PerformClick()
+            Assert.Equal({"2|1000|-1|0|2|777|2026-02-05 00:00:00|Bank B|Agent Alpha|2"}, Column("SELECT R.BillNo || '|' || R.TheValue || '|' || R.IsRCV || '|' || R.IsPaid || '|' || R.PaymentType || '|' || R.CheckNo || '|' || R.CheckDate || '|' || R.BankName || '|' || R.FromAgentName || '|' || Y.PayNo FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID WHERE R.BillNo = 2"))
+
+            ' All rent receipts: the search goes to receipt No. 2; its preview is the receipt card
+            ' report, or with a receipt template the print preview, which needs a printer.
+            lForm = New frmReceiveSpend(frmReceiveSpend.OpenModeEnum.NormalReceive, frmReceiveSpend.ReceiptType.Rent)
+            lForm.Show()
+            Dim lBinder As SharedLibrary.DataBinder = FindControl(Of SharedLibrary.DataBinder)(lForm, "dbMain")
+            Assert.Equal(2, lBinder.DataView.Count)
+            FindControl(Of Button)(lBinder, "btnSearch").PerformClick()
+            Assert.Equal(1, lBinder.DataView.Count)
+            Assert.Equal("2", FindControl(Of Control)(lForm, "txtBillNo").Text)
+            FindControl(Of Button)(lForm, "btnPreview").PerformClick()
+            Dim lViewer As frmReportViewer = Application.OpenForms.OfType(Of frmReportViewer).Single()
+            lViewer.Close()
+            MRConstants.RentReceiptTemplateFileName = Path.Combine(gFolder, "RentReceipt.rtf")
+            File.WriteAllText(MRConstants.RentReceiptTemplateFileName, "{\rtf1\ansi Receipt #2# of #1#: #5# (#17#)\par}")
+            FindControl(Of Button)(lForm, "btnPreview").PerformClick()
+            Assert.Equal("No printer is installed on this computer", lDriver.Messages.Last())
+            FindControl(Of Button)(lForm, "btnPageSetup").PerformClick()
+            Assert.Equal("No printers are installed.", lDriver.Messages.Last())
+            lForm.Close()
+        End Using
+    End Sub
+
 End Class
