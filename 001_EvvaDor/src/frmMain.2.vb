@@ -4,11 +4,12 @@ Partial Public Class frmMain
 	Inherits SharedLibrary.eForm
 
 	''' <summary>
-	''' Builds the designer's controls and menus. The public constructor in frmMain.5 calls this
-	''' first.
+	''' Builds the designer's controls and menus, then the title, menu captions and the
+	''' debug-only menu items (Initializer). The public constructor in frmMain.5 calls this first.
 	''' </summary>
 	Public Sub New()
 		MyBase.New()
 		InitializeComponent()
+		Initializer()
 	End Sub
 End Class
