@@ -84,7 +84,9 @@ Partial Public Class frmDatabaseDialog
         Me.Hide()
         ' The flag is raised only around this call so that OnClosing lets the close through, then
         ' lowered so later close requests are cancelled again.
-        Call DestroyWindow(Me.Handle.ToInt32())
+        ' Closed rather than destroyed through user32 (none under Mono): a hidden, undestroyed
+        ' dialog left the main window disabled.
+        Me.Close()
 
         Me.gClosedInternally = False
     End Sub

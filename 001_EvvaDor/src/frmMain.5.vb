@@ -73,6 +73,9 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub New(ByVal pEstablishConnectionResult As EstablishOleConnectionResultsEnum, ByVal pDatabaseFileName As String)
         Me.New()
+        ' The connection dialogs below reach this window (frmDatabase logs in through MainForm)
+        ' before EntryPoint's assignment returns.
+        EntryPoint.MainForm = Me
         Try
             ShowSplashScreen(False, IsTaj)
 
