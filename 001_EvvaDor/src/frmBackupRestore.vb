@@ -546,7 +546,7 @@ Public Class frmBackupRestore
                 SetStatus("طلب القرص رقم " & SpanOrdinal)
                 SpanReady = EnsureBackupDisketteExisting(SpanOrdinal, SpanReady)
 
-                If IsNothing(SpanReady) Then
+                If SpanReady.SpanOrdinal = 0 Then
                     BackupProcessFailiureMessage()
                     Return False
                 End If

@@ -550,10 +550,11 @@ Public Module mdlShared
     End Sub
 
     ''' <summary>
-    ''' Same as IO.Path.GetTempFileName.
+    ''' A new file name in the temp folder. The file is not created: the diskette backup and
+    ''' restore copy onto it without overwriting.
     ''' </summary>
     Public Function GetTempFileName() As String
-        Return IO.Path.GetTempFileName()
+        Return IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
     End Function
 
     ''' <summary>
