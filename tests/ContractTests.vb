@@ -298,4 +298,134 @@ Public Class ContractTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PaymentsDistribution_SpreadsTheValueOverThePeriodsAndDueDates()
+        Dim lContract As Guid = AddContract("1", 0, Agent1, Flat1, 0)
+        Execute("UPDATE RDAT0CNT SET TheValue = 1000")
+        Dim lInterval As String = "1", lTiming As String = "rdoAfterEndOfPeriod"
+        Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AllContracts, mdlShared.ContractTypesEnum.Rent)
+        Using lDriver As New DialogDriver
+            lDriver.FormAnswer = Function(pForm)
+                                     If Not TypeOf pForm Is frmPaymentsDistribution Then Return False
+                                     FindControl(Of TextBox)(pForm, "txtPaymentsInterval").Text = lInterval
+                                     CType(FindControl(Of Control)(pForm, lTiming), RadioButton).Checked = True
+                                     FindControl(Of TextBox)(pForm, "txtPeriodDaysOffset").Text = "5"
+                                     ClickLater(pForm, "btnOK")
+                                     Return True
+                                 End Function
+            lForm.Show()
+            ' The list's own save button (the binder's).
+            Dim lSave As Button = FindControl(Of Button)(FindControl(Of SharedLibrary.DataBinder)(lForm, "dbContracts"), "btnCommit")
+            FindControl(Of TabControl)(lForm, "tcContracts").SelectedIndex = 1
+            Application.DoEvents()
+            Dim lPayments As String = "SELECT PayNo || '|' || substr(PayDate, 1, 10) || '|' || substr(FromDate, 1, 10) || '|' || substr(ToDate, 1, 10) || '|' || PayValue FROM RDAT0PAY ORDER BY PayNo"
+            ' Monthly, due 5 days after each period ends but not after the contract; the fractions
+            ' go to the last payment.
+            FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
+            lSave.PerformClick()
+            Assert.Equal({"1|2026-02-05|2026-01-01|2026-01-31|333", "2|2026-03-05|2026-02-01|2026-02-28|333", "3|2026-03-31|2026-03-01|2026-03-31|334"}, Column(lPayments))
+            FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
+            Assert.Equal("There are already some payments, you must delete them first", lDriver.Messages.Last())
+
+            ' Deleted (none has a receipt), then every two months, due 5 days before each starts.
+            Dim lGrid As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgPayments")
+            For lRow As Integer = 0 To 2
+                lGrid.Select(lRow)
+            Next
+            FindControl(Of Button)(lForm, "btnDeletePayments").PerformClick()
+            lSave.PerformClick()
+            lInterval = "2" : lTiming = "rdoBeforeBeginOfPeriod"
+            FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
+            lSave.PerformClick()
+            Assert.Equal({"1|2025-12-27|2026-01-01|2026-02-28|500", "2|2026-02-24|2026-03-01|2026-03-31|500"}, Column(lPayments))
+            lForm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DemoLimit_RefusesASixthContract()
+        For lNo As Integer = 1 To 5
+            AddContract(CStr(lNo), lNo Mod 2, Agent1, Flat1, 0)
+        Next
+        Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AddNewContract, mdlShared.ContractTypesEnum.Sell)
+        Using lDriver As New DialogDriver
+            lForm.Show()
+            Assert.Contains("No more than 5 contracts can be added in demo mode" & vbNewLine & "Please call the distributor for a full version", lDriver.Messages)
+            FillContract(lForm, Flat3, "50000", "31/3/2026")
+            FindControl(Of Button)(lForm, "btnCommit").PerformClick()
+            lForm.Close()
+        End Using
+        Assert.Equal(5, Column("SELECT ID FROM RDAT0CNT").Length)
+    End Sub
+
+    <Fact>
+    Public Sub SellContractFile_ComesFromTheSellTemplateOnceTheFolderExists()
+        AddContract("7", 1, Agent2, Flat3, 0)
+        Execute("UPDATE RDAT0CNT SET TheValue = 3000")
+        MRConstants.ContractTemplateFileName = CopyTemplate("Contract Template", "ContractTemplate.rtf")
+        MRConstants.SellContractTemplateFileName = CopyTemplate("Sell Contract Template", "SellContractTemplate.rtf")
+        MRConstants.ContractFilesPath = Path.Combine(gFolder, "Contracts")
+        Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AllContracts, mdlShared.ContractTypesEnum.Sell)
+        Using lDriver As New DialogDriver
+            lForm.Show()
+            FindControl(Of Button)(lForm, "btnBuildContractFile").PerformClick()
+            Assert.Equal("You should specify the contract files path", lDriver.Messages.Last())
+            Directory.CreateDirectory(MRConstants.ContractFilesPath)
+            FindControl(Of Button)(lForm, "btnBuildContractFile").PerformClick()
+            lForm.Close()
+        End Using
+        Dim lText As String = File.ReadAllText(Path.Combine(MRConstants.ContractFilesPath, "Agent Beta_Flat 3 - First - Tower A_7.rtf"))
+        Assert.Contains("Buyer: Agent Beta", lText)
+        Assert.Contains("Ownership: Delegation Delegate D", lText)
+        Assert.Contains("Price: 3000, 1/1/2026", lText)
+        Assert.DoesNotContain("<", lText)
+    End Sub
+
+    <Fact>
+    Public Sub GenerateReceiptsForPayments_ReplacesOnlyUnpaidReceiptsAndNumbersTheCheques()
+        Dim lContract As Guid = AddContract("1", 0, Agent1, Flat1, 3)
+        For lPayNo As Integer = 1 To 2
+            Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, RDAT0PAY_ID, RCON0AGN_ID, TheValue, IsPaid) SELECT ?, -1, PayNo, ID, ?, 1000, ? FROM RDAT0PAY WHERE PayNo = ?", Guid.NewGuid(), Agent1, lPayNo = 1, lPayNo)
+        Next
+        Dim lForm As New frmGenerateReceiptsForPayments(lContract)
+        Using lDriver As New DialogDriver
+            lDriver.FormAnswer = Function(pForm)
+                                     CType(FindControl(Of Control)(pForm, "rdoGenerateForAllPayments"), RadioButton).Checked = True
+                                     FindControl(Of TextBox)(pForm, "txtFirstCheckNo").Text = "100"
+                                     pForm.BeginInvoke(New MethodInvoker(Sub()
+                                                                             FindControl(Of Button)(pForm, "btnOK").PerformClick()
+                                                                             FindControl(Of TextBox)(pForm, "txtBankName").Text = "Bank X"
+                                                                             FindControl(Of Button)(pForm, "btnOK").PerformClick()
+                                                                         End Sub))
+                                     Return True
+                                 End Function
+            Assert.Equal(DialogResult.OK, lForm.ShowDialog())
+            Assert.Equal({"Please enter bank name", "Successfully generated 2 receipts"}, lDriver.Messages.ToArray())
+        End Using
+        ' The paid receipt stays; the unpaid one is replaced; cheques 100 and 101 of Bank X.
+        Assert.Equal({"1|1|True|||", "2|4|False|2|100|Bank X", "3|5|False|2|101|Bank X"}, Column("SELECT Y.PayNo || '|' || R.BillNo || '|' || CASE R.IsPaid WHEN 0 THEN 'False' ELSE 'True' END || '|' || ifnull(R.PaymentType, '') || '|' || ifnull(R.CheckNo, '') || '|' || ifnull(R.BankName, '') FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID ORDER BY Y.PayNo"))
+    End Sub
+
+    <Fact>
+    Public Sub FreeReceipt_WithATakenNumberStaysOpenUntilRenumbered()
+        Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, RCON0AGN_ID, TheValue, IsPaid) VALUES (?, -1, 1, ?, 10, -1)", Guid.NewGuid(), Agent2)
+        Dim lForm As New frmReceiveSpend(frmReceiveSpend.OpenModeEnum.NewFreeReceive, frmReceiveSpend.ReceiptType.Free)
+        Using lDriver As New DialogDriver
+            lForm.Show()
+            Assert.False(FindControl(Of Control)(lForm, "btnPayments").Visible)
+            SetValue(lForm, "cboAgent", Agent1)
+            SetValue(lForm, "txtFromAgentName", "Agent Alpha")
+            SetValue(lForm, "txtTheValue", "250.5")
+            Assert.Equal("Only two hundred fifty دينار and five hundred فلس no more", FindControl(Of Control)(lForm, "txtTheValueText").Text)
+            SetValue(lForm, "txtBillNo", "1")
+            FindControl(Of Button)(lForm, "btnOK").PerformClick()
+            Assert.Equal("There is already a receipt or voucher with number: 1 for agent: Agent Alpha, please use another number", lDriver.Messages.Last())
+            Assert.False(lForm.IsDisposed)
+            SetValue(lForm, "txtBillNo", "2")
+            FindControl(Of Button)(lForm, "btnOK").PerformClick()
+            Assert.True(lForm.IsDisposed)
+        End Using
+        Assert.Equal({"2|250.5|True|"}, Column("SELECT BillNo || '|' || TheValue || '|' || CASE IsPaid WHEN 0 THEN 'False' ELSE 'True' END || '|' || ifnull(RDAT0PAY_ID, '') FROM RDAT0RCV WHERE RCON0AGN_ID = '{00000000-0000-0000-0000-0000000000a1}'"))
+    End Sub
+
 End Class
