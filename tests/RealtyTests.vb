@@ -8,8 +8,10 @@ Imports SharedLibrary.SharedLibraryData
 ''' connected the way the program connects, logged in as the administrator.
 ''' </summary>
 Public Class RealtyTests
+    Implements IDisposable
 
     Private ReadOnly gOwnerID As Guid = Guid.NewGuid()
+    Private ReadOnly gWasArabic As Boolean = SharedLibrary.SLConstants.IsArabic
     Private gDialogShownAt As Date
 
     Public Sub New()
@@ -20,6 +22,14 @@ Public Class RealtyTests
         ' As EntryPoint.Main starts the library: English, no debug boxes.
         SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
         Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination) VALUES (?, ?, ?, ?, ?)", gOwnerID, 1, "Owner One", True, False)
+    End Sub
+
+    ''' <summary>
+    ''' The language goes back as it was for the tests that follow (the start's notice comes in
+    ''' Arabic before the settings are read).
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SharedLibrary.SLConstants.IsArabic = gWasArabic
     End Sub
 
     Private Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
