@@ -288,7 +288,16 @@ Partial Public Class eForm
 
       ShowDialogCore = MyBase.ShowDialog()
 
+      ' The instance is disposed once the modal loop ends, so it cannot be shown again; that waits
+      ' for the next idle moment, as the caller first reads the closed dialog's results.
+      AddHandler Application.Idle, AddressOf DisposeWhenIdle
+
    End Function
+
+   Private Sub DisposeWhenIdle(ByVal sender As Object, ByVal e As EventArgs)
+      RemoveHandler Application.Idle, AddressOf DisposeWhenIdle
+      If Not IsDisposed AndAlso Not Disposing Then Dispose()
+   End Sub
 
    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
       If Not gVisibleChangedInternally Then
