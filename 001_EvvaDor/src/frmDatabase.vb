@@ -360,6 +360,8 @@ Public Class frmDatabase
 
             Select Case gMode
                 Case DatabaseFormModesEnum.CreateNew
+                    ' Connecting goes to the file as created, with ".rdf" appended.
+                    DatabaseFileName = PrepareNewDatabaseFileName(DatabaseFileName)
                     Dim Result As Boolean = ManageCreateNewDatabase(DatabaseFileName)
                     If Result Then
                         ' Import runs only after the file was created. Connecting runs only if the
@@ -482,7 +484,7 @@ Public Class frmDatabase
         Dim SourceConnection, DestinationConnection As OleDbConnection
         Dim CurrentMainConnection As OleDbConnection = SharedLibraryResourcesManager.OleMainConnection
         Try
-            Dim DestinationFileName As String = txtDatabaseFileName.Text
+            Dim DestinationFileName As String = PrepareNewDatabaseFileName(txtDatabaseFileName.Text)
             Dim SourceFileName As String = txtImportedDatabaseFileName.Text
 
             Try
