@@ -151,9 +151,10 @@ Public Class ContractTests
             FindControl(Of Button)(lForm, "btnOpenReceive").PerformClick()
             Assert.Equal({"True"}, Column("SELECT R.IsPaid FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID WHERE Y.PayNo = 1"))
             Assert.True(CBool(lPayments.GridBinder.DataView(0)("IsPaid")))
+            Dim lViewers As List(Of frmReportViewer) = Application.OpenForms.OfType(Of frmReportViewer).ToList()
             FindControl(Of Button)(lForm, "btnPrintReceipt").PerformClick()
             ' The payments receipt shows in the report viewer.
-            Dim lReportViewer As Form = Application.OpenForms.OfType(Of frmReportViewer).Single()
+            Dim lReportViewer As Form = Application.OpenForms.OfType(Of frmReportViewer).Except(lViewers).Single()
             Assert.Equal("Receipt", lReportViewer.Text)
             lReportViewer.Close()
 
@@ -285,8 +286,9 @@ Public Class ContractTests
             FindControl(Of Button)(lBinder, "btnSearch").PerformClick()
             Assert.Equal(1, lBinder.DataView.Count)
             Assert.Equal("2", FindControl(Of Control)(lForm, "txtBillNo").Text)
+            Dim lViewers As List(Of frmReportViewer) = Application.OpenForms.OfType(Of frmReportViewer).ToList()
             FindControl(Of Button)(lForm, "btnPreview").PerformClick()
-            Dim lViewer As frmReportViewer = Application.OpenForms.OfType(Of frmReportViewer).Single()
+            Dim lViewer As frmReportViewer = Application.OpenForms.OfType(Of frmReportViewer).Except(lViewers).Single()
             lViewer.Close()
             MRConstants.RentReceiptTemplateFileName = Path.Combine(gFolder, "RentReceipt.rtf")
             File.WriteAllText(MRConstants.RentReceiptTemplateFileName, "{\rtf1\ansi Receipt #2# of #1#: #5# (#17#)\par}")
@@ -390,6 +392,7 @@ Public Class ContractTests
         Dim lForm As New frmGenerateReceiptsForPayments(lContract)
         Using lDriver As New DialogDriver
             lDriver.FormAnswer = Function(pForm)
+                                     If Not TypeOf pForm Is frmGenerateReceiptsForPayments Then Return False
                                      CType(FindControl(Of Control)(pForm, "rdoGenerateForAllPayments"), RadioButton).Checked = True
                                      FindControl(Of TextBox)(pForm, "txtFirstCheckNo").Text = "100"
                                      pForm.BeginInvoke(New MethodInvoker(Sub()
