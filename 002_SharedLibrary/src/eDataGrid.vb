@@ -1179,9 +1179,32 @@ Public Class eDataGrid
     End Function
 
     ''' <summary>
+    ''' Mono's grid edits its current cell when it is entered and ends the edit when it is left, and
+    ''' throws either way when it has no row (tabbing into an empty result list closed the program;
+    ''' leaving it ate the click that left it), so the error is logged.
+    ''' </summary>
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        Try
+            MyBase.OnEnter(e)
+        Catch ex As Exception
+            ErrorMessage(ex, True)
+        End Try
+    End Sub
+
+    Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
+        Try
+            MyBase.OnLeave(e)
+        Catch ex As Exception
+            ErrorMessage(ex, True)
+        End Try
+    End Sub
+
+
+    ''' <summary>
     ''' A failing Changed subscriber is passed to ErrorMessage instead of reaching the caller.
     ''' </summary>
     Private Sub EventChangedRaiser()
+
         Try
             RaiseEvent Changed(Me)
         Catch er As Exception
