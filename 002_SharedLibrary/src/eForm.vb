@@ -290,6 +290,7 @@ Partial Public Class eForm
 
       ' The instance is disposed once the modal loop ends, so it cannot be shown again; that waits
       ' for the next idle moment, as the caller first reads the closed dialog's results.
+      RemoveHandler SLConstants.IsArabicChanged, AddressOf OnSLLocalizationIsArabicChanged
       AddHandler Application.Idle, AddressOf DisposeWhenIdle
 
    End Function
