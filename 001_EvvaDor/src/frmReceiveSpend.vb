@@ -438,8 +438,10 @@ Public Class frmReceiveSpend
                 ' receipt type that belong to the selected agent. gReceiptType goes into the SQL
                 ' as its number, so Rent 0 and Sell 1 must match RDAT0CNT.Type.
                 Dim lStatement As String = "SELECT Q_RDAT0PAY.ID, Q_RDAT0PAY.RDAT0CNT_ID, Q_RDAT0PAY.PayNo, Q_RDAT0PAY.PayValue, Q_RDAT0PAY.PayDate, Q_RDAT0PAY.ToDate, Q_RDAT0PAY.FromDate, RDAT0CNT.ContractNo, RCON0BLD.NameA AS BuildingName FROM RCON0BLD RIGHT JOIN (RDAT0CNT RIGHT JOIN Q_RDAT0PAY ON RDAT0CNT.ID = Q_RDAT0PAY.RDAT0CNT_ID) ON RCON0BLD.ID = RDAT0CNT.RCON0BLD_ID WHERE RDAT0CNT_ID IN (SELECT ID AS ContractID FROM RDAT0CNT WHERE Type = " & gReceiptType & " AND IsClosed = 0 AND RCON0AGN_ID = " & PrepareValue(cboAgent.Value, ConditionTargetEnum.ctMDB) & ") AND ((IsPaid = 0) AND RDAT0RCV_ID IS NULL)"
-                Dim lArabicColumns As String() = New String() {"رقم الدفعة", "قيمة الدفعة", "تاريخ الاستحقاق", "من تاريخ", "إلى تاريخ", "رقم العقد", "اسم العقار"}
-                Dim lEnglishColumns As String() = New String() {"Payment No", "Payment Value", "Due Date", "From Date", "To Date", "Contract No", "Realty"}
+                ' In the statement's order: ToDate comes before FromDate.
+                Dim lArabicColumns As String() = New String() {"رقم الدفعة", "قيمة الدفعة", "تاريخ الاستحقاق", "إلى تاريخ", "من تاريخ", "رقم العقد", "اسم العقار"}
+                Dim lEnglishColumns As String() = New String() {"Payment No", "Payment Value", "Due Date", "To Date", "From Date", "Contract No", "Realty"}
+
                 'Include the payment already selected for this receipt:
                 If Not IsVoid(gidRDAT0PAY_ID.Value) Then
                     ' This OR comes after the AND conditions, and AND binds tighter. So the
