@@ -242,6 +242,7 @@ Public Class ContractTests
                                          ' The unpaid payments of the agent with no receipt yet, after a blank row.
                                          Dim lGrid As DataGridView = FindControl(Of DataGridView)(pForm, "dgvValues")
                                          lChoices.AddRange(lGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Skip(2).Take(2).Select(Function(c) c.FormattedValue.ToString()))))
+                                         lChoices.Add(lGrid.Columns("FromDate").HeaderText)
                                          lGrid.CurrentCell = lGrid.Rows(1).Cells(2)
                                          pForm.DialogResult = DialogResult.OK
                                          Return True
@@ -262,7 +263,7 @@ Public Class ContractTests
             SetValue(lForm, "cboAgent", Agent1)
             SetValue(lForm, "txtFromAgentName", "Agent Alpha")
             FindControl(Of Button)(lForm, "btnPayments").PerformClick()
-            Assert.Equal({"|", "2|1000"}, lChoices.ToArray())
+            Assert.Equal({"|", "2|1000", "From Date"}, lChoices.ToArray())
             Assert.Equal("Only one thousand دينار no more", FindControl(Of Control)(lForm, "txtTheValueText").Text)
             Assert.Equal("Renting Flat 1 - First - Tower A for month 2 - 2026, receipt date: 01/02/2026", FindControl(Of Control)(lForm, "txtDescription").Text)
             ' A cheque needs its number.
