@@ -18,6 +18,7 @@ Public Class AdminTests
     ''' </summary>
     Private ReadOnly gAnswers As New Dictionary(Of Type, Action(Of Form))
     Private gMessages As List(Of String)
+    Private ReadOnly gWasArabic As Boolean = SharedLibrary.SLConstants.IsArabic
 
     Public Sub New()
         SetSetting("DataPath", gFolder)
@@ -78,6 +79,9 @@ Public Class AdminTests
                                  End Function
             EntryPoint.Main(New String() {})
         End Using
+        ' The closed main window and the language are left as found for the tests that follow.
+        EntryPoint.MainForm = Nothing
+        SharedLibrary.SLConstants.IsArabic = gWasArabic
         If lFailure IsNot Nothing Then Throw New Exception("In the main window: " & lFailure.Message, lFailure)
         Assert.True(lDone, "The main window was never reached.")
     End Sub
@@ -176,6 +180,8 @@ Public Class AdminTests
             EntryPoint.Main(New String() {})
             Assert.Contains("The password is not correct", lDriver.Messages)
         End Using
+        EntryPoint.MainForm = Nothing
+        SharedLibrary.SLConstants.IsArabic = gWasArabic
 
         ' Change password: a wrong old password, then a confirmation that differs, keep the dialog
         ' open and the password as it was; the third try stores the new one.

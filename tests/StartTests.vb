@@ -30,6 +30,8 @@ Public Class StartTests
                                      Return False
                                  End Function
             EntryPoint.Main(New String() {})
+            ' The closed main window is not left for the tests that follow (their reports open in it).
+            EntryPoint.MainForm = Nothing
 
             ' The notice comes before the language setting is read, so it is in Arabic: at most 3
             ' agents and 5 contracts.
