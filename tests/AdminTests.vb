@@ -21,6 +21,7 @@ Public Class AdminTests
     Private ReadOnly gWasArabic As Boolean = SharedLibrary.SLConstants.IsArabic
 
     Public Sub New()
+        StartAfresh()
         SetSetting("DataPath", gFolder)
         SetSetting("BackupDatabasesPath", Path.Combine(gFolder, "Backup"))
         SetSetting("DatabaseFileName", gDatabase)

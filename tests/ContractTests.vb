@@ -17,6 +17,7 @@ Public Class ContractTests
     Private ReadOnly gFolder As String
 
     Public Sub New()
+        StartAfresh()
         ' As EntryPoint.Main: dates read day first, English, no debug boxes.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))

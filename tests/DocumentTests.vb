@@ -13,6 +13,7 @@ Public Class DocumentTests
     ''' is the one EntryPoint.Main takes under Mono without a locale.
     ''' </summary>
     Private Shared Function Connect() As String
+        StartAfresh()
         Dim lDatabase As String = NewDatabaseFile()
         Assert.Equal(SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(lDatabase, SharedLibraryData.OleConnectionOpenModesEnum.ReadWrite))
         MRConstants.UserName = "Admin" : MRConstants.IsAdmin = True

@@ -12,6 +12,7 @@ Public Class PeopleTests
     Private Const cDemoMessage As String = "No more than 3 agents can be added in demo mode" & vbNewLine & "Please call the distributor for a full version"
 
     Public Sub New()
+        StartAfresh()
         MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
         Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
         MRConstants.UserName = "Admin"

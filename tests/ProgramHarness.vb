@@ -84,6 +84,25 @@ Public Module ProgramHarness
         End Sub
     End Class
 
+    ''' <summary>
+    ''' Starts a test from what a new machine has, whatever the tests before left: their open
+    ''' forms closed (a form asking to save its changes is answered No), so that no leftover form
+    ''' is taken for the dialog a test waits for; no main window; the program's settings removed
+    ''' from the registry and read again as the start reads them.
+    ''' </summary>
+    Public Sub StartAfresh()
+        Using lDriver As New DialogDriver
+            lDriver.MessageAnswer = Function(pText) DialogResult.No
+            For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                lForm.Close()
+                lForm.Dispose()
+            Next
+        End Using
+        EvvaDor.EntryPoint.MainForm = Nothing
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(EvvaDor.MRConstants.RegistryRootKey, False)
+        EvvaDor.MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
+    End Sub
+
     Public Function FindControl(Of T As Control)(ByVal pParent As Control, ByVal pName As String) As T
         Return CType(pParent.Controls.Find(pName, True)(0), T)
     End Function

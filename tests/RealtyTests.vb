@@ -15,6 +15,7 @@ Public Class RealtyTests
     Private gDialogShownAt As Date
 
     Public Sub New()
+        StartAfresh()
         MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
         Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
         MRConstants.UserName = "Admin"
@@ -303,7 +304,9 @@ Public Class RealtyTests
 
     <Fact>
     Public Sub Pictures_BrowsedViewedAndStoredAsPathOrAsImageDataAsTheSettingSays()
-        Dim lFile As String = Path.Combine(Path.GetTempPath(), "EvvaDorLand_" & Guid.NewGuid().ToString("N") & ".png")
+        ' In the database's own folder: Mono's dialog lists the folder of the last file chosen, and
+        ' closing it while a large folder is still being listed hangs it.
+        Dim lFile As String = Path.Combine(Path.GetDirectoryName(SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection.DataSource), "land.png")
         Using lBitmap As New Drawing.Bitmap(120, 60)
             lBitmap.Save(lFile, Drawing.Imaging.ImageFormat.Png)
         End Using

@@ -23,6 +23,7 @@ Public Class ReportTests
     ''' electric company got a voucher of 250 for the building; Alpha got a warning.
     ''' </summary>
     Public Sub New()
+        StartAfresh()
         gWasArabic = SharedLibrary.SLConstants.IsArabic
         MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
         Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
@@ -61,9 +62,7 @@ Public Class ReportTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         gDriver.Dispose()
-        For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            lForm.Close()
-        Next
+        StartAfresh()
         SetArabic(gWasArabic)
     End Sub
 

@@ -9,6 +9,9 @@ Public Class StartTests
 
     <Fact>
     Public Sub Main_RunsInDemoModeAndLogsTheAdministratorIntoTheConnectedMainWindow()
+        StartAfresh()
+        ' A new process starts in Arabic.
+        SharedLibrary.SLConstants.IsArabic = True
         Dim lDatabase As String = NewDatabaseFile()
         SharedLibrary.SharedLibraryShared.WriteRegistryValue(MRConstants.RegistryRootKey, "DataPath", Path.GetDirectoryName(lDatabase))
         SharedLibrary.SharedLibraryShared.WriteRegistryValue(MRConstants.RegistryRootKey, "DatabaseFileName", lDatabase)
@@ -30,8 +33,6 @@ Public Class StartTests
                                      Return False
                                  End Function
             EntryPoint.Main(New String() {})
-            ' The closed main window is not left for the tests that follow (their reports open in it).
-            EntryPoint.MainForm = Nothing
 
             ' The notice comes before the language setting is read, so it is in Arabic: at most 3
             ' agents and 5 contracts.
