@@ -957,7 +957,7 @@ Public Class eRichTextBox
             ' The message box appears once per invalid spell. The flag is cleared only when an
             ' update ends with no icon tip.
             If Not gInvalidationMessageBoxDisplayed And gEventArgs.InvalidationType <> InvalidationTypeEnum.Valid And (gEventArgs.InvalidationNotification = IEControl.InvalidationNotification.DisplayMessageBox Or gEventArgs.InvalidationNotification = IEControl.InvalidationNotification.DisplayIconAndMessage) Then
-                MsgBox(GetProperInvalidationTip(gEventArgs.InvalidationType), MsgBoxStyle.Information Or CInt(IIf(SLConstants.IsArabic, MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, 0)), SLConstants.ApplicationTitle)
+                MsgBox(GetProperInvalidationTip(gEventArgs.InvalidationType), MsgBoxStyle.Information Or CInt(IIf(SLConstants.IsArabic, MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, 0)), SLConstants.ApplicationTitle.ToString())
                 gInvalidationMessageBoxDisplayed = True
             End If
 

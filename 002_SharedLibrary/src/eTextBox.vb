@@ -1266,7 +1266,7 @@ Public Class eTextBox
             ' The message box is shown once per invalid spell. gInvalidationMessageBoxDisplayed
             ' stays set until a validation produces an empty tip, and showing it always cancels.
             If Not gInvalidationMessageBoxDisplayed And vEventArg.InvalidationType <> SharedLibraryData.InvalidationTypeEnum.Valid And (vEventArg.InvalidationNotification = IEControl.InvalidationNotification.DisplayMessageBox Or vEventArg.InvalidationNotification = IEControl.InvalidationNotification.DisplayIconAndMessage) Then
-                MsgBox(SharedLibraryData.GetProperInvalidationTip(vEventArg.InvalidationType), vbExclamation Or CInt(IIf(SLConstants.IsArabic, MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight, 0)), SLConstants.ApplicationTitle)
+                MsgBox(SharedLibraryData.GetProperInvalidationTip(vEventArg.InvalidationType), vbExclamation Or CInt(IIf(SLConstants.IsArabic, MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight, 0)), SLConstants.ApplicationTitle.ToString())
                 gInvalidationMessageBoxDisplayed = True
                 vEventArg.Cancel = True
             End If
