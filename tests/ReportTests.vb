@@ -287,8 +287,9 @@ Public Class ReportTests
         lViewer = New frmReportViewer
         lViewer.Show(frmReportViewer.ReportTypeEnum.Contracts, cContracts & " WHERE ContractNo = 'none'", Nothing)
         Assert.Equal(New String() {"لا يوجد معلومات للعرض في التقرير"}, gDriver.Messages.ToArray())
-        Assert.False(lViewer.Visible)
-        lViewer.Dispose()
+        ' The viewer that gave up is disposed, so it no longer follows the language (a hidden form's
+        ' layout threw and stopped the language change).
+        Assert.True(lViewer.IsDisposed)
     End Sub
 
 End Class

@@ -184,7 +184,8 @@ Public Class frmReportViewer
     End Sub
 
     ''' <summary>
-    ''' Only Succeded shows the viewer. NoData shows a message and the form stays hidden.
+    ''' Only Succeded shows the viewer. NoData shows a message and disposes the hidden form, which
+    ''' would otherwise stay subscribed to the language change.
     ''' </summary>
     Private Sub ManageOpenReportResult(ByVal pResult As OpenReportReturnEnum)
         Select Case pResult
@@ -193,6 +194,7 @@ Public Class frmReportViewer
 
             Case OpenReportReturnEnum.NoData
                 MsgBoxEx("لا يوجد معلومات للعرض في التقرير", "There is no data in report", MsgBoxStyle.Information)
+                Me.Dispose()
 
         End Select
     End Sub
@@ -205,6 +207,7 @@ Public Class frmReportViewer
 
                 Case OpenReportReturnEnum.NoData
                     MsgBoxEx("لا يوجد معلومات للعرض في التقرير", "There is no data in report", MsgBoxStyle.Information)
+                    Me.Dispose()
 
             End Select
         Catch ex As Exception
@@ -1772,6 +1775,7 @@ Public Class frmReportViewer
 
             Else
                 MsgBoxEx("لا يوجد معلومات للعرض في التقرير", "There is no data in the report", MsgBoxStyle.Information)
+                Me.Dispose()
                 Return False
 
             End If
