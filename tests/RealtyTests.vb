@@ -401,6 +401,23 @@ Public Class RealtyTests
     End Sub
 
     <Fact>
+    Public Sub RealtyBrowser_AChosenRealtyWithoutALandlordReachesTheForm()
+        ' A flat without a landlord chosen for a new alienation: the browser reports it (its empty
+        ' owner name threw before it did), so the form takes its id and name.
+        Dim lFlat As Guid = Guid.NewGuid()
+        Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState) VALUES (?, ?, ?, ?, ?)", lFlat, "1", "Flat 7", 2, 1)
+        Using lDriver As New DialogDriver
+            lDriver.MessageAnswer = Function(pText) DialogResult.No
+            Dim lForm As New frmAlienations(frmAlienations.OpenModeEnum.NewCard)
+            lForm.Show()
+            Dim lBrowser As RealtyBrowser = FindControl(Of RealtyBrowser)(lForm, "rbMain")
+            lBrowser.BuildingID = lFlat
+            Assert.Equal(New Object() {lFlat, "", "Flat 7"}, New Object() {FindControl(Of SharedLibrary.eGUIDBox)(lForm, "gidRCON0BLD_ID").Value, lBrowser.OwnerName, FindControl(Of Control)(lForm, "txtBuildingName").Text})
+            lForm.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Tree_AFloorAddedBelowOrAboveShiftsOnlyItsOwnBuildingsFloors()
         Dim lTowerA As Guid = Guid.NewGuid()
         Dim lTowerB As Guid = Guid.NewGuid()

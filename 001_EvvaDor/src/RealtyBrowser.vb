@@ -153,7 +153,7 @@ Partial Public Class RealtyBrowser
 				' It must come before the next line, which reads BuildingID.
 				_BuildingID = pRow!BuildingID
 				txtTheBuilding.Text = FormatBuildingName(BuildingID)
-				gOwnerName = pRow!OwnerNameA
+				gOwnerName = nvString(pRow!OwnerNameA, "")
 				gRentValue = pRow!RentValue
 				RaiseEvent BuildingChanged(Me)
 			Else
