@@ -433,4 +433,20 @@ Public Class ContractTests
         Assert.Equal({"2|250.5|True|"}, Column("SELECT BillNo || '|' || TheValue || '|' || CASE IsPaid WHEN 0 THEN 'False' ELSE 'True' END || '|' || ifnull(RDAT0PAY_ID, '') FROM RDAT0RCV WHERE RCON0AGN_ID = '{00000000-0000-0000-0000-0000000000a1}'"))
     End Sub
 
+    <Fact>
+    Public Sub ReceiptsLookup_TellsOfAWrongDate()
+        ' The text box's own message (it took the two-language title, which MsgBox refused).
+        Using lDriver As New DialogDriver
+            Dim lLookup As New frmLookupReceive_Spend(frmLookupReceive_Spend.OpenModesEnum.Receive)
+            lLookup.Show()
+            Dim lDate As Control = FindControl(Of Control)(lLookup, "txtFromDate")
+            lDate.Focus()
+            lDate.Text = "45/45/2026"
+            FindControl(Of Control)(lLookup, "txtFromNo").Focus()
+            Assert.Equal({"Value is not a valid date"}, lDriver.Messages.ToArray())
+            lDate.Text = ""
+            lLookup.Close()
+        End Using
+    End Sub
+
 End Class
