@@ -471,6 +471,11 @@ Public Class DataGridBinder
         ' then keeps its old rows; reading Handle creates the window.
         If Not gParentDataGrid.IsHandleCreated Then Dim lHandle As IntPtr = gParentDataGrid.Handle
         CType(gParentDataGrid.BindingContext(gParentDataGrid.DataSource, gParentDataGrid.DataMember), CurrencyManager).Refresh()
+        ' Mono's grid moves to the first row while the Fill still runs, before it knows the rows; the
+        ' move fails inside it and leaves its guard set, so it refused every later move (a click, the
+        ' arrow keys) and only the first row could be chosen. The guard is cleared.
+        Dim lGuard As Reflection.FieldInfo = GetType(DataGrid).GetField("setting_current_cell", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        If lGuard IsNot Nothing Then lGuard.SetValue(gParentDataGrid, False)
     End Sub
 
     ''' <summary>
