@@ -327,7 +327,9 @@ Public Class eDataGrid
     End Property
 
     Private gIsCellDirty As Boolean
-    Public gIsCurrentCellExplicitlyChanged As Boolean
+    ' True outside MoveToCell, so a move by the user (a click, the arrow keys) runs CurrentCellChanged's
+    ' block and the selected row follows it.
+    Public gIsCurrentCellExplicitlyChanged As Boolean = True
 
     Private gIsComboInTheCell As Boolean
 
@@ -742,6 +744,8 @@ Public Class eDataGrid
                 End If
 
                 ManageMonoSelection()
+                ' Mono's grid clears the selection after an arrow key's move, so the row is selected again then.
+                Me.BeginInvoke(New MethodInvoker(AddressOf ManageMonoSelection))
             End If
 
 
