@@ -184,6 +184,7 @@ Public Class frmLookupPayments
                 ' counts any non-zero IsPaid as paid.
                 lvBoolColumn.TrueValue = -1
                 lvBoolColumn.FalseValue = 0
+                SharedLibrary.eDataGrid.ClearEditingRow(lvBoolColumn)
                 .TableStyle.GridColumnStyles.Add(lvBoolColumn)
 
 

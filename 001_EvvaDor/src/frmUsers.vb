@@ -37,6 +37,9 @@ Public Class frmUsers
 
 		'Add any initialization after the InitializeComponent() call
 		InitializeGridTable()
+		For Each lColumn As DataGridBoolColumn In New DataGridBoolColumn() {dgcShowAllowed, dgcAdditionAllowed, dgcUpdateAllowed, dgcDeleteAllowed}
+			SharedLibrary.eDataGrid.ClearEditingRow(lColumn)
+		Next
 
 	End Sub
 

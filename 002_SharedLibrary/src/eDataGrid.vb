@@ -1435,6 +1435,7 @@ Public Class eDataGrid
                             ' A null boolean shows as unchecked.
                             pGridColumnStyle = New DataGridBoolColumn
                             CType(pGridColumnStyle, DataGridBoolColumn).NullValue = False
+                            ClearEditingRow(CType(pGridColumnStyle, DataGridBoolColumn))
                         End If
 
                         pGridColumnStyle.MappingName = pColumn.ColumnName
@@ -1822,6 +1823,15 @@ Public Class eDataGrid
             ErrorMessage(ex, True)
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' For Mono: a new check box column takes row 0 for the row it edits, so that row shows an
+    ''' empty box whatever it holds, and the grid's commit writes the empty box into it.
+    ''' </summary>
+    Public Shared Sub ClearEditingRow(ByVal pColumn As DataGridBoolColumn)
+        Dim lField As Reflection.FieldInfo = GetType(DataGridBoolColumn).GetField("editing_row", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If lField IsNot Nothing Then lField.SetValue(pColumn, -1)
     End Sub
 
     ''' <summary>
