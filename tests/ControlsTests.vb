@@ -1,0 +1,88 @@
+Imports System.Windows.Forms
+Imports EvvaDor
+Imports SharedLibrary.SharedLibraryData
+
+''' <summary>
+''' The shared controls as a person uses them with mouse and keyboard: a lookup list's grid
+''' (eDataGrid filled by its DataGridBinder) moved by a click or the Down key, on a fresh database
+''' connected the way the program connects, as the administrator.
+''' </summary>
+Public Class ControlsTests
+
+    Public Sub New()
+        StartAfresh()
+        MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
+        Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
+        MRConstants.UserName = "Admin"
+        MRConstants.IsAdmin = True
+        ' As EntryPoint.Main starts the library: English, no debug boxes.
+        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
+    End Sub
+
+    Private Shared Sub Press(ByVal pForm As Form, ByVal pButton As String)
+        FindControl(Of Button)(pForm, pButton).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs the grid's own handling of a mouse press or a key, as Mono's grid gets them from X.
+    ''' </summary>
+    Private Shared Sub Send(ByVal pGrid As DataGrid, ByVal pMethod As String, ByVal pArgs As EventArgs)
+        GetType(DataGrid).GetMethod(pMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Type() {pArgs.GetType()}, Nothing).Invoke(pGrid, New Object() {pArgs})
+    End Sub
+
+    Private Shared Sub Click(ByVal pGrid As DataGrid, ByVal pRow As Integer)
+        Dim lCell As Drawing.Rectangle = pGrid.GetCellBounds(pRow, 1)
+        Send(pGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, lCell.X + 5, lCell.Y + 5, 0))
+        Send(pGrid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, lCell.X + 5, lCell.Y + 5, 0))
+    End Sub
+
+    <Fact>
+    Public Sub LookupGrid_AClickOrTheDownKeyMovesToTheRowTheSearchThenChooses()
+        Dim lNames() As String = {"Adel", "Basma", "Camil"}
+        For i As Integer = 0 To 2
+            Dim lCommand As New OleDb.OleDbCommand("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination) VALUES (?, ?, ?, ?, ?)", SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
+            For Each lValue As Object In New Object() {Guid.NewGuid(), i + 1, lNames(i), False, False}
+                lCommand.Parameters.Add(New OleDb.OleDbParameter With {.Value = lValue})
+            Next
+            lCommand.ExecuteNonQuery()
+        Next
+        Using lDriver As New DialogDriver
+            Dim lMove As Action(Of SharedLibrary.eDataGrid)
+            Dim lMoved As Form = Nothing
+            ' The list is shown and moved on one tick and confirmed on a later one, as a person does
+            ' while the dialog's loop runs.
+            lDriver.FormAnswer = Function(pForm)
+                                     If Not TypeOf pForm Is frmLookupAgent Then Return False
+                                     If pForm IsNot lMoved Then
+                                         Press(pForm, "btnShow")
+                                         lMove(FindControl(Of SharedLibrary.eDataGrid)(pForm, "dgResults"))
+                                         lMoved = pForm
+                                         Return False
+                                     End If
+                                     Press(pForm, "btnOK")
+                                     Return True
+                                 End Function
+            Dim lAgents As New frmAgents
+            lAgents.Show()
+            Assert.Equal("Camil", FindControl(Of TextBox)(lAgents, "txtNameA").Text)
+
+            ' A click on the second row's name.
+            lMove = Sub(pGrid) Click(pGrid, 1)
+            FindControl(Of Button)(lAgents, "btnSearch").PerformClick()
+            Assert.Equal("Basma", FindControl(Of TextBox)(lAgents, "txtNameA").Text)
+
+            ' A click on the first row, then the Down key twice.
+            lMove = Sub(pGrid)
+                        Click(pGrid, 0)
+                        Send(pGrid, "ProcessGridKey", New KeyEventArgs(Keys.Down))
+                        Send(pGrid, "ProcessGridKey", New KeyEventArgs(Keys.Down))
+                    End Sub
+            lMoved = Nothing
+            FindControl(Of Button)(lAgents, "btnSearch").PerformClick()
+            Assert.Equal("Camil", FindControl(Of TextBox)(lAgents, "txtNameA").Text)
+            Assert.Empty(lDriver.Messages)
+            lAgents.Close()
+        End Using
+    End Sub
+
+End Class
