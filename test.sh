@@ -21,9 +21,20 @@ mkdir -p tests/results
 export MONO_IOMAP=all
 # The tests write the program's settings into a registry of their own.
 export MONO_REGISTRY_PATH=$(mktemp -d)
-set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/EvvaDor.Tests.dll -noappdomain -parallel none -xml tests/results/results.xml
-set -e
+rm -f tests/results/results.xml
+# A display of its own; the runner is ended once it has written its results, as libgdiplus at
+# times crashes in a finalizer as Mono exits and leaves the runner hanging.
+rm -f tests/results/display
+Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>tests/results/display >/dev/null 2>&1 &
+xvfb=$!
+while [ ! -s tests/results/display ]; do sleep 0.2; done
+export DISPLAY=:$(cat tests/results/display)
+mono "$runner" tests/bin/Debug/net48/EvvaDor.Tests.dll -noappdomain -parallel none -xml tests/results/results.xml &
+tests=$!
+while kill -0 $tests 2>/dev/null && [ ! -s tests/results/results.xml ]; do sleep 1; done
+for i in $(seq 20); do kill -0 $tests 2>/dev/null && sleep 1; done
+kill -9 $tests 2>/dev/null || true
+kill $xvfb 2>/dev/null || true
 python3 - <<'PY'
 import sys, xml.etree.ElementTree as ET
 a = ET.parse("tests/results/results.xml").getroot().find("assembly")
