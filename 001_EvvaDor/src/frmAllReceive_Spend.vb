@@ -212,7 +212,7 @@ Public Class frmAllReceive_Spend
             Dim vFormMode As FormEnum
             Select Case Me.gOpenMode
                 Case OpenModesEnum.Spend
-                    Me.Text = SharedLibraryShared.SwitchStrings("كشف مصاريف بناء", "Building Expenses Statment")
+                    Me.Caption = New SharedLibraryShared.DualStrings("كشف مصاريف بناء", "Building Expenses Statment")
                     gBaseSelectStatment = "SELECT * FROM QR_AllSpend"
                     ' Spend lists only spend destinations, where the designer default lists agents
                     ' that are not.
@@ -244,7 +244,7 @@ Public Class frmAllReceive_Spend
                             Me.lblAgent.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("العميل", "Agent")
                     End Select
                 Case OpenModesEnum.FreeReceive
-                    Me.Text = SharedLibrary.SharedLibraryShared.SwitchStrings("كشف وصولات القبض", "Receits Statment")
+                    Me.Caption = New SharedLibrary.SharedLibraryShared.DualStrings("كشف وصولات القبض", "Receits Statment")
                     ' Free receipts are receipts not tied to any payment; the inner join drops
                     ' receipts without an agent.
                     gBaseSelectStatment = "SELECT RDAT0RCV.BillNo, RDAT0RCV.BillDate, RDAT0RCV.TheValue, RDAT0RCV.TheValueText, RDAT0RCV.IsPaid, RDAT0RCV.PaymentType, RDAT0RCV.CheckNo, RDAT0RCV.CheckDate, RDAT0RCV.BankName, RCON0BLD.NameA AS BuildingName, RCON0LVL.NameA AS Floor, RCON0BLD_1.NameA AS ParentBuildingName, RCON0AGN.NameA AS AgentName, RDAT0RCV.VoucherNo, RDAT0RCV.VoucherDate, RDAT0RCV.Description, RCON0BLD_1.ID AS ParentBuildingID, RCON0AGN.ID AS AgentID, RCON0BLD.ID AS BuildingID FROM RCON0AGN INNER JOIN (RCON0LVL RIGHT JOIN ((RCON0BLD AS RCON0BLD_1 RIGHT JOIN RCON0BLD ON RCON0BLD_1.ID = RCON0BLD.RCON0BLD_ID) RIGHT JOIN RDAT0RCV ON RCON0BLD.ID = RDAT0RCV.RCON0BLD_ID) ON RCON0LVL.ID = RCON0BLD.RCON0LVL_ID) ON RCON0AGN.ID = RDAT0RCV.RCON0AGN_ID WHERE RDAT0RCV.IsRCV <> 0 AND RDAT0RCV.RDAT0PAY_ID IS NULL"

@@ -731,7 +731,7 @@ Public Class frmDatabase
         Try
             Select Case gMode
                 Case DatabaseFormModesEnum.Backup
-                    Me.Text = SwitchStrings("نسخ احتياطي", "Backup")
+                    Me.Caption = New DualStrings("نسخ احتياطي", "Backup")
                     Me.lblFileName.Text = SwitchStrings("اسم ومسار النسخة الاحتياطية", "Backup file name")
                     Me.lblTip.Text = SwitchStrings("يمكنك أن تنشأ نسخة احتياطية لقاعدة البيانات الحالية من هذه النافذة. اضغط (اقتراح اسم جديد) للحصول على اسم مناسب للنسخة الاحتياطية الجديدة, أو أدخل اسم ومسار النسخة الاحتياطية بنفسك", "You can create a backup copy of the current database, click 'suggest new name' or provide a name yourself")
                     HideControls(True, True, False)
@@ -743,7 +743,7 @@ Public Class frmDatabase
                     Me.lblFileName.Text = SwitchStrings("اسم ومسار قاعدة موجودة", "Database file name")
                     HideControls(True, True, False)
                 Case DatabaseFormModesEnum.ShowCurrent
-                    Me.Text = SwitchStrings("قاعدة البيانات الحالية", "Current Database")
+                    Me.Caption = New DualStrings("قاعدة البيانات الحالية", "Current Database")
                     Me.lblTip.Text = SwitchStrings("هذا اسم ومسار قاعدة البيانات الحالية حيث يتم تخزين كافة المعلومات فيها, يمكنك إنشاء قاعدة جديدة فارغة أو تغيير القاعدة الحالية أو عمل نسخة احتياطية لها وإمكانيات أخرى يمكن الوصول إليها من قائمة بيانات", "This is the file name of the current database where you can create a new database, change the current database or make a backup copy")
                     HideControls(True, False, True)
                     ' ShowCurrent keeps only the current path and version. Cancel is hidden and OK
