@@ -95,17 +95,6 @@ Public Class AdminTests
         Return pMain.MdiChildren.OfType(Of T)().Last()
     End Function
 
-    ''' <summary>
-    ''' Gives a bound control a value as a person's edit does when the control is left.
-    ''' </summary>
-    Private Shared Sub Enter(ByVal pForm As Form, ByVal pControl As String, ByVal pValue As Object)
-        CType(FindControl(Of Control)(pForm, pControl), SharedLibrary.IEControl).Value = pValue
-    End Sub
-
-    Private Shared Sub Press(ByVal pForm As Form, ByVal pButton As String)
-        FindControl(Of Button)(pForm, pButton).PerformClick()
-    End Sub
-
     Private Shared Sub Execute(ByVal pSql As String)
         RunSql(SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection, pSql)
     End Sub

@@ -38,16 +38,6 @@ Public Class ContractTests
         Next
     End Sub
 
-    Private Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
-        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-        For Each lValue As Object In pValues
-            Dim lParameter As New OleDb.OleDbParameter
-            lParameter.Value = lValue
-            lCommand.Parameters.Add(lParameter)
-        Next
-        lCommand.ExecuteNonQuery()
-    End Sub
-
     Private Shared Function Column(ByVal pSql As String) As String()
         Return DlookupTable(pSql).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray()
     End Function

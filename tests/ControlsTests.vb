@@ -10,17 +10,7 @@ Imports SharedLibrary.SharedLibraryData
 Public Class ControlsTests
 
     Public Sub New()
-        StartAfresh()
-        MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
-        Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
-        MRConstants.UserName = "Admin"
-        MRConstants.IsAdmin = True
-        ' As EntryPoint.Main starts the library: English, no debug boxes.
-        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
-    End Sub
-
-    Private Shared Sub Press(ByVal pForm As Form, ByVal pButton As String)
-        FindControl(Of Button)(pForm, pButton).PerformClick()
+        ConnectAsAdministrator()
     End Sub
 
     ''' <summary>

@@ -24,15 +24,6 @@ Public Class DocumentTests
         Return lDatabase
     End Function
 
-    Private Shared Sub Exec(ByVal pSql As String, ByVal ParamArray pValues() As Object)
-        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-        For Each lValue As Object In pValues
-            Dim lParameter As New OleDb.OleDbParameter() : lParameter.Value = lValue
-            lCommand.Parameters.Add(lParameter)
-        Next
-        lCommand.ExecuteNonQuery()
-    End Sub
-
     ''' <summary>
     ''' An agent renting flat "Flat 1" (floor-less, landlord Olga) of building "Tower" under contract C-7; returns
     ''' the contract. With pReceipts, the contract's payments 1..3 have receipts 1..3 of 100, 200
@@ -40,15 +31,15 @@ Public Class DocumentTests
     ''' </summary>
     Private Shared Function AddRentedFlat(ByVal pReceipts As Boolean) As Guid
         Dim lAgent As Guid = Guid.NewGuid, lOwner As Guid = Guid.NewGuid, lBuilding As Guid = Guid.NewGuid, lFlat As Guid = Guid.NewGuid, lContract As Guid = Guid.NewGuid
-        Exec("INSERT INTO RCON0AGN (ID, Code, NameA, ID_No) VALUES (?, 1, 'Sami', '12345')", lAgent)
-        Exec("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, Address) VALUES (?, '1', 'Tower', 1, 1, 'Main St 5')", lBuilding)
-        Exec("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner) VALUES (?, 1, 'Olga', -1)", lOwner)
-        Exec("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0BLD_ID, RCON0OWN_ID) VALUES (?, '1', 'Flat 1', 2, 2, ?, ?)", lFlat, lBuilding, lOwner)
-        Exec("INSERT INTO RDAT0CNT (ID, ContractNo, Type, RCON0AGN_ID, RCON0BLD_ID, FromDate, ToDate, TheValue) VALUES (?, 'C-7', 0, ?, ?, ?, ?, 1200)", lContract, lAgent, lFlat, New Date(2026, 1, 1), New Date(2026, 12, 31))
+        Execute("INSERT INTO RCON0AGN (ID, Code, NameA, ID_No) VALUES (?, 1, 'Sami', '12345')", lAgent)
+        Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, Address) VALUES (?, '1', 'Tower', 1, 1, 'Main St 5')", lBuilding)
+        Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner) VALUES (?, 1, 'Olga', -1)", lOwner)
+        Execute("INSERT INTO RCON0BLD (ID, Code, NameA, BType, BState, RCON0BLD_ID, RCON0OWN_ID) VALUES (?, '1', 'Flat 1', 2, 2, ?, ?)", lFlat, lBuilding, lOwner)
+        Execute("INSERT INTO RDAT0CNT (ID, ContractNo, Type, RCON0AGN_ID, RCON0BLD_ID, FromDate, ToDate, TheValue) VALUES (?, 'C-7', 0, ?, ?, ?, ?, 1200)", lContract, lAgent, lFlat, New Date(2026, 1, 1), New Date(2026, 12, 31))
         For lIndex As Integer = 1 To If(pReceipts, 3, 0)
             Dim lPayment As Guid = Guid.NewGuid
-            Exec("INSERT INTO RDAT0PAY (ID, RDAT0CNT_ID, PayNo, PayDate, PayValue) VALUES (?, ?, ?, ?, ?)", lPayment, lContract, lIndex, New Date(2026, lIndex, 1), 100 * lIndex)
-            Exec("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, BillDate, RCON0AGN_ID, RDAT0PAY_ID, TheValue, FromAgentName, PaymentType, IsPaid) VALUES (?, -1, ?, ?, ?, ?, ?, 'Sami', 1, ?)", Guid.NewGuid, lIndex, New Date(2026, lIndex, 2), lAgent, lPayment, 100 * lIndex, If(lIndex = 1, -1, 0))
+            Execute("INSERT INTO RDAT0PAY (ID, RDAT0CNT_ID, PayNo, PayDate, PayValue) VALUES (?, ?, ?, ?, ?)", lPayment, lContract, lIndex, New Date(2026, lIndex, 1), 100 * lIndex)
+            Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, BillDate, RCON0AGN_ID, RDAT0PAY_ID, TheValue, FromAgentName, PaymentType, IsPaid) VALUES (?, -1, ?, ?, ?, ?, ?, 'Sami', 1, ?)", Guid.NewGuid, lIndex, New Date(2026, lIndex, 2), lAgent, lPayment, 100 * lIndex, If(lIndex = 1, -1, 0))
         Next
         Return lContract
     End Function

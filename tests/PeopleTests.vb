@@ -12,23 +12,7 @@ Public Class PeopleTests
     Private Const cDemoMessage As String = "No more than 3 agents can be added in demo mode" & vbNewLine & "Please call the distributor for a full version"
 
     Public Sub New()
-        StartAfresh()
-        MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
-        Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
-        MRConstants.UserName = "Admin"
-        MRConstants.IsAdmin = True
-        ' As EntryPoint.Main starts the library: English, no debug boxes.
-        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
-    End Sub
-
-    Private Shared Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
-        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-        For Each lValue As Object In pValues
-            Dim lParameter As New OleDb.OleDbParameter
-            lParameter.Value = lValue
-            lCommand.Parameters.Add(lParameter)
-        Next
-        lCommand.ExecuteNonQuery()
+        ConnectAsAdministrator()
     End Sub
 
     Private Shared Function AddPerson(ByVal pCode As Integer, ByVal pName As String, ByVal pIsOwner As Boolean) As Guid
@@ -42,24 +26,6 @@ Public Class PeopleTests
     Private Shared Function Rows(ByVal pSql As String) As String()
         Return DlookupTable(pSql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
     End Function
-
-    Private Shared Function Member(Of T)(ByVal pObject As Object, ByVal pName As String) As T
-        Dim lFlags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
-        Dim lProperty As Reflection.PropertyInfo = pObject.GetType().GetProperty(pName, lFlags)
-        If lProperty IsNot Nothing Then Return CType(lProperty.GetValue(pObject, Nothing), T)
-        Return CType(pObject.GetType().GetField(pName, lFlags).GetValue(pObject), T)
-    End Function
-
-    ''' <summary>
-    ''' Gives a bound control a value as a person's edit does when the control is left.
-    ''' </summary>
-    Private Shared Sub Enter(ByVal pForm As Form, ByVal pControl As String, ByVal pValue As Object)
-        CType(FindControl(Of Control)(pForm, pControl), SharedLibrary.IEControl).Value = pValue
-    End Sub
-
-    Private Shared Sub Press(ByVal pForm As Form, ByVal pButton As String)
-        FindControl(Of Button)(pForm, pButton).PerformClick()
-    End Sub
 
     Private Shared Function Binder(ByVal pForm As Form) As SharedLibrary.DataBinder
         Return FindControl(Of SharedLibrary.DataBinder)(pForm, CStr(IIf(TypeOf pForm Is frmAgents, "dbAgents", IIf(TypeOf pForm Is frmOwners, "dbOwners", "dbMain"))))

@@ -103,6 +103,54 @@ Public Module ProgramHarness
         EvvaDor.MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
     End Sub
 
+    ''' <summary>
+    ''' Connects to a fresh database the way the program does, as the administrator the login
+    ''' sets, after StartAfresh.
+    ''' </summary>
+    Public Sub ConnectAsAdministrator()
+        StartAfresh()
+        EvvaDor.MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
+        Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, EvvaDor.mdlShared.EstablishMainConnection(NewDatabaseFile(), SharedLibrary.SharedLibraryData.OleConnectionOpenModesEnum.ShareDenyNone))
+        EvvaDor.MRConstants.UserName = "Admin"
+        EvvaDor.MRConstants.IsAdmin = True
+        ' As EntryPoint.Main starts the library: English, no debug boxes.
+        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
+    End Sub
+
+    ''' <summary>
+    ''' Runs a statement on the program's connection with its ? parameters in order.
+    ''' </summary>
+    Public Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
+        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
+        For Each lValue As Object In pValues
+            Dim lParameter As New OleDb.OleDbParameter
+            lParameter.Value = lValue
+            lCommand.Parameters.Add(lParameter)
+        Next
+        lCommand.ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>
+    ''' A Friend member of a form (a WithEvents menu item, a binder), read by name.
+    ''' </summary>
+    Public Function Member(Of T)(ByVal pObject As Object, ByVal pName As String) As T
+        Dim lFlags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim lProperty As Reflection.PropertyInfo = pObject.GetType().GetProperty(pName, lFlags)
+        If lProperty IsNot Nothing Then Return CType(lProperty.GetValue(pObject, Nothing), T)
+        Return CType(pObject.GetType().GetField(pName, lFlags).GetValue(pObject), T)
+    End Function
+
+    ''' <summary>
+    ''' Gives a bound control a value as a person's edit does when the control is left.
+    ''' </summary>
+    Public Sub Enter(ByVal pForm As Form, ByVal pControl As String, ByVal pValue As Object)
+        CType(FindControl(Of Control)(pForm, pControl), SharedLibrary.IEControl).Value = pValue
+    End Sub
+
+    Public Sub Press(ByVal pForm As Form, ByVal pButton As String)
+        FindControl(Of Button)(pForm, pButton).PerformClick()
+    End Sub
+
     Public Function FindControl(Of T As Control)(ByVal pParent As Control, ByVal pName As String) As T
         Return CType(pParent.Controls.Find(pName, True)(0), T)
     End Function

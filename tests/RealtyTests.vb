@@ -15,13 +15,7 @@ Public Class RealtyTests
     Private gDialogShownAt As Date
 
     Public Sub New()
-        StartAfresh()
-        MRConstants.Initialize(False, Not SharedLibrary.SharedLibraryWibu.Dongle(False))
-        Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
-        MRConstants.UserName = "Admin"
-        MRConstants.IsAdmin = True
-        ' As EntryPoint.Main starts the library: English, no debug boxes.
-        SharedLibrary.SLConstants.Initialize(False, False, New SharedLibrary.SharedLibraryShared.DualStrings("الميزان للإيجارات", "EvvaDor"))
+        ConnectAsAdministrator()
         Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination) VALUES (?, ?, ?, ?, ?)", gOwnerID, 1, "Owner One", True, False)
     End Sub
 
@@ -33,28 +27,8 @@ Public Class RealtyTests
         SharedLibrary.SLConstants.IsArabic = gWasArabic
     End Sub
 
-    Private Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
-        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-        For Each lValue As Object In pValues
-            Dim lParameter As New OleDb.OleDbParameter
-            lParameter.Value = lValue
-            lCommand.Parameters.Add(lParameter)
-        Next
-        lCommand.ExecuteNonQuery()
-    End Sub
-
     Private Shared Function Lookup(ByVal pSql As String) As Object
         Return DLookUp(pSql)
-    End Function
-
-    ''' <summary>
-    ''' A Friend member of a form (a WithEvents menu item, a binder), read by name.
-    ''' </summary>
-    Private Shared Function Member(Of T)(ByVal pObject As Object, ByVal pName As String) As T
-        Dim lFlags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
-        Dim lProperty As Reflection.PropertyInfo = pObject.GetType().GetProperty(pName, lFlags)
-        If lProperty IsNot Nothing Then Return CType(lProperty.GetValue(pObject, Nothing), T)
-        Return CType(pObject.GetType().GetField(pName, lFlags).GetValue(pObject), T)
     End Function
 
     Private Shared Sub Click(ByVal pForm As Form, ByVal pMenuItem As String)

@@ -75,16 +75,6 @@ Public Class ReportTests
         GetType(SharedLibrary.SLConstants).GetField("gIsArabic", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, pIsArabic)
     End Sub
 
-    Private Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
-        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-        For Each lValue As Object In pValues
-            Dim lParameter As New OleDb.OleDbParameter
-            lParameter.Value = lValue
-            lCommand.Parameters.Add(lParameter)
-        Next
-        lCommand.ExecuteNonQuery()
-    End Sub
-
     ''' <summary>
     ''' Shows the form, presses its buttons in order and returns the report viewer that opened (the
     ''' last one shown).

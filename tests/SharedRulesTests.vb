@@ -12,16 +12,6 @@ Public Class SharedRulesTests
         Assert.Equal(SharedLibrary.SharedLibrarySharedComponents.EstablishOleConnectionResultsEnum.Success, mdlShared.EstablishMainConnection(NewDatabaseFile(), OleConnectionOpenModesEnum.ShareDenyNone))
     End Sub
 
-    Private Sub Execute(ByVal pSql As String, ByVal ParamArray pValues() As Object)
-        Dim lCommand As New OleDb.OleDbCommand(pSql, SharedLibrary.SharedLibrarySharedComponents.SharedLibraryResourcesManager.OleMainConnection)
-        For Each lValue As Object In pValues
-            Dim lParameter As New OleDb.OleDbParameter
-            lParameter.Value = lValue
-            lCommand.Parameters.Add(lParameter)
-        Next
-        lCommand.ExecuteNonQuery()
-    End Sub
-
     <Fact>
     Public Sub IsActionAllowed_AdministratorMayAllAUserFollowsHisRowsAndAScreenWithoutARowIsAllowed()
         Dim lUserID As Guid = Guid.NewGuid()
