@@ -1203,12 +1203,10 @@ Public Class eDataGrid
         End Try
     End Sub
 
-
     ''' <summary>
     ''' A failing Changed subscriber is passed to ErrorMessage instead of reaching the caller.
     ''' </summary>
     Private Sub EventChangedRaiser()
-
         Try
             RaiseEvent Changed(Me)
         Catch er As Exception
