@@ -97,6 +97,9 @@ Partial Public Class eForm
    Private Overloads Sub PrepareLayout(ByVal pFlags As PrepareLayoutFlags)
 
       If Me.IsFixedLayout Then Exit Sub
+      ' A form never shown has gathered no controls yet (a report viewer that found no data, a
+      ' hidden MDI child); OnLoading lays it out in the language of the moment when it is shown.
+      If gAllControls Is Nothing Then Exit Sub
 
       Try
          If Me.IsMdiContainer Then
@@ -135,8 +138,7 @@ Partial Public Class eForm
             End If
          End If
 
-         ' gAllControls must already be filled by GatherAllControls; the loops below read it
-         ' without a check.
+         ' gAllControls was filled by GatherAllControls (a form without it left above).
          Dim lControls As ArrayList = gAllControls
          Dim lControlsMaxIndex As Int32 = (lControls.Count - 1)
 
