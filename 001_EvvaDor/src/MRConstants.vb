@@ -394,8 +394,10 @@ Public Class MRConstants
             If gSellContractFilesPath = "" Then SellContractFilesPath = GetDefaultDocumentsPath()
             gAlienationTemplateFileName = CType(ReadRegistryValue(RegistryRootKey, RegistryValue.AlienationTemplateFile, ""), String)
             If gAlienationTemplateFileName = "" Then AlienationTemplateFileName = GetDefaultAlienationTemplateFileName()
-            ' There is no default here, so an unset name stays empty.
+            ' There are no defaults here, so an unset name stays empty.
             gRentReceiptTemplateFileName = CType(ReadRegistryValue(RegistryRootKey, RegistryValue.RentReceiptTemplateFile, ""), String)
+            gSellReceiptTemplateFileName = CType(ReadRegistryValue(RegistryRootKey, RegistryValue.SellReceiptTemplateFile, ""), String)
+            gReceiptTemplateFileName = CType(ReadRegistryValue(RegistryRootKey, RegistryValue.ReceiptTemplateFile, ""), String)
             gLastLoginUserName = CType(ReadRegistryValue(RegistryRootKey, RegistryValue.LastLoginUserName, ""), String)
             gAlienationFilesPath = CType(ReadRegistryValue(RegistryRootKey, RegistryValue.AlienationFilesPath, ""), String)
             If gAlienationFilesPath = "" Then AlienationFilesPath = GetDefaultDocumentsPath()

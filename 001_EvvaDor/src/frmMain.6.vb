@@ -178,6 +178,7 @@ Partial Public Class frmMain
 		Else
 			SharedLibrary.SLConstants.IsArabic = True
 		End If
+		WriteRegistryValue(RegistryRootKey, RegistryValue.IsArabic, SharedLibrary.SLConstants.IsArabic)
 
 	End Sub
 
