@@ -221,19 +221,24 @@ Public Class DocumentTests
                 lForm.Show() : Application.DoEvents()
                 FindControl(Of eTextBox)(lForm, "txtAgent_Name").Value = lAgent
                 FindControl(Of eTextBox)(lForm, "txtAgent_ID_No").Value = "P-" & lAgent.Length
+                ' Sami's identity type is left as a new card shows it (ID); the others are passports.
                 Dim lIdentity As eComboBox = FindControl(Of eComboBox)(lForm, "cboIdendityType")
-                lIdentity.SelectedIndex = 1
-                lForm.GetType().GetMethod("cboID_No_Type_SelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lForm, New Object() {lIdentity, EventArgs.Empty})
+                Assert.Equal(0, lIdentity.SelectedIndex)
+                If lAgent <> "Sami" Then
+                    lIdentity.SelectedIndex = 1
+                    lForm.GetType().GetMethod("cboID_No_Type_SelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lForm, New Object() {lIdentity, EventArgs.Empty})
+                End If
                 FindControl(Of RealtyBrowser)(lForm, "rbMain").BuildingID = lFlat
                 Click(lForm, "btnOK")
                 If lForm.Visible Then Click(lForm, "btnCancel")
             Next
             Assert.Contains("Please enter agent name", lDriver.Messages)
-            Assert.Equal(New String() {"1|Sami|P-4|False", "2|Rana|P-4|False"}, Rows("SELECT Code, Agent_Name, Agent_ID_No, IsCivilian_ID_No FROM RDAT0ALN ORDER BY Code"))
+            Assert.Equal(New String() {"1|Sami|P-4|True", "2|Rana|P-4|False"}, Rows("SELECT Code, Agent_Name, Agent_ID_No, IsCivilian_ID_No FROM RDAT0ALN ORDER BY Code"))
 
             ' The list opens on the last alienation; its file is built from the template.
             Dim lAll As New frmAlienations(frmAlienations.OpenModeEnum.Normal)
             lAll.Show() : Application.DoEvents()
+            Assert.Equal(1, FindControl(Of eComboBox)(lAll, "cboIdendityType").SelectedIndex)
             Click(lAll, "btnBuildAlienationFile")
             Dim lFile As String = CStr(SharedLibraryData.DLookUp("SELECT AlienationFileName FROM RDAT0ALN WHERE Code = 2"))
             Assert.Equal(Path.Combine(lFolder, "Rana_" & FindControl(Of RealtyBrowser)(lAll, "rbMain").BuildingName & "_2"), lFile)

@@ -197,7 +197,7 @@ CREATE TABLE RDAT0ALN (
     TheBuilding TEXT(255),
     Agent_Name TEXT(255),
     Agent_ID_No TEXT(255),
-    IsCivilian_ID_No YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    IsCivilian_ID_No YESNO NOT NULL ON CONFLICT REPLACE DEFAULT -1,
     AlienationFileName TEXT(255));
 
 -- Contracts, Type 0 rent / 1 sell (frmContracts*); the contract number is unique.
