@@ -156,6 +156,28 @@ Public Class PeopleTests
         Assert.Equal(New String() {"Samir Khoury"}, Rows("SELECT NameA FROM RCON0AGN WHERE IsOwner <> 0"))
     End Sub
 
+    <Fact>
+    Public Sub Owners_ATypedEditIsUndoneByUndoAndSavedByTheCommitButton()
+        AddPerson(1, "Samir Khoury", True)
+        AddPerson(2, "Huda Mansour", True)
+        Execute("UPDATE RCON0AGN SET Phone1 = '111'")
+        Using lDriver As New DialogDriver
+            Dim lOwners As New frmOwners
+            lOwners.Show()
+            ' Typing raises the box's Changed, not a Value set in code.
+            Dim lPhone As TextBox = FindControl(Of TextBox)(lOwners, "txtPhone1")
+            lPhone.Focus()
+            lPhone.Text = "555"
+            Press(lOwners, "btnUndo")
+            Assert.Equal("111", lPhone.Text)
+            lPhone.Text = "777"
+            FindControl(Of TextBox)(lOwners, "txtPhone2").Focus()
+            Press(lOwners, "btnCommit")
+            Assert.Equal(New String() {"111", "777"}, Rows("SELECT Phone1 FROM RCON0AGN ORDER BY Phone1"))
+            lOwners.Close()
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The agent PictureManager's Browse button, as its toolbar hands the click on.
     ''' </summary>

@@ -147,8 +147,12 @@ Public Module ProgramHarness
         CType(FindControl(Of Control)(pForm, pControl), SharedLibrary.IEControl).Value = pValue
     End Sub
 
+    ''' <summary>
+    ''' Clicks a button as a person can: Mono's PerformClick clicks a disabled one too.
+    ''' </summary>
     Public Sub Press(ByVal pForm As Form, ByVal pButton As String)
-        FindControl(Of Button)(pForm, pButton).PerformClick()
+        Dim lButton As Button = FindControl(Of Button)(pForm, pButton)
+        If lButton.Enabled Then lButton.PerformClick()
     End Sub
 
     Public Function FindControl(Of T As Control)(ByVal pParent As Control, ByVal pName As String) As T

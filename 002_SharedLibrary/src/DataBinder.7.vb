@@ -94,7 +94,7 @@ Partial Public Class DataBinder
         ' recolour.
         If Not gIsDirty Then
 
-            EnableButtons(CInt(TriState.UseDefault), gIsDeletionAllowed, gIsAdditionAllowed, True, False, False, False)
+            EnableButtons(CInt(TriState.True), gIsDeletionAllowed, gIsAdditionAllowed, True, False, False, False)
             ' For rows that were not newly added, the last button flags are also turned on. A grid
             ' change turns on only the last one.
             If CurrentRow.RowState <> CInt(DataRowState.Added) Then
