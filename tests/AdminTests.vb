@@ -46,6 +46,19 @@ Public Class AdminTests
     End Sub
 
     ''' <summary>
+    ''' Runs each try in a tick of its own, as a person's clicks come, recording whether the form
+    ''' was still open before it; a closed form ends the tries.
+    ''' </summary>
+    Private Shared Sub InTurn(ByVal pForm As Form, ByVal pOpen As List(Of Boolean), ByVal ParamArray pTries() As Action)
+        Later(Sub()
+                  pOpen.Add(pForm.Visible)
+                  If Not pForm.Visible Then Return
+                  pTries(0)()
+                  If pTries.Length > 1 Then InTurn(pForm, pOpen, pTries.Skip(1).ToArray())
+              End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Starts the program, logs in and runs pInMain in the main window once its constructor (and
     ''' every connection dialog in it) is done, then closes the program. An exception in pInMain
     ''' fails the test.
@@ -62,7 +75,7 @@ Public Class AdminTests
                                          Later(Sub() lAnswer(pForm))
                                          Return True
                                      End If
-                                     If TypeOf pForm Is frmMain AndAlso pForm.Text.StartsWith("EvvaDor -") AndAlso Not lDone AndAlso Not New StackTrace().ToString().Contains("frmMain..ctor") Then
+                                     If TypeOf pForm Is frmMain AndAlso (pForm.Text.StartsWith("EvvaDor -") OrElse pForm.Text.EndsWith("<المدير>")) AndAlso Not lDone AndAlso Not New StackTrace().ToString().Contains("frmMain..ctor") Then
                                          lDone = True
                                          Later(Sub()
                                                    Try
@@ -147,21 +160,18 @@ Public Class AdminTests
     <Fact>
     Public Sub Users_ALoginOrPasswordChangeGoesThroughOnlyWithTheRightOldPasswordAndConfirmation()
         RunProgram("Admin", "", Sub(pMain) mdlShared.SetUserPassword("Admin", "secret"))
-        ' A wrong password keeps the login open; the right one gets in.
-        Dim lTries As New List(Of String)({"wrong", "secret"})
+        ' A wrong password keeps the login open for another try; the right one gets in.
+        Dim lOpen As New List(Of Boolean)
+        Dim lTitles As New List(Of String)
+        Dim lTries As Action(Of Form) = Sub(pForm) InTurn(pForm, lOpen, Sub() LogIn(pForm, "Admin", "wrong"), Sub() LogIn(pForm, "Admin", "secret"))
         Using lDriver As New DialogDriver
             lDriver.FormAnswer = Function(pForm)
                                      If TypeOf pForm Is frmLogin Then
-                                         Later(Sub()
-                                                   For Each lPassword As String In lTries
-                                                       If Not pForm.Visible Then Exit For
-                                                       FindControl(Of TextBox)(pForm, "txtPassword").Text = lPassword
-                                                       Press(pForm, "btnOK")
-                                                   Next
-                                               End Sub)
+                                         lTries(pForm)
                                          Return True
                                      End If
-                                     If TypeOf pForm Is frmMain AndAlso pForm.Text.Contains("Administrator") AndAlso Not New StackTrace().ToString().Contains("frmMain..ctor") Then
+                                     If TypeOf pForm Is frmMain AndAlso Not New StackTrace().ToString().Contains("frmMain..ctor") Then
+                                         lTitles.Add(pForm.Text)
                                          pForm.Close()
                                          Return True
                                      End If
@@ -169,23 +179,33 @@ Public Class AdminTests
                                  End Function
             EntryPoint.Main(New String() {})
             Assert.Contains("The password is not correct", lDriver.Messages)
+            ' Cancel at the start's login ends the program, as nobody logged in.
+            lTries = Sub(pForm) InTurn(pForm, lOpen, Sub() Press(pForm, "btnCancel"))
+            EntryPoint.Main(New String() {})
         End Using
         EntryPoint.MainForm = Nothing
         SharedLibrary.SLConstants.IsArabic = gWasArabic
+        Assert.Equal({True, True, True}, lOpen.ToArray())
+        Assert.Equal({"EvvaDor - <Administrator>"}, lTitles.ToArray())
 
         ' Change password: a wrong old password, then a confirmation that differs, keep the dialog
         ' open and the password as it was; the third try stores the new one.
         Dim lSteps As String()() = {New String() {"wrong", "n1", "n1"}, New String() {"secret", "n1", "n2"}, New String() {"secret", "n1", "n1"}}
-        gAnswers(GetType(frmChangePassword)) = Sub(pForm)
-                                                   For Each lStep As String() In lSteps
-                                                       FindControl(Of TextBox)(pForm, "txtOldPassword").Text = lStep(0)
-                                                       FindControl(Of TextBox)(pForm, "txtNewPassword").Text = lStep(1)
-                                                       FindControl(Of TextBox)(pForm, "txtPasswordConfirmation").Text = lStep(2)
-                                                       Press(pForm, "btnOK")
-                                                       If lStep(2) <> "n1" Then Assert.Equal("secret", mdlShared.DecryptString(CType(DLookUp("SELECT UserPassword FROM RCON0USR"), Byte())))
-                                                   Next
-                                               End Sub
+        Dim lChanges As New List(Of Action)
+        For Each lStep As String() In lSteps
+            lChanges.Add(Sub()
+                           Dim lForm As Form = Application.OpenForms.OfType(Of frmChangePassword)().Single()
+                           FindControl(Of TextBox)(lForm, "txtOldPassword").Text = lStep(0)
+                           FindControl(Of TextBox)(lForm, "txtNewPassword").Text = lStep(1)
+                           FindControl(Of TextBox)(lForm, "txtPasswordConfirmation").Text = lStep(2)
+                           Press(lForm, "btnOK")
+                           If lStep(2) <> "n1" Then Assert.Equal("secret", mdlShared.DecryptString(CType(DLookUp("SELECT UserPassword FROM RCON0USR"), Byte())))
+                       End Sub)
+        Next
+        lOpen.Clear()
+        gAnswers(GetType(frmChangePassword)) = Sub(pForm) InTurn(pForm, lOpen, lChanges.ToArray())
         RunProgram("Admin", "secret", Sub(pMain) MenuItem(pMain, "mnuChangePassword").PerformClick())
+        Assert.Equal({True, True, True}, lOpen.ToArray())
         Assert.Equal({"The password is not correct", "The new password and the confirmed one are not the same"}, gMessages.Skip(1).ToArray())
         RunProgram("Admin", "n1", Sub(pMain) Assert.Equal("EvvaDor - <Administrator>", pMain.Text))
     End Sub
@@ -194,6 +214,10 @@ Public Class AdminTests
     Public Sub Options_GoToTheRegistryAndTheReportHeaderToTheDatabase()
         Dim lTemplate As String = Path.Combine(gFolder, "Lease.rtf")
         File.WriteAllText(lTemplate, "{\rtf1 Lease}")
+        Dim lSellReceipt As String = Path.Combine(gFolder, "SellReceipt.rtf")
+        Dim lFreeReceipt As String = Path.Combine(gFolder, "Receipt.rtf")
+        File.WriteAllText(lSellReceipt, "{\rtf1 Sell receipt}")
+        File.WriteAllText(lFreeReceipt, "{\rtf1 Receipt}")
         ' Each line is written to its row when it is left.
         gAnswers(GetType(frmEditReportHeader)) = Sub(pForm)
                                                      FindControl(Of Control)(pForm, "txtLine1").Focus()
@@ -218,17 +242,35 @@ Public Class AdminTests
                                     Assert.NotEqual(lTemplate, Setting("ContractTemplateFileName"))
                                     Enter(lOptions, "txtCurrencyName", "Dollar")
                                     Enter(lOptions, "txtCurrencyFraction", "Cent")
+                                    Enter(lOptions, "txtSellReceiptTemplate", lSellReceipt)
+                                    Enter(lOptions, "txtReceiptTemplate", lFreeReceipt)
                                     FindControl(Of ComboBox)(lOptions, "cboImageStorageType").SelectedIndex = 1
                                     FindControl(Of CheckBox)(lOptions, "chkDisplayReportHeader").Checked = True
                                     Enter(lOptions, "txtReportHeaderNameA", "Head office")
                                     Press(lOptions, "btnEditReportHeaderText")
                                     Press(lOptions, "btnOK")
                                     Assert.False(lOptions.Visible)
+                                    MenuItem(pMain, "mnuChangeLanguage").PerformClick()
                                 End Sub)
         Assert.Equal({"Dollar", "Cent", lTemplate, gFolder, "1", "-1"}, {Setting("CurrencyName"), Setting("CurrencyFractionName"), Setting("ContractTemplateFileName"), Setting("ContractFilesPath"), Setting("ImageStorageType"), Setting("ReportHeaderVisible")})
         Assert.Equal("Head office", Value("SELECT NameA FROM RCON0THH"))
         Assert.Equal("Realty office|Main street 5", Value("SELECT TextLine1 & '|' & TextLine2 FROM RCON0RHT"))
         Assert.Equal("10|Realty office", Value("SELECT COUNT(*) & '|' & MAX(TextValue) FROM RCON0THL"))
+
+        ' The next start, with nothing kept but the registry, shows the receipt templates (which
+        ' the receipts' print reads) and is in the language switched to.
+        MRConstants.SellReceiptTemplateFileName = ""
+        MRConstants.ReceiptTemplateFileName = ""
+        SetSetting("SellReceiptTemplateFileName", lSellReceipt)
+        SetSetting("ReceiptTemplateFileName", lFreeReceipt)
+        RunProgram("Admin", "", Sub(pMain)
+                                    Assert.Equal("مساعدة", MenuItem(pMain, "mnuHelp").Text)
+                                    MenuItem(pMain, "mnuGeneralConstants").PerformClick()
+                                    Dim lOptions As frmConstants = Child(Of frmConstants)(pMain)
+                                    Assert.Equal({lSellReceipt, lFreeReceipt}, {FindControl(Of Control)(lOptions, "txtSellReceiptTemplate").Text, FindControl(Of Control)(lOptions, "txtReceiptTemplate").Text})
+                                    lOptions.Close()
+                                End Sub)
+        Assert.Equal(lSellReceipt, MRConstants.SellReceiptTemplateFileName)
     End Sub
 
     <Fact>

@@ -56,8 +56,8 @@ Public Module EntryPoint
                                                           OleConnectionOpenModesEnum.ShareDenyNone), _
                                    MRConstants.DatabaseFileName)
 
-            ' This blocks until the main form closes.
-            Application.Run(MainForm)
+            ' This blocks until the main form closes. The form closed itself when nobody logged in.
+            If Not MainForm.IsDisposed Then Application.Run(MainForm)
         Catch ex As Exception
             ErrorMessage(ex, True)
         Finally

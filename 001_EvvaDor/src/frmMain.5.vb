@@ -96,7 +96,8 @@ Partial Public Class frmMain
                     ' pEstablishConnectionResult says.
                     ManageEmergencyState(pEstablishConnectionResult, pDatabaseFileName, True)
                 End If
-                ShowLoginForm()
+                ' Nobody logged in at the start ends the program.
+                If Not ShowLoginForm() Then Close()
                 Return
             ElseIf pEstablishConnectionResult = EstablishOleConnectionResultsEnum.DatabaseReadOnly Then
                 Me.Show()
@@ -122,7 +123,7 @@ Partial Public Class frmMain
                 ManageEmergencyState(pEstablishConnectionResult, pDatabaseFileName, False)
             End If
 
-            ShowLoginForm()
+            If Not ShowLoginForm() Then Close()
         Catch ex As Exception
             ErrorMessage(ex, True)
         Finally
@@ -209,9 +210,9 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' If the login dialog is not confirmed, the menu permissions and the caption are left
-    ''' unchanged.
+    ''' unchanged and False is returned.
     ''' </summary>
-    Public Sub ShowLoginForm()
+    Public Function ShowLoginForm() As Boolean
         Dim wLoginForm As New frmLogin
         If wLoginForm.ShowDialog = DialogResult.OK Then
 
@@ -223,8 +224,9 @@ Partial Public Class frmMain
             Else
                 Me.Caption = New DualStrings("الميزان للعقارات - " & UserName, "EvvaDor - " & UserName)
             End If
+            Return True
         End If
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Administrators skip the check, so every menu item keeps the Enabled state it already had.

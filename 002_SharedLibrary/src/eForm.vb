@@ -35,6 +35,9 @@ Partial Public Class eForm
    Private gRightToLeft As System.Windows.Forms.RightToLeft = Windows.Forms.RightToLeft.Yes
    Private gIsDialog As Boolean
    Private gPreviouslyLoaded As Boolean
+   Private gButtonDialogResult As DialogResult
+   Private gSettingDialogResult As Boolean
+   Private gHoldingClose As Boolean
 
    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
       Const WM_SYSCOMMAND As Integer = &H112
@@ -300,6 +303,61 @@ Partial Public Class eForm
    Private Sub DisposeWhenIdle(ByVal sender As Object, ByVal e As EventArgs)
       RemoveHandler Application.Idle, AddressOf DisposeWhenIdle
       If Not IsDisposed AndAlso Not Disposing Then Dispose()
+   End Sub
+
+   ''' <summary>
+   ''' Under Mono a button's DialogResult closes a modal dialog at once, before the button's Click
+   ''' handlers run, so a handler that refuses the entry could not keep the dialog open by setting
+   ''' DialogResult back to None. The button's result is held until its handlers have run, as in
+   ''' .NET: they read it here, a handler's own DialogResult replaces it, and a Close takes it.
+   ''' </summary>
+   Public Shadows Property DialogResult() As DialogResult
+      Get
+         If gButtonDialogResult <> Windows.Forms.DialogResult.None Then Return gButtonDialogResult
+         Return MyBase.DialogResult
+      End Get
+      Set(ByVal Value As DialogResult)
+         gButtonDialogResult = Windows.Forms.DialogResult.None
+         gSettingDialogResult = True
+         MyBase.DialogResult = Value
+         gSettingDialogResult = False
+      End Set
+   End Property
+
+   Protected Overrides Sub OnClosing(ByVal e As CancelEventArgs)
+      If Me.Modal AndAlso Not gSettingDialogResult AndAlso Not e.Cancel AndAlso MyBase.DialogResult <> Windows.Forms.DialogResult.None Then
+         ' A button gave the result: the close waits for the end of its Click handlers.
+         For Each lButton As Button In gAllControls.OfType(Of Button)()
+            If lButton.DialogResult = MyBase.DialogResult Then
+               RemoveHandler lButton.Click, AddressOf OnButtonClickEnded
+               AddHandler lButton.Click, AddressOf OnButtonClickEnded
+               gButtonDialogResult = MyBase.DialogResult
+            End If
+         Next
+         If gButtonDialogResult <> Windows.Forms.DialogResult.None Then
+            gHoldingClose = True
+            e.Cancel = True
+            Exit Sub
+         End If
+      End If
+      If gButtonDialogResult <> Windows.Forms.DialogResult.None Then
+         MyBase.DialogResult = gButtonDialogResult
+         gButtonDialogResult = Windows.Forms.DialogResult.None
+      End If
+      MyBase.OnClosing(e)
+   End Sub
+
+   Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+      If gHoldingClose Then
+         gHoldingClose = False
+      Else
+         MyBase.OnFormClosing(e)
+      End If
+   End Sub
+
+   Private Sub OnButtonClickEnded(ByVal sender As Object, ByVal e As EventArgs)
+      RemoveHandler CType(sender, Button).Click, AddressOf OnButtonClickEnded
+      If gButtonDialogResult <> Windows.Forms.DialogResult.None Then Me.DialogResult = gButtonDialogResult
    End Sub
 
    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
