@@ -37,7 +37,6 @@ Partial Public Class eForm
    Private gPreviouslyLoaded As Boolean
    Private gButtonDialogResult As DialogResult
    Private gSettingDialogResult As Boolean
-   Private gHoldingClose As Boolean
 
    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
       Const WM_SYSCOMMAND As Integer = &H112
@@ -335,7 +334,6 @@ Partial Public Class eForm
             End If
          Next
          If gButtonDialogResult <> Windows.Forms.DialogResult.None Then
-            gHoldingClose = True
             e.Cancel = True
             Exit Sub
          End If
@@ -348,11 +346,8 @@ Partial Public Class eForm
    End Sub
 
    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
-      If gHoldingClose Then
-         gHoldingClose = False
-      Else
-         MyBase.OnFormClosing(e)
-      End If
+      ' A result still held here is a close that OnClosing put off; any other close cleared it.
+      If gButtonDialogResult = Windows.Forms.DialogResult.None Then MyBase.OnFormClosing(e)
    End Sub
 
    Private Sub OnButtonClickEnded(ByVal sender As Object, ByVal e As EventArgs)
