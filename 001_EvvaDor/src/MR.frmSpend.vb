@@ -337,7 +337,7 @@ Public Class frmSpend
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If ValidateEntries() = True Then
             dbSpend.CommitChanges()
-            Me.Close()
+            If Me.DialogResult <> System.Windows.Forms.DialogResult.None Then Me.Close()
         Else
             Me.DialogResult = System.Windows.Forms.DialogResult.None
         End If
