@@ -442,7 +442,7 @@ Public Class MRConstants
                 EnsureDirectoryExists(GetDefaultDataPath())
                 CopyFile(DatabaseTemplateFileName, GetDefaultDatabaseFileName)
                 ' Recorded through the property so that later starts skip this copy.
-                DatabaseFileName = GetDefaultDatabaseFileName()
+                If File.Exists(GetDefaultDatabaseFileName()) Then DatabaseFileName = GetDefaultDatabaseFileName()
             End If
 
 
@@ -608,12 +608,13 @@ Public Class MRConstants
     ''' unchanged.
     ''' </summary>
     Private Shared Sub VerifyRegisrtyValues()
+        Dim lRegistry As Microsoft.Win32.RegistryKey = Nothing
         Try
             Dim lValueName As String
             Dim lValueNames() As String = GetValueNames()
             Dim lValueNamesUbound As Integer = UBound(lValueNames)
 
-            Dim lRegistry As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(RegistryRootKey)
+            lRegistry = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(RegistryRootKey)
             Dim lSubKeyValueNames() As String = lRegistry.GetValueNames()
             ' UBound of an empty array is -1, so for a key with no values the inner loop never
             ' runs and every listed name is added.
@@ -639,6 +640,8 @@ Public Class MRConstants
 
         Catch ex As Exception
             ErrorMessage(ex, True)
+        Finally
+            If lRegistry IsNot Nothing Then lRegistry.Close()
         End Try
     End Sub
 
