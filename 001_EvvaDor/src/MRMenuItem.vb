@@ -29,7 +29,7 @@ Public Class MRMenuItem
         End Set
     End Property
 
-    <DefaultValue(GetType(ActionEnum), "Open")> _
+    <DefaultValue(GetType(ActionEnum), "Show")> _
     Public Property Action() As ActionEnum
         Get
             Return gAction
