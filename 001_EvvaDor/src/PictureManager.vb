@@ -77,8 +77,10 @@ Public Class PictureManager
             If Path = "" Then Exit Sub
 
             Dim NewImage As Image = Image.FromFile(Path)
+            Dim OldImage As Image = picMain.Image
 
             Me.Image = NewImage
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             gImageFileName = Path
 
             gDirty = True
@@ -195,6 +197,15 @@ Public Class PictureManager
 
             If Not IsEnabled Then
                 picMain.Size = New Size(1, 1)
+            End If
+
+            If IsEnabled AndAlso gViewMode = ImageViewModesEnum.FitWidth Then
+                ' The Fit Width layout is sized from the image, so it is laid out again for the
+                ' new image without changing the dirty state.
+                Dim WasDirty As Boolean = gDirty
+                gViewMode = ImageViewModesEnum.OriginalSize
+                ViewMode = ImageViewModesEnum.FitWidth
+                gDirty = WasDirty
             End If
 
             'If the field doesn't have a value, then create one.
@@ -453,9 +464,9 @@ Public Class PictureManager
                 Dim Path As String = nvString( _
                     DLookUp("SELECT PicturePath FROM RCON0PPR WHERE " & PictureTableCondition))
 
-                ' With an empty stored path the method returns early, leaving the current image
-                ' and view mode as they were.
-                If Path = "" Then Exit Sub
+                ' With an empty stored path no file is loaded, so the picture is cleared and the
+                ' stored view mode is applied.
+                If Path = "" Then Exit Select
                 Path = GetFullImageFileName(Path)
 
                 Try
@@ -479,6 +490,8 @@ Public Class PictureManager
 
         ' The view mode is applied after the image so its layout uses the new image's size.
         ViewMode = GetViewModeFromDataBase()
+        ' A record just loaded has no unsaved picture change.
+        gDirty = False
     End Sub
 
     Private Function GetViewModeFromDataBase() As ImageViewModesEnum
@@ -526,6 +539,7 @@ Public Class PictureManager
                     ReDim imagebytes(CType(Fs.BaseStream.Length - 1, Integer))
                     Fs.BaseStream.Read(imagebytes, 0, UBound(imagebytes) + 1)
                     Fs.Close()
+                    File.Delete(TempFile)
 
                     SaveImage(imagebytes)
 
@@ -590,7 +604,7 @@ Public Class PictureManager
             Cmd.ExecuteNonQuery()
 
         Catch ex As Exception
-            SharedLibrary.SharedLibraryShared.ErrorMessage(ex, True)
+            Throw
         End Try
     End Sub
 
