@@ -169,6 +169,7 @@ Partial Public Class RealtyBrowser
         gBuildingType = BuildingTypeEnum.None
         txtTheBuilding.Text = ""
         gOwnerName = ""
+        gRentValue = Nothing
         _BuildingID = Nothing
         gContractID = Guid.Empty
         RaiseEvent BuildingChanged(Me)
