@@ -251,7 +251,7 @@ Retry:
         Try
             Dim vParameterIndex As Int32
             Dim vParameterName As String
-            For vParameterIndex = 0 To cAlienationParametersCount
+            For vParameterIndex = 0 To cAlienationParametersCount - 1
                 vParameterName = "<" & gAlienationParametereNames(vParameterIndex) & ">"
                 Me.rtbAlienation.ReplaceText(vParameterName, nvString(pParameterValues(vParameterIndex), ""))
             Next
