@@ -170,9 +170,9 @@ Public Class frmAllReceive_Spend
     End Sub
     ''' <summary>
     ''' In card mode the rows are reloaded from gSelectStatment, which carries the extra print
-    ''' columns. The grid's ticks are copied across by position, so both views must give the same
-    ''' row order; the grid's sort is applied to the new view for that. The ticked rows are then
-    ''' copied into a separate table.
+    ''' columns. The grid's ticks are copied across by receipt ID; the grid's sort is applied to
+    ''' the new view so the cards print in the grid's order. The ticked rows are then copied into
+    ''' a separate table.
     ''' </summary>
     Private Function GetReportDataView() As DataView
         If Me.chkPrintAsCards.Checked = True Then
@@ -185,11 +185,18 @@ Public Class frmAllReceive_Spend
             End If
             Dim vView As DataView = Me.dgResults.GridBinder.DataTable.DefaultView
             vTable.Columns.Add(cSelectionColumnName, GetType(Boolean))
+            If Me.gOpenMode <> OpenModesEnum.Spend Then
+                AddValueColumnToDataTable(vTable, "PaymentType", "PaymentType_Value", New RealAndVisibleValues() {New RealAndVisibleValues(CByte(1), "نقداً", "Cash"), New RealAndVisibleValues(CByte(2), "شيك", "Check")})
+            End If
             vCardsView.Sort = vView.Sort
+            Dim vTickedIDs As New ArrayList
             For vPrintIndex As Integer = 0 To vView.Count - 1
                 If SharedLibraryData.nvBoolean(vView.Item(vPrintIndex)(cSelectionColumnName), False) Then
-                    vCardsView.Item(vPrintIndex)(cSelectionColumnName) = True
+                    vTickedIDs.Add(vView.Item(vPrintIndex)("ID"))
                 End If
+            Next
+            For Each vCardRow As DataRow In vTable.Rows
+                If vTickedIDs.Contains(vCardRow("ID")) Then vCardRow(cSelectionColumnName) = True
             Next
             vCardsView.RowFilter = "Selection = True"
             Dim vTable2 As New DataTable
@@ -928,6 +935,10 @@ Public Class frmAllReceive_Spend
     ''' viewer is used. An empty result prints nothing.
     ''' </summary>
     Private Sub btnPreviewCards_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPreviewCards.Click
+        If Me.gOpenMode = OpenModesEnum.Receive AndAlso ReceiveDataDirty() Then
+            MsgBoxEx("يجب حفظ التغييرات أو التراجع عنها قبل المعاينة", "You must save or undo changes before print preview", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Me.PrepareQueryStatment(True)
         If Me.CheckAnySelectedRows = False Then
             Exit Sub
