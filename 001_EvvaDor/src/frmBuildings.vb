@@ -448,6 +448,7 @@ Public Class frmBuildings
 
         Catch ex As Exception
             ErrorMessage(ex, True)
+            ValidateEntries = False
         End Try
     End Function 'ValidateEntries
 
