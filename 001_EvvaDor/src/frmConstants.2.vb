@@ -455,7 +455,11 @@ Partial Public Class frmConstants
                 ' as is; any other picture is decoded and re-saved as BMP.
                 If UCase(Strings.Right(pImageFileName, 3)) <> "BMP" Then
                     lOriginalImage = Drawing.Image.FromFile(pImageFileName)
-                    lOriginalImage.Save(lTempFileName, Imaging.ImageFormat.Bmp)
+                    Try
+                        lOriginalImage.Save(lTempFileName, Imaging.ImageFormat.Bmp)
+                    Finally
+                        lOriginalImage.Dispose()
+                    End Try
                 Else
                     File.Copy(pImageFileName, lTempFileName, True)
                 End If
@@ -474,23 +478,29 @@ Partial Public Class frmConstants
             Dim lImage As Drawing.Image = Drawing.Image.FromFile(pFileName)
             'Convert the image to a byte array
             Dim lTempFileName As String = GetTempFileName()
-            lImage.Save(lTempFileName, Imaging.ImageFormat.Jpeg)
-            Dim lSR As StreamReader = New StreamReader(lTempFileName)
-            ' The array spans the whole file. A 5000-byte file gives indices 0 to 4999, and UBound
-            ' + 1 = 5000 bytes are read.
-            Dim lImageArray(CInt(lSR.BaseStream.Length) - 1) As Byte
-            Dim lDRV As DataRowView = dbReportPicture.CurrentRowView
-            lSR.BaseStream.Read(lImageArray, 0, UBound(lImageArray) + 1)
-            lDRV.Item("PictureData") = lImageArray
-            lSR.Close()
-            'Save the image's properties
-            lDRV.Item("PictureWidth") = lImage.Width
-            lDRV.Item("PictureHeight") = lImage.Height
-            lDRV.Item("IsActive") = True
-            ' Clearing this makes the report viewer reload the header instead of reusing the old
-            ' one.
-            frmReportViewer.IsReportHeaderLoaded = False
-            Return lImage
+            Dim lSR As StreamReader = Nothing
+            Try
+                lImage.Save(lTempFileName, Imaging.ImageFormat.Jpeg)
+                lSR = New StreamReader(lTempFileName)
+                ' The array spans the whole file. A 5000-byte file gives indices 0 to 4999, and UBound
+                ' + 1 = 5000 bytes are read.
+                Dim lImageArray(CInt(lSR.BaseStream.Length) - 1) As Byte
+                Dim lDRV As DataRowView = dbReportPicture.CurrentRowView
+                lSR.BaseStream.Read(lImageArray, 0, UBound(lImageArray) + 1)
+                lDRV.Item("PictureData") = lImageArray
+                lSR.Close()
+                'Save the image's properties
+                lDRV.Item("PictureWidth") = lImage.Width
+                lDRV.Item("PictureHeight") = lImage.Height
+                lDRV.Item("IsActive") = True
+                ' Clearing this makes the report viewer reload the header instead of reusing the old
+                ' one.
+                frmReportViewer.IsReportHeaderLoaded = False
+                Return lImage
+            Finally
+                If lSR IsNot Nothing Then lSR.Close()
+                File.Delete(lTempFileName)
+            End Try
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
