@@ -57,7 +57,10 @@ Partial Public Class frmConstants
             sWriter.Close()
 
             ' Loading happens only after the writer is closed, so the file holds every byte.
-            picPicture.Image = System.Drawing.Image.FromFile(sFileName)
+            Dim imgFile As System.Drawing.Image = System.Drawing.Image.FromFile(sFileName)
+            picPicture.Image = New System.Drawing.Bitmap(imgFile)
+            imgFile.Dispose()
+            File.Delete(sFileName)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
