@@ -316,16 +316,20 @@ TryCopy:
             File.Copy(pContractTemplatePath, pNewFileName, vOverwrite)
             Return True
         Catch ioEx As IOException
-            ' Reset so that a failed overwrite asks again instead of retrying silently.
+            Dim vWasOverwrite As Boolean = vOverwrite
+            ' Reset so that a later attempt never overwrites without asking.
             vOverwrite = False
             ' An IOException whose message contains "process" is treated as the target being open
-            ' elsewhere; any other IOException is treated as the file already existing.
+            ' elsewhere; the user is asked to replace only when the target exists and no overwrite
+            ' was tried yet, and any other IOException is reported as it is.
             If InStr(ioEx.Message, "process") > 0 Then
                 MsgBoxEx(SwitchStrings("الملف", "Failed to create File:") & vbNewLine & _
                          pNewFileName & vbNewLine & _
                          SwitchStrings("مفتوح حالياً, أغلق الملف أولاً", _
                                        "Because it is currenly open"), _
                          vbExclamation)
+            ElseIf vWasOverwrite OrElse Not File.Exists(pNewFileName) Then
+                ErrorMessage(ioEx, True)
             Else
                 vResult = MsgBoxEx(SwitchStrings("الملف", "File:") & vbNewLine & _
                                    pNewFileName & vbNewLine & _
