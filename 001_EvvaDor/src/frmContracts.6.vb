@@ -93,7 +93,11 @@ Partial Public Class frmContracts
             col.Add(New TextParameter("RealtyArea", nvString(row("Area"))))
             col.Add(New TextParameter("RealtyFloor", GetRealtyFloortName(CType(row("ID"), Guid))))
             col.Add(New TextParameter("BuildingName", lvRealtyNameParent))
-            col.Add(New TextParameter("BuildingNo", nvString(row("Code"), "")))
+            If Not (drParent Is Nothing) Then
+                col.Add(New TextParameter("BuildingNo", nvString(drParent("Code"), "")))
+            Else
+                col.Add(New TextParameter("BuildingNo", nvString(row("Code"), "")))
+            End If
 
             ' The contract date and day name come from the clock when the parameters are built,
             ' not from txtFromDate.
