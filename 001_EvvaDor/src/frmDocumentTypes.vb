@@ -78,9 +78,8 @@ Public Class frmDocumentTypes
         Return True
     End Function
     Private Sub dbMain_BeforeCommit(ByRef Cancel As Boolean) Handles dbMain.BeforeCommit
-        ' Validation runs for every commit, deletes included; only the packing is skipped for a
-        ' delete.
-        If ValidateEntries() = Nothing Then
+        ' Validation and packing are both skipped for a delete.
+        If dbMain.LastDataOperation <> DataOperationsEnum.Delete AndAlso ValidateEntries() = Nothing Then
             Cancel = True
             Exit Sub
         End If
