@@ -163,6 +163,8 @@ Public Class frmDocuments
     End Sub
 
     Private Sub dbMain_BeforeCommit(ByRef Cancel As Boolean) Handles dbMain.BeforeCommit
+        ' A delete needs neither the checks nor the grid values.
+        If Me.dbMain.LastDataOperation = SharedLibraryData.DataOperationsEnum.Delete Then Exit Sub
         If Not ValidateEntries() Then
             Cancel = True
             Exit Sub
@@ -274,7 +276,11 @@ Public Class frmDocuments
         Try
             Me.rtbTemplateFile.SaveFile(fileName)
         Catch ex As IO.IOException
-            If ex.Message.IndexOf("process") <> -1 Then MsgBoxEx(SwitchStrings("الملف", "File:") & vbCrLf & fileName & vbCrLf & SwitchStrings("مفتوح حالياً, أغلق الملف أولاً", "is currenly open, please close it"), MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly)
+            If ex.Message.IndexOf("process") <> -1 Then
+                MsgBoxEx(SwitchStrings("الملف", "File:") & vbCrLf & fileName & vbCrLf & SwitchStrings("مفتوح حالياً, أغلق الملف أولاً", "is currenly open, please close it"), MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly)
+            Else
+                MsgBoxEx("لا يمكن إنشاء الملف", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical)
+            End If
             Exit Sub
         End Try
 
@@ -430,6 +436,9 @@ Public Class frmDocuments
         ' not keep them.
         If Not Me.rdoSpecifyAgent.Checked Then
             Me.rbBuilding.Empty()
+            If Not Me.dbMain.CurrentRowView Is Nothing AndAlso Not SharedLibraryData.IsVoid(Me.dbMain.CurrentRowView("RCON0BLD_ID")) Then
+                Me.dbMain.CurrentRowView("RCON0BLD_ID") = DBNull.Value
+            End If
             Me.cboAgent.SelectedIndex = -1
             Me.txtContractValue.Value = DBNull.Value
         End If
