@@ -459,7 +459,9 @@ Public Class frmEditReportHeader
     Private Sub cboFontName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboFontName.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim lFontName As String = cboFontName.Text
-            If cboFontName.FindString(lFontName) <> -1 Then
+            Dim lFontIndex As Integer = cboFontName.FindStringExact(lFontName)
+            If lFontIndex <> -1 Then
+                cboFontName.SelectedIndex = lFontIndex
                 SetTextBoxChanges(cboFontName)
             End If
         End If
