@@ -398,7 +398,7 @@ Public Class ContractTests
             Assert.Equal({"Please enter bank name", "Successfully generated 2 receipts"}, lDriver.Messages.ToArray())
         End Using
         ' The paid receipt stays; the unpaid one is replaced; cheques 100 and 101 of Bank X.
-        Assert.Equal({"1|1|True|||", "2|4|False|2|100|Bank X", "3|5|False|2|101|Bank X"}, Column("SELECT Y.PayNo || '|' || R.BillNo || '|' || CASE R.IsPaid WHEN 0 THEN 'False' ELSE 'True' END || '|' || ifnull(R.PaymentType, '') || '|' || ifnull(R.CheckNo, '') || '|' || ifnull(R.BankName, '') FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID ORDER BY Y.PayNo"))
+        Assert.Equal({"1|1|True|||", "2|3|False|2|100|Bank X", "3|4|False|2|101|Bank X"}, Column("SELECT Y.PayNo || '|' || R.BillNo || '|' || CASE R.IsPaid WHEN 0 THEN 'False' ELSE 'True' END || '|' || ifnull(R.PaymentType, '') || '|' || ifnull(R.CheckNo, '') || '|' || ifnull(R.BankName, '') FROM RDAT0RCV R INNER JOIN RDAT0PAY Y ON Y.ID = R.RDAT0PAY_ID ORDER BY Y.PayNo"))
     End Sub
 
     <Fact>

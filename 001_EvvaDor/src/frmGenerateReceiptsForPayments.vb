@@ -84,7 +84,7 @@ Partial Public Class frmGenerateReceiptsForPayments
 
         'Get generation options
         Dim lMaxReceiptNo As Integer = GetMaxPlusOne("RDAT0RCV", "BillNo", Nothing, False)
-        Dim lReceiptNo As Integer = lMaxReceiptNo + 1
+        Dim lReceiptNo As Integer = lMaxReceiptNo
         Dim lContractType As ContractTypesEnum = DLookUp("SELECT Type FROM RDAT0CNT WHERE ID = " & PrepareValue(gContractID))
 
         Dim lCheckNo As Object
@@ -102,15 +102,16 @@ Partial Public Class frmGenerateReceiptsForPayments
         For lPaymentIndex = 0 To lPaymentsCount
             ' A matching row can only carry a receipt when all payments are chosen. The old
             ' receipt is deleted so that the payment ends up with just the new one.
-            If Not IsNull(lcolPayments(lPaymentIndex).Item("RDAT0RCV_ID")) Then
-                'Delete the existing receipt first
-                RunSql("DELETE FROM RDAT0RCV WHERE ID = " & PrepareValue(lcolPayments(lPaymentIndex).Item("RDAT0RCV_ID")))
-            End If
+            'Keep the existing receipt until the new one is generated
+            Dim lOldReceiptID As Object = lcolPayments(lPaymentIndex).Item("RDAT0RCV_ID")
 
             ' Check and receipt numbers advance only on success, so a failed payment leaves no
             ' gap. For example, first check 1000 with three successes gives checks 1000, 1001 and
             ' 1002.
             If frmGenerateReceive.GenerateReceive(lcolPayments(lPaymentIndex), lReceiptNo, lContractType, False, lCheckNo, lBankName) Then
+                If Not IsNull(lOldReceiptID) Then
+                    RunSql("DELETE FROM RDAT0RCV WHERE ID = " & PrepareValue(lOldReceiptID))
+                End If
                 If rdoChecks.Checked Then
                     lCheckNo = CInt(lCheckNo) + 1
                 End If
