@@ -47,10 +47,10 @@ Partial Public Class frmGenerateReceive
             Dim lRows As DataRowCollection = lTable.Rows
             Dim lCount As Integer = lRows.Count - 1
 
-            ' Numbering works off this value. The first receipt gets lStartBillNo + 1, and later
+            ' Numbering works off this value. The first receipt gets lStartBillNo, and later
             ' receipts follow from there.
             Dim lStartBillNo As Integer = GetMaxPlusOne("RDAT0RCV", "BillNo", Nothing, False)
-            Dim lBillNo As Integer = lStartBillNo + 1
+            Dim lBillNo As Integer = lStartBillNo
             Dim i As Integer
             For i = 0 To lCount
                 ' The number moves on only after an insert succeeds, so a failed row does not use
@@ -64,8 +64,8 @@ Partial Public Class frmGenerateReceive
             Next
 
             ' Counts the successes. For example, with start 50, three good inserts take lBillNo
-            ' from 51 to 54, so the result is 54 - 50 - 1 = 3.
-            Return lBillNo - lStartBillNo - 1
+            ' from 50 to 53, so the result is 53 - 50 = 3.
+            Return lBillNo - lStartBillNo
         Catch lex As Exception
             ErrorMessage(lex, True)
         End Try
@@ -273,7 +273,7 @@ Partial Public Class frmGenerateReceive
                 lblFromDate.Top -= chkHeight
                 lblToDate.Top -= chkHeight
                 dgResults.Top -= chkHeight
-                dgResults.Width += chkHeight
+                dgResults.Height += chkHeight
             Case ContractTypesEnum.Rent
                 Text = "توليد وصولات إيجار"
         End Select
