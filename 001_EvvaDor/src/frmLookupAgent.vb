@@ -128,7 +128,8 @@ Partial Public Class frmLookupAgent
 
                 ' Only Degree 1 to 3 get text. Null, 0 (the empty combo item) or any other value
                 ' leaves Degree_Text as Nothing.
-                If Not SharedLibrary.SharedLibraryData.IsNull(lDRow("Degree")) Then
+                If lDRow.Table.Columns.Contains("Degree") AndAlso _
+                    Not SharedLibrary.SharedLibraryData.IsNull(lDRow("Degree")) Then
 
                     Select Case CInt(lDRow("Degree"))
                     Case 1
