@@ -58,8 +58,10 @@ Public Class frmLookupPayments
         With dgResults.GridBinder
 
             lvData = .DataTable
-            ' With no table or no rows, the labels are not reset and keep the totals they showed
-            ' before.
+            ' With no table or no rows, the labels show zero totals.
+            lblUnPaid.Text = FormatCurrency(0)
+            lblPaid.Text = FormatCurrency(0)
+            lblTotal.Text = FormatCurrency(0)
             If lvData Is Nothing Then
                 Exit Sub
             ElseIf lvData.Rows.Count = 0 Then
