@@ -334,6 +334,7 @@ Partial Public Class frmMain
                     MsgBoxEx("لا توجد عقود مغلقة", "There arn't closed leases", MsgBoxStyle.Information)
                     ' Leaves the With block with the form unshown; the message above is the only
                     ' thing the user sees.
+                    .Dispose()
                     Exit Sub
                 Else
                     .MdiParent = Me
