@@ -110,8 +110,10 @@ Partial Public Class frmMain
                         MsgBoxEx(SwitchStrings("قاعدة البيانات", "Database file:") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                         SwitchStrings("موجودة على القرص الليزري", "Located on CD") & vbNewLine & _
                         SwitchStrings("لا يمكن جعلها للقراءة والكتابة", "It cannot be made writable"), MsgBoxStyle.Exclamation)
+                        EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.Read)
+                    Else
+                        EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.Exclusive)
                     End If
-                    EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.Exclusive)
                 Else
                     MsgBoxEx("لن يكون بإمكانك إضافة أو حذف أو تعديل أية بيانات", "You will not be able to Add, modify or delete data", MsgBoxStyle.Exclamation)
                     EstablishMainConnection(pDatabaseFileName, OleConnectionOpenModesEnum.Read)
@@ -178,7 +180,7 @@ Partial Public Class frmMain
                     ' LoadImage scales the file to the client area as it is right now. The stretch
                     ' fits only the size the window had when this ran, which is why the
                     ' constructor calls this after maximizing and showing the form.
-                    ghBackgroundImage = LoadImage(0, MRConstants.BackgroundImageTempFileName, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height, LR_LOADFROMFILE)
+                    ghBackgroundImage = LoadImage(0, pImageFileName, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height, LR_LOADFROMFILE)
                     Dim wBackgroundImage As Bitmap = Bitmap.FromHbitmap(New IntPtr(ghBackgroundImage))
                     Me.BackgroundImage = wBackgroundImage
                 Case MRConstants.BackgroundImageStylesEnum.Tiled
