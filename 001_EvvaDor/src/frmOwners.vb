@@ -47,6 +47,7 @@ Public Class frmOwners
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If ValidateEntries() Then
             If dbOwners.CommitChanges Then
+                gCancelClose = False
                 Close()
             Else
                 ' btnOK carries DialogResult OK, which would close the form. Clearing it and
@@ -54,6 +55,8 @@ Public Class frmOwners
                 Me.DialogResult = Windows.Forms.DialogResult.None
                 gCancelClose = True
             End If
+        Else
+            Me.DialogResult = Windows.Forms.DialogResult.None
         End If
     End Sub
 
