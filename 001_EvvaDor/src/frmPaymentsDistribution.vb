@@ -115,9 +115,9 @@ Public Class frmPaymentsDistribution
         Try
             ' Starts as True so passing every check below accepts the entries.
             ValidateEntries = True
-            ' Val turns non-numeric text into 0, so it is rejected here before CInt parses it on
-            ' return.
-            If txtPaymentsInterval.Text = "" Or Val(txtPaymentsInterval.Text) <= 0 Then
+            ' Text that is not numeric, not positive or beyond the integer range is rejected
+            ' here before CInt parses it on return.
+            If txtPaymentsInterval.Text = "" OrElse Not IsNumeric(txtPaymentsInterval.Text) OrElse CDbl(txtPaymentsInterval.Text) <= 0 OrElse CDbl(txtPaymentsInterval.Text) > Integer.MaxValue Then
                 MsgBoxEx("يجب تحديد الفترة الزمنية بين كل دفعة وأخرى ", _
                                    "You must enter the period between one payment and other", MsgBoxStyle.Information)
                 txtPaymentsInterval.Focus()
@@ -142,6 +142,7 @@ Public Class frmPaymentsDistribution
             End If
         Catch ex As Exception
             ErrorMessage(ex, True)
+            Return False
         End Try
     End Function
 
