@@ -184,8 +184,8 @@ Public Class frmReportViewer
     End Sub
 
     ''' <summary>
-    ''' Only Succeded shows the viewer. NoData shows a message and disposes the hidden form, which
-    ''' would otherwise stay subscribed to the language change.
+    ''' Only Succeded shows the viewer. NoData shows a message; NoData and Failed dispose the hidden
+    ''' form, which would otherwise stay subscribed to the language change.
     ''' </summary>
     Private Sub ManageOpenReportResult(ByVal pResult As OpenReportReturnEnum)
         Select Case pResult
@@ -194,6 +194,9 @@ Public Class frmReportViewer
 
             Case OpenReportReturnEnum.NoData
                 MsgBoxEx("لا يوجد معلومات للعرض في التقرير", "There is no data in report", MsgBoxStyle.Information)
+                Me.Dispose()
+
+            Case OpenReportReturnEnum.Failed
                 Me.Dispose()
 
         End Select
@@ -207,6 +210,9 @@ Public Class frmReportViewer
 
                 Case OpenReportReturnEnum.NoData
                     MsgBoxEx("لا يوجد معلومات للعرض في التقرير", "There is no data in report", MsgBoxStyle.Information)
+                    Me.Dispose()
+
+                Case OpenReportReturnEnum.Failed
                     Me.Dispose()
 
             End Select
@@ -584,7 +590,7 @@ Public Class frmReportViewer
     ''' <summary>
     ''' Returns the zero-based index of the highest non-blank field among TextLine1..TextLine10.
     ''' Blank lines below it are still laid out, and blank lines above it are dropped. With no
-    ''' header-text row it returns -1, and every line is suppressed.
+    ''' header-text row, or all ten lines blank, it returns -1, and every line is suppressed.
     ''' </summary>
     Private Function GetLastNonBlankTextLine() As Integer
         If DataSets.DsReportHeaderTexts1.RCON0RHT.Count = 0 Then
@@ -607,6 +613,7 @@ Public Class frmReportViewer
 
         Next
 
+        Return -1
     End Function
 
     Private Function CAlignment(ByVal pAlignment As System.Windows.Forms.HorizontalAlignment) As Alignment
@@ -717,6 +724,7 @@ Public Class frmReportViewer
                     mTextObject.Text = SharedLibrary.SharedLibraryShared.SwitchStrings("تقرير العملاء", "Agents Report")
 
                     crvMain.ReportSource = mReport
+                    Return OpenReportReturnEnum.Succeded
 
                 Else
                     Return OpenReportReturnEnum.NoData
@@ -900,6 +908,7 @@ Public Class frmReportViewer
 
                 mReport.SetDataSource(DataSets.DsSpendDestinations1)
                 crvMain.ReportSource = mReport
+                Return OpenReportReturnEnum.Succeded
 
             Else
                 Return OpenReportReturnEnum.NoData
@@ -975,6 +984,7 @@ Public Class frmReportViewer
                 CType(mReport.ReportDefinition.Sections.Item("Section7").ReportObjects.Item("txtToDate"), TextObject).Text = pToDate
 
                 crvMain.ReportSource = mReport
+                Return OpenReportReturnEnum.Succeded
 
             Else
                 Return OpenReportReturnEnum.NoData
@@ -1684,7 +1694,7 @@ Public Class frmReportViewer
                 mFreeCaption = SharedLibrary.SharedLibraryShared.SwitchStrings("اسم المشتري: ", "Agent Name: ")
 
             Case frmReceiveSpend.ReceiptType.Free
-                mTypeCaption = SharedLibrary.SharedLibraryShared.SwitchStrings("قبض", "Receipt")
+                mTypeCaption = SharedLibrary.SharedLibraryShared.SwitchStrings("قبض", "Receive")
                 mFreeCaption = SharedLibrary.SharedLibraryShared.SwitchStrings("اسم العميل: ", "Agent Name: ")
 
         End Select
@@ -1948,12 +1958,11 @@ Public Class frmReportViewer
     End Structure
 
     ''' <summary>
-    ''' Succeded must stay the first member, value 0. OpenAgentsReport, OpenSalesReport and
-    ''' OpenSpendDestinationsReport reach End Function on success without a Return, so they hand
-    ''' back the default value. An opener that lands in its Catch returns that same default, and
-    ''' ManageOpenReportResult then shows the form.
+    ''' Failed must stay the first member, value 0. An opener that lands in its Catch returns that
+    ''' default value, and ManageOpenReportResult then disposes the form unshown.
     ''' </summary>
     Private Enum OpenReportReturnEnum
+        Failed
         Succeded
         NoData
     End Enum
