@@ -154,8 +154,12 @@ Public Class frmSpendDestinations
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        If Not ValidateEntries() Then Exit Sub
+        If Not ValidateEntries() Then
+            Me.DialogResult = DialogResult.None
+            Exit Sub
+        End If
         If dbSpendDestination.CommitChanges() Then
+            gCancelClose = False
             Me.Close()
         Else
             Me.DialogResult = DialogResult.None
