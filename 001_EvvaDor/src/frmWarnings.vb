@@ -18,8 +18,8 @@ Public Class frmWarnings
     Private gSubjectChangedByMe As Boolean
     Private gSetSubjectNow As Boolean
     ''' <summary>
-    ''' Grey read-only placeholder shown when there is no template or no contract. It is stored as
-    ''' NULL and never saved as a subject.
+    ''' Grey read-only placeholder shown when there is no template or no contract. ValidateEntries
+    ''' refuses it as a missing subject, so it is never saved.
     ''' </summary>
     Private Shared ReadOnly cEmptySubject As DualStrings = New DualStrings("السادة/ إدارة المرفق")
 #End Region
@@ -186,7 +186,7 @@ Public Class frmWarnings
                 Exit Function
             End If
 
-            If rtbSubject.Text = "" Then
+            If rtbSubject.Text = "" OrElse rtbSubject.Text = cEmptySubject.ToString Then
 
                 MsgBoxEx( _
                     "يجب تحديد موضوع الإنذار", _
