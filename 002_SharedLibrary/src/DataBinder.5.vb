@@ -98,6 +98,8 @@ Partial Public Class DataBinder
 
         Try
 
+            Dim lDataOperation As DataOperationsEnum = gLastDataOperation
+
             If Not BeforeUpdateRowEventRaiser() Then
                 Exit Try
             End If
@@ -108,7 +110,7 @@ Partial Public Class DataBinder
 
             Me.ParentForm.Cursor = Cursors.WaitCursor
 
-            If gLastDataOperation <> DataOperationsEnum.Delete Then
+            If lDataOperation <> DataOperationsEnum.Delete Then
 
                 EndEdit()
 
