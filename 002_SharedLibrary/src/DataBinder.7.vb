@@ -45,6 +45,7 @@ Partial Public Class DataBinder
                 ' The icon flag starts true only when error icons are enabled and the value is not
                 ' Valid.
                 Dim nda As DataColumnPreEventArgs = New DataColumnPreEventArgs(lRow, lColumn, GetControlValue(CType(sender, IEControl)), lInvalidationType, CBool(IIf((gDisplayErrorIcon = True And lInvalidationType <> InvalidationTypeEnum.Valid), True, False)))
+                RaiseEvent BeforeUpdateColumn(nda)
 
                 If nda.Cancel = True Then
                     e.Cancel = True
@@ -410,7 +411,7 @@ Partial Public Class DataBinder
     Public Delegate Sub BeforeInitializeEventHandler(ByVal sender As Object)
     Public Delegate Sub BeforeInsertRowEventHandler(ByVal Row As DataRowView, ByRef Cancel As Boolean)
     Public Delegate Sub BeforeLoadDataEventHandler(ByVal sender As Object)
-    Public Delegate Sub BeforeUpdateColumnEventHandler(ByVal e As DataColumnPreEventArgs)
+    Public Delegate Sub BeforeUpdateColumnEventHandler(ByRef e As DataColumnPreEventArgs)
     Public Delegate Sub BeforeUpdateRowEventHandler(ByVal Row As DataRowView, ByRef Cancel As Boolean)
     Public Delegate Sub CurrentEventHandler(ByVal CurrentRow As DataRowView)
     Public Delegate Sub DataExceptionOccuredEventHandler(ByVal DataException As Exception, ByVal DataOperation As DataOperationsEnum, ByRef ShowDefaultMessage As Boolean)
