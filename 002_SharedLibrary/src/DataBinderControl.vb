@@ -622,7 +622,7 @@ Partial Public Class DataBinder
         Try
             ' The state is read before RejectChanges, because that call moves a deleted row
             ' back to its earlier state and the Delete below would then never run.
-            lPosition = Math.Max(pUndoBuffer.Rows.Count - 1, 0)
+            lPosition = pUndoBuffer.Rows.Count - 1
             For lCounter = 0 To lPosition
                 lSourceRow = pUndoBuffer.Rows(lCounter)
                 lSourceRowState = lSourceRow.RowState
