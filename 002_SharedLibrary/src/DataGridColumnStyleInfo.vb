@@ -30,6 +30,7 @@ Imports SharedLibraryShared
             .NullText = pNullText
             .Alignment = pAlignment
             .Format = pFormat
+            .ColumnType = pColumnType
         End With
     End Sub
 
