@@ -257,6 +257,7 @@ Partial Public Class DataBinder
     ''' writes nothing, and a Nothing array throws and is only shown as an error.
     ''' </summary>
     Public Sub WriteValue(ByVal pEControls() As IEControl)
+        If Not CanUpdateCurrentRow() Then Exit Sub
         Try
             Dim lIndexCount, i As Integer
             lIndexCount = UBound(pEControls)
@@ -477,13 +478,12 @@ Partial Public Class DataBinder
             Select Case lAction
                 ' A refused or failed save leaves the position where it was, so the dirty row
                 ' stays on screen and the caller gets False.
-                Case PreChangePositionActionEnum.WriteCanceled, PreChangePositionActionEnum.InstantCommitFailed
+                Case PreChangePositionActionEnum.WriteCanceled, PreChangePositionActionEnum.InstantCommitFailed, PreChangePositionActionEnum.ErrorOccured
                     Return False
                 Case PreChangePositionActionEnum.DeleteEmpty
                     ' DeleteRow steps gPosition back when it was above zero while discarding the
                     ' untouched new row, so this moves it forward again before the requested move
-                    ' is applied. ErrorOccured and WriteDirty are not stopped here, so the move
-                    ' still goes ahead.
+                    ' is applied. WriteDirty is not stopped here, so the move still goes ahead.
                     gPosition = gPosition + 1
             End Select
             If gAutoFill = AutoFillEnum.Instant Then
