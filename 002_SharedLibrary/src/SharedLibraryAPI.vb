@@ -198,7 +198,7 @@ Public Module SharedLibraryAPI
       Dim bmType As Integer
       Dim bmWidth As Integer
       Dim bmHeight As Integer
-      Dim bmWidthBytes As Long
+      Dim bmWidthBytes As Integer
       Dim bmPlanes As Short
       Dim bmBitsPixel As Short
       Dim bmBits As Integer
@@ -238,10 +238,10 @@ Public Module SharedLibraryAPI
    Public Structure SCROLLBARINFO
       Dim cbSize As Integer
       Dim rcScrollBar As RECT
-      Dim dxyLineButton As Short
-      Dim xyThumbTop As Short
-      Dim xyThumbBottom As Short
-      Dim reserved As Short
+      Dim dxyLineButton As Integer
+      Dim xyThumbTop As Integer
+      Dim xyThumbBottom As Integer
+      Dim reserved As Integer
       Dim rgSBState As Integer
       Dim rgTopOrRightArrowState As Integer
       Dim rgPgeUpOrRightState As Integer
