@@ -31,6 +31,8 @@ Public Class ConditionTests
     <Fact>
     Public Sub AssembleCondition_DatesGoBetweenHashesMonthFirst()
         Assert.Equal("PayDate >= #03/25/2024 14:05:00#", AssembleCondition("PayDate", New Date(2024, 3, 25, 14, 5, 0), ComparisonOperatorEnum.GreatorOrEqualTo))
+        ' A date typed column for a data view (the contracts search) keeps its date.
+        Assert.Equal("FromDate >= #03/25/2024 00:00:00#", AssembleCondition("FromDate", New Date(2024, 3, 25), ComparisonOperatorEnum.GreatorOrEqualTo, WildcardsEnum.None, DataTypeConvertionEnum.tcNone, ConditionTargetEnum.ctDataView, SharedLibraryShared.DataTypeEnum.dtDate))
     End Sub
 
     <Fact>
@@ -50,6 +52,13 @@ Public Class ConditionTests
         Assert.Equal("SELECT * FROM RCON0AGN WHERE Code = 1", AddCondition("SELECT * FROM RCON0AGN", "Code = 1"))
         Assert.Equal("SELECT * FROM RCON0AGN WHERE Code = 1  AND IsBad = -1", AddCondition("SELECT * FROM RCON0AGN WHERE Code = 1", "IsBad = -1"))
         Assert.Equal("SELECT * FROM RCON0AGN WHERE Code = 1  OR IsBad = -1", AddCondition("SELECT * FROM RCON0AGN WHERE Code = 1", "IsBad = -1", True))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateSqlClause_ReplacesTheWhereClauseAndKeepsTheOrder()
+        ' As a payments grid loads one contract after another.
+        Dim lStatement As String = UpdateSqlClause("SELECT * FROM RDAT0PAY ORDER BY PayNo", "Code = 1", SqlClauseEnum.scWhere)
+        Assert.Equal("SELECT * FROM RDAT0PAY  WHERE Code = 2 ORDER BY PayNo", UpdateSqlClause(lStatement, "Code = 2", SqlClauseEnum.scWhere))
     End Sub
 
 End Class

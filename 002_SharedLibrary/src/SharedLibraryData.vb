@@ -258,6 +258,7 @@ Public Module SharedLibraryData
         Public Sub New(ByVal pRow As System.Data.DataRow, ByVal pColumn As System.Data.DataColumn, ByVal pValue As Object)
             gRow = pRow
             gColumn = pColumn
+            gValue = pValue
         End Sub
 
         Public ReadOnly Property Row() As System.Data.DataRow
@@ -295,6 +296,7 @@ Public Module SharedLibraryData
             gRow = pRow
             gColumn = pColumn
             gProposedValue = pProposedValue
+            gInvalidationType = pInvalidationType
             gDisplayErrorIcon = pDisplayErrorIcon
         End Sub
 
@@ -370,6 +372,7 @@ Public Module SharedLibraryData
             gRow = pRow
             gColumn = pColumn
             gProposedValue = pProposedValue
+            gInvalidationType = pInvalidationType
             gShowErrorIcon = pShowErrorIcon
         End Sub
 
@@ -712,11 +715,11 @@ Public Module SharedLibraryData
                     Case DataTypeConvertionEnum.tcString
                         Return "CONVERT(" & pColumnName & ",'System.String')"
                     Case DataTypeConvertionEnum.tcInt
-                        Return "CONVERT(" & pColumnName & ",'System.Integer')"
+                        Return "CONVERT(" & pColumnName & ",'System.Int32')"
                     Case DataTypeConvertionEnum.tcSingle
                         Return "CONVERT(" & pColumnName & ",'System.Single')"
                     Case DataTypeConvertionEnum.tcLong
-                        Return "CONVERT(" & pColumnName & ",'System.Long')"
+                        Return "CONVERT(" & pColumnName & ",'System.Int64')"
                     Case DataTypeConvertionEnum.tcDate
                         Return "CONVERT(" & pColumnName & ",'System.DateTime')"
                 End Select
@@ -810,7 +813,7 @@ Public Module SharedLibraryData
                 If pValueDataType = SharedLibraryShared.DataTypeEnum.None Then
                     lValue = PrepareValue(lValue, pConditionTarget)
                 Else
-                    lValue = PrepareValue(lValue, pValueDataType, pConditionTarget)
+                    lValue = PrepareValue(lValue, pValueDataType, DateTimePortionsEnum.dpDateTime)
                 End If
             Else
                 lValue = ""
@@ -970,10 +973,10 @@ Public Module SharedLibraryData
             lClausePos = GetSqlClausePos(pSelectStatment, pSqlClause)
 
             If lClausePos > 0 Then
-                lNextClausePos = Math.Max(0, GetSqlClausePos(pSelectStatment, GetNextSqlClause(pSqlClause)))
+                lNextClausePos = Math.Max(0, GetNextSqlClausePos(pSelectStatment, pSqlClause))
 
                 If lNextClausePos > 0 Then
-                    Return pSelectStatment.Substring(lClausePos + lClause.Length, lNextClausePos - lClausePos - lClause.Length)
+                    Return pSelectStatment.Substring(lClausePos + lClause.Length, lNextClausePos - lClausePos - lClause.Length - 2)
                 Else
                     Return pSelectStatment.Substring(lClausePos + lClause.Length)
                 End If
@@ -1030,7 +1033,7 @@ Public Module SharedLibraryData
             lAliasStart = lTablePos + pTableName.Length
             lCommaPos = InStr(lAliasStart, pFromClause, ",")
             If lCommaPos = 0 Then
-                lCommaPos = pFromClause.Length
+                lCommaPos = pFromClause.Length + 1
             End If
 
             If SharedLibraryShared.IsValueIn(SharedLibraryShared.RemoveIdenticalChars(pFromClause.Substring(lAliasStart, lCommaPos - lAliasStart - 1)), " ", "") Then
@@ -1194,6 +1197,7 @@ Public Module SharedLibraryData
 
                         If SharedLibraryShared.RecognizeType(lValue) <> lDataType Then
                             lRowValid = False
+                            lValueValid = False
                             lInvalidColumn = New InvalidColumn(lColumn, InvalidationTypeEnum.GeneralDataTypeViolation, lDataType)
                         End If
 
@@ -1249,7 +1253,11 @@ Public Module SharedLibraryData
     Public Sub SetColumnError(ByVal pRow As System.Data.DataRow, ByVal pColumn As System.Data.DataColumn, ByVal pColumnError As InvalidationTypeEnum, ByVal pIsArabic As Boolean, Optional ByVal pCustomError As String = "")
         Dim lErrorText As String
 
-        lErrorText = GetProperInvalidationTip(pColumnError)
+        If pCustomError <> "" Then
+            lErrorText = pCustomError
+        Else
+            lErrorText = GetProperInvalidationTip(pColumnError)
+        End If
         pRow.SetColumnError(pColumn, lErrorText)
     End Sub
 
@@ -1349,6 +1357,10 @@ Public Module SharedLibraryData
                     Return "القيمة لا تمثل تاريخ"
                 Case InvalidationTypeEnum.JustInvalid
                     Return "غير صالح"
+                Case InvalidationTypeEnum.GeneralDataTypeViolation
+                    Return "القيمة ليست من نوع البيانات الصحيح"
+                Case InvalidationTypeEnum.IntegerViolation
+                    Return "القيمة ليست عدداً صحيحاً"
             End Select
         Else
             Select Case pInvalidationType
@@ -1360,6 +1372,10 @@ Public Module SharedLibraryData
                     Return "Value is not a valid date"
                 Case InvalidationTypeEnum.JustInvalid
                     Return "Invalid"
+                Case InvalidationTypeEnum.GeneralDataTypeViolation
+                    Return "Value is not of the valid data type"
+                Case InvalidationTypeEnum.IntegerViolation
+                    Return "Value is not a valid integer"
             End Select
         End If
     End Function
@@ -1404,7 +1420,7 @@ Public Module SharedLibraryData
 
             lDataView = New System.Data.DataView(pSourceDataView.Table, pColumnName & " = " & PrepareValue(pValue), "", pSourceDataView.RowStateFilter)
 
-            If lDataView.Count > 0 Then
+            If lDataView.Count < 2 Then
                 Return True
             End If
         Catch ex As Exception
@@ -1846,7 +1862,7 @@ Public Module SharedLibraryData
         Dim lRowState As DataRowState
 
         Try
-            For i = 0 To pDataTable.Rows.Count - 1
+            For i = pDataTable.Rows.Count - 1 To 0 Step -1
                 lRowState = pDataTable.Rows(i).RowState
                 If Not lRowState = DataRowState.Unchanged Then
                     If lRowState = (lRowState And pRowStates) Then pDataTable.Rows(i).RejectChanges()
@@ -2511,7 +2527,7 @@ Public Module SharedLibraryData
 
         For i = 0 To totalrows
             pDestDataTable.ImportRow(pSourceDataView(i).Row)
-            pDestDataTable.Rows.Item(i).ItemArray = pSourceDataView(i).Row.ItemArray
+            pDestDataTable.Rows.Item(pDestDataTable.Rows.Count - 1).ItemArray = pSourceDataView(i).Row.ItemArray
         Next i
 
         If pTurnOffNotification Then pDestDataTable.EndLoadData()
