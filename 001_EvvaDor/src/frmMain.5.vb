@@ -319,6 +319,9 @@ Partial Public Class frmMain
                         SwitchStrings("ليست قاعدة بيانات لبرنامج الميزان للعقارات", "is not a EvvaDor database"), MsgBoxStyle.Critical)
                 End Select
 
+            Case EstablishOleConnectionResultsEnum.ConnectionFailed
+                Return New MessageInfo(SwitchStrings("تعذّر الوصول إلى ملف قاعدة البيانات", "Cannot open database file:") & vbNewLine & vbNewLine & pDatabaseFileName, MsgBoxStyle.Critical)
+
             Case EstablishOleConnectionResultsEnum.UnrecognizedDatabaseFormat
                 Return New MessageInfo(SwitchStrings("قاعدة البيانات", "Database:") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                             SwitchStrings("ليست قاعدة بيانات صالحة", "Is not a valid database"), MsgBoxStyle.Critical)

@@ -93,6 +93,7 @@ Public Module SharedLibrarySharedComponents
             Return GetEstablishOleConnectionErrorType(ex)
         Catch ex As Exception
             ErrorMessage(ex, True)
+            Return EstablishOleConnectionResultsEnum.ConnectionFailed
         End Try
     End Function
     ''' <summary>
@@ -109,6 +110,8 @@ Public Module SharedLibrarySharedComponents
             Return EstablishOleConnectionResultsEnum.DatabaseOpenedExclusively
         ElseIf InStr(pOleException.Message, "permission", CompareMethod.Text) > 0 Then
             Return EstablishOleConnectionResultsEnum.InsufficientPermissions
+        Else
+            Return EstablishOleConnectionResultsEnum.ConnectionFailed
         End If
     End Function
     Public Enum EstablishOleConnectionResultsEnum
@@ -122,5 +125,6 @@ Public Module SharedLibrarySharedComponents
         DatabaseOpenedExclusively = 7
         DatabaseReadOnly = 8
         InsufficientPermissions = 9
+        ConnectionFailed = 10
     End Enum
 End Module
