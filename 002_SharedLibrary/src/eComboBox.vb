@@ -1897,7 +1897,13 @@ Partial Public Class eComboBox
                 End If
                 gRaiseChangedEvent = False
 
-                FillList()
+                Dim lRowSource As String = gRowSource
+                gRowSource = lCondition
+                Try
+                    FillList()
+                Finally
+                    gRowSource = lRowSource
+                End Try
 
                 gRaiseChangedEvent = True
                 Return True
