@@ -290,7 +290,7 @@ Partial Public Class eForm
          PrepareLayout(PrepareLayoutFlags.AllExceptFormLocation)
       End If
 
-      ShowDialogCore = MyBase.ShowDialog()
+      ShowDialogCore = MyBase.ShowDialog(pOwnerForm)
 
       ' The instance is disposed once the modal loop ends, so it cannot be shown again; that waits
       ' for the next idle moment, as the caller first reads the closed dialog's results.
