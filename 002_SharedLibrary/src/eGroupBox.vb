@@ -259,9 +259,9 @@ Public Class eGroupBox
                             lvalue = CType(lControl, eRadioButton).OptionValue
                             If lvalue.Equals(pValue) Then
                                 CType(lControl, eRadioButton).Checked = True
-                                ' Returning here skips the ValueChanged raise below. That
-                                ' event fires only when clearing, on non-numeric input, or
-                                ' when no option matches.
+                                ' ValueChanged is raised here before returning, so the raise
+                                ' below is not reached for a matched option.
+                                RaiseEvent ValueChanged(Me)
                                 Return
                             End If
                         End If
@@ -405,6 +405,7 @@ Public Class eGroupBox
 
     Private Sub eGroupBox_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ParentChanged
 
+        EnableEventHandlersOnChildrenControls(False)
         EnableEventHandlersOnChildrenControls(True)
 
     End Sub
