@@ -242,6 +242,7 @@ Public Class eListView
 #Region " Public Methods "
 
   Public Sub FlipRTL()
+    Me.RightToLeftLayout = True
     Me.RtlTranslateAlignment(LeftRightAlignment.Right)
     Me.RtlTranslateLeftRight(LeftRightAlignment.Right)
     Me.RtlTranslateHorizontal(HorizontalAlignment.Right)
