@@ -510,11 +510,15 @@ Public Class eRichTextBox
                 Dim gStartedCriteriaOperator As ComparisonOperatorEnum = GetStartedCriteriaOperator(Text)
                 Dim gWildCard As WildcardsEnum = GetWildCard(gCriteriaOperator)
                 Dim gComparisonOperator As ComparisonOperatorEnum = CComparisonOperator(gCriteriaOperator)
+                If gStartedCriteriaOperator <> ComparisonOperatorEnum.None Then
+                    gComparisonOperator = gStartedCriteriaOperator
+                    gWildCard = WildcardsEnum.None
+                End If
 
                 ' LIKE on a numeric column needs the column treated as text, so the conversion
                 ' switches to string for both LIKE and NOT LIKE.
                 If gCriteriaColumnDataType = DataTypeEnum.dtNumeric AndAlso _
-                 IsValueIn(CComparisonOperator(gCriteriaOperator), ComparisonOperatorEnum.LikeThis, ComparisonOperatorEnum.NotLikeThis) Then
+                 IsValueIn(gComparisonOperator, ComparisonOperatorEnum.LikeThis, ComparisonOperatorEnum.NotLikeThis) Then
                     gDataTypeConvertion = DataTypeConvertionEnum.tcString
                 End If
 
@@ -723,8 +727,8 @@ Public Class eRichTextBox
                 If GetParameterName(gCurrentParameter) <> "" Then
                     Me.SelectionStart = gStartOfParameter
                     Me.SelectionLength = gEndOfParameter - gStartOfParameter + 1
-                    Me.SelectionColor = Color.Blue
-                    Me.SelectionFont = gParameterFont
+                    Me.SelectionColor = gParameterColor
+                    Me.SelectionFont = ParameterFont
                 End If
             End While
             ' The caret returns to where it was, but any earlier selection length is dropped.
