@@ -363,9 +363,9 @@ Public Class eTextBox
                     If gUndoOnEscape Then Text = gOriginalValue : ManageSelection()
                     If gDisplayCalendarButton <> DisplayCalendarDropDownButtonEnum.Never Then
                         ManageCalendarDropping(vbFalse)
-                        ' FormatDate returns Nothing for a non-date, so with a calendar button
-                        ' Escape leaves the box empty when the value on entry was not a date.
-                        Text = FormatDate(gOriginalValue)
+                        ' FormatDate returns Nothing for a non-date, so with a calendar button and
+                        ' UndoOnEscape, Escape leaves the box empty when the value on entry was not a date.
+                        If gUndoOnEscape Then Text = FormatDate(gOriginalValue)
                     End If
                 Case Keys.Enter
                     If gTreatEnterAsTab And Not Me.Multiline Then
@@ -479,7 +479,7 @@ Public Class eTextBox
         End Select
         ' ExtraAllowedChars overrides the style and ExtraDisAllowedChars overrides both. InStr on
         ' a Nothing string returns 0, so unset lists have no effect.
-        If InStr(gExtraAllowedChars, e.KeyChar) <> 0 Then e.Handled = False
+        If InStr(gExtraAllowedChars, e.KeyChar) <> 0 Then e.Handled = False : vDisAllow = False
         If InStr(gExtraDisAllowedChars, e.KeyChar) <> 0 Then e.Handled = True
         If vDisAllow And gBeepOnInvalidChar Then Beep()
     End Sub
@@ -796,7 +796,7 @@ Public Class eTextBox
                 .Left = Me.ClientRectangle.Width - .Width
                 .Height = Me.ClientRectangle.Height
             End With
-            SetMargins(0, 16)
+            SetMargins(16, 0)
         End If
         Me.ResumeLayout(True)
     End Sub
@@ -872,6 +872,8 @@ Public Class eTextBox
         vRect.Width = vRect.Width - 1
         vRect.Height = vRect.Height - 1
         vGraph.DrawRectangle(vPen, vRect)
+        vGraph.Dispose()
+        vPen.Dispose()
     End Sub
     Private Sub TextToCalendar()
         With mcMain
