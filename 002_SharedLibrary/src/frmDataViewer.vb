@@ -8,6 +8,7 @@ Public Class frmDataViewer
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        Me.KeyPreview = True
     End Sub
     ''' <summary>
     ''' These numbers are this form's own and are not DataRowState flags. Show uses them only to
@@ -30,13 +31,17 @@ Public Class frmDataViewer
             ElseIf TypeOf pDataSource Is DataSet Then
                 dvMain.Table = CType(gDataSource, DataSet).Tables(0)
             ElseIf TypeOf pDataSource Is DataView Then
-                dvMain = CType(pDataSource, DataView)
+                dvMain.Table = CType(pDataSource, DataView).Table
+                dvMain.RowFilter = CType(pDataSource, DataView).RowFilter
+                dvMain.Sort = CType(pDataSource, DataView).Sort
             ElseIf TypeOf pDataSource Is DataRow Then
                 dvMain.Table = CType(pDataSource, DataRow).Table
             End If
             If pDisplayRadioPanel Then
                 If pRowsState = RowState.All Then
                     rdbAll.Checked = True
+                ElseIf pRowsState = RowState.Added Then
+                    rdbAdded.Checked = True
                 ElseIf pRowsState = RowState.Deleted Then
                     rdbDeleted.Checked = True
                 ElseIf pRowsState = RowState.Modified Then
@@ -47,7 +52,7 @@ Public Class frmDataViewer
             Else
                 pnlRadio.Visible = False
             End If
-            dvMain.RowStateFilter = DataViewRowState.CurrentRows Or DataViewRowState.Deleted
+            Radios_CheckedChanged(Me, EventArgs.Empty)
             ' The title is the source text plus a count, for example "Table1 - 12".
             Me.Text = gDataSource.ToString & " - " & CStr(GetDataView(gDataSource).Count)
             Me.ShowDialog()
