@@ -146,7 +146,9 @@ Public Class frmAgents
             ' In this single-line If, both statements after Else run only when the commit fails.
             ' They keep the OK button's DialogResult from closing the card and make Closing
             ' cancel.
-            If dbAgents.CommitChanges Then Me.Close() Else Me.DialogResult = DialogResult.None : gCancelClose = True
+            If dbAgents.CommitChanges Then gCancelClose = False : Me.Close() Else Me.DialogResult = DialogResult.None : gCancelClose = True
+        Else
+            Me.DialogResult = DialogResult.None
         End If
     End Sub
 
