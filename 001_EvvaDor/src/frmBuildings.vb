@@ -625,8 +625,11 @@ Public Class frmBuildings
             Else
                 Me.dbBuilding.CurrentRowView("NameA") = Me.GetBuildingName(Me.dbBuilding.CurrentRowView.Row)
 
-                Me.dbBuilding.CommitChanges()
-                Me.Close()
+                If Me.dbBuilding.CommitChanges() Then
+                    Me.Close()
+                Else
+                    Me.DialogResult = DialogResult.None
+                End If
             End If
         Catch ex As Exception
             ErrorMessage(ex, True)
