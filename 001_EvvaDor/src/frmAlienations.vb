@@ -164,12 +164,16 @@ Retry:
             File.Copy(pAlienationTemplatePath, pNewFileName, cOverWrite)
             Return True
         Catch ex As IOException
+            Dim vWasOverWrite As Boolean = cOverWrite
             cOverWrite = False
             ' A locked target is told apart from an existing one by the exception message text. A
-            ' locked file is never retried.
+            ' locked file is never retried; the user is asked to replace only when the target
+            ' exists and no overwrite was tried yet, and any other IOException is reported as it is.
             If InStr(ex.Message, "process") > 0 Then
                 MsgBoxEx(SwitchStrings("الملف", "Failed to create alienation file:") + vbNewLine + _
                 pNewFileName + vbNewLine + SwitchStrings("مفتوح حالياً, أغلق الملف أولاً", "Because it is currently open"), MsgBoxStyle.Exclamation)
+            ElseIf vWasOverWrite OrElse Not File.Exists(pNewFileName) Then
+                ErrorMessage(ex, True)
             Else
                 Dim vResult As MsgBoxResult
                 vResult = MsgBoxEx(SwitchStrings("الملف", "File:") + vbNewLine + _
