@@ -696,6 +696,7 @@ Partial Public Class DataBinder
                 If tRC.IsDirty Then
                     WriteValue(tRC)
                     ClearControlError(tRC)
+                    RaiseEvent AfterUpdateColumn(tDataColumnPostEventArgs)
                 End If
 
             End If
