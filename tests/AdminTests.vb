@@ -36,28 +36,6 @@ Public Class AdminTests
         Return CStr(SharedLibrary.SharedLibraryShared.ReadRegistryValue(MRConstants.RegistryRootKey, pName, ""))
     End Function
 
-    Private Shared Sub Later(ByVal pAction As Action)
-        Dim lTimer As New Timer With {.Interval = 50}
-        AddHandler lTimer.Tick, Sub()
-                                    lTimer.Stop()
-                                    pAction()
-                                End Sub
-        lTimer.Start()
-    End Sub
-
-    ''' <summary>
-    ''' Runs each try in a tick of its own, as a person's clicks come, recording whether the form
-    ''' was still open before it; a closed form ends the tries.
-    ''' </summary>
-    Private Shared Sub InTurn(ByVal pForm As Form, ByVal pOpen As List(Of Boolean), ByVal ParamArray pTries() As Action)
-        Later(Sub()
-                  pOpen.Add(pForm.Visible)
-                  If Not pForm.Visible Then Return
-                  pTries(0)()
-                  If pTries.Length > 1 Then InTurn(pForm, pOpen, pTries.Skip(1).ToArray())
-              End Sub)
-    End Sub
-
     ''' <summary>
     ''' Starts the program, logs in and runs pInMain in the main window once its constructor (and
     ''' every connection dialog in it) is done, then closes the program. An exception in pInMain

@@ -162,6 +162,8 @@ Public Class ContractTests
             Assert.Contains("No.: 1", lText)
             Assert.Contains("Tenant: Agent Alpha, ___________________, ID ID-111", lText)
             Assert.Contains("Landlord: Owner One", lText)
+            ' The building's own number, not the flat's.
+            Assert.Contains("Building: Tower A (10)", lText)
             Assert.Contains("Value: 3000", lText)
             Assert.DoesNotContain("<", lText)
 
@@ -294,7 +296,10 @@ Public Class ContractTests
 
     <Fact>
     Public Sub PaymentsDistribution_SpreadsTheValueOverThePeriodsAndDueDates()
-        Dim lContract As Guid = AddContract("1", 0, Agent1, Flat1, 0)
+        ' Another lease before it, whose flat has a rent.
+        AddContract("1", 0, Agent2, Flat3, 3)
+        Execute("UPDATE RCON0BLD SET BValue = 2500 WHERE NameA = 'Flat 3'")
+        Dim lContract As Guid = AddContract("2", 0, Agent1, Flat1, 0)
         Execute("UPDATE RDAT0CNT SET TheValue = 1000")
         Dim lInterval As String = "1", lTiming As String = "rdoAfterEndOfPeriod"
         Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AllContracts, mdlShared.ContractTypesEnum.Rent)
@@ -308,11 +313,13 @@ Public Class ContractTests
                                      Return True
                                  End Function
             lForm.Show()
-            ' The list's own save button (the binder's).
-            Dim lSave As Button = FindControl(Of Button)(FindControl(Of SharedLibrary.DataBinder)(lForm, "dbContracts"), "btnCommit")
+            ' The list's own buttons (the binder's); it opens on the last lease.
+            Dim lBinder As SharedLibrary.DataBinder = FindControl(Of SharedLibrary.DataBinder)(lForm, "dbContracts")
+            Dim lSave As Button = FindControl(Of Button)(lBinder, "btnCommit")
             FindControl(Of TabControl)(lForm, "tcContracts").SelectedIndex = 1
             Application.DoEvents()
-            Dim lPayments As String = "SELECT PayNo || '|' || substr(PayDate, 1, 10) || '|' || substr(FromDate, 1, 10) || '|' || substr(ToDate, 1, 10) || '|' || PayValue FROM RDAT0PAY ORDER BY PayNo"
+            Dim lGrid As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgPayments")
+            Dim lPayments As String = "SELECT PayNo || '|' || substr(PayDate, 1, 10) || '|' || substr(FromDate, 1, 10) || '|' || substr(ToDate, 1, 10) || '|' || PayValue FROM RDAT0PAY WHERE RDAT0CNT_ID = '" & lContract.ToString("B") & "' ORDER BY PayNo"
             ' Monthly, due 5 days after each period ends but not after the contract; the fractions
             ' go to the last payment.
             FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
@@ -320,9 +327,17 @@ Public Class ContractTests
             Assert.Equal({"1|2026-02-05|2026-01-01|2026-01-31|333", "2|2026-03-05|2026-02-01|2026-02-28|333", "3|2026-03-31|2026-03-01|2026-03-31|334"}, Column(lPayments))
             FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
             Assert.Equal("There are already some payments, you must delete them first", lDriver.Messages.Last())
+            ' The third payment's number typed over with 2 in the grid, the row left: refused.
+            Dim lPayNo As DataGridTextBoxColumn = CType(lGrid.TableStyle.GridColumnStyles("PayNo"), DataGridTextBoxColumn)
+            lGrid.Focus()
+            lGrid.CurrentCell = New DataGridCell(2, lGrid.TableStyle.GridColumnStyles.IndexOf(lPayNo))
+            lPayNo.TextBox.Text = "2"
+            lGrid.CurrentCell = New DataGridCell(0, lGrid.CurrentCell.ColumnNumber)
+            lSave.PerformClick()
+            Assert.Equal("You musn't duplicate payment No.", lDriver.Messages.Last())
+            Assert.Equal({"3"}, Column("SELECT PayNo FROM RDAT0PAY WHERE PayValue = 334"))
 
             ' Deleted (none has a receipt), then every two months, due 5 days before each starts.
-            Dim lGrid As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgPayments")
             For lRow As Integer = 0 To 2
                 lGrid.Select(lRow)
             Next
@@ -332,6 +347,13 @@ Public Class ContractTests
             FindControl(Of Button)(lForm, "btnPaymentsDistribution").PerformClick()
             lSave.PerformClick()
             Assert.Equal({"1|2025-12-27|2026-01-01|2026-02-28|500", "2|2026-02-24|2026-03-01|2026-03-31|500"}, Column(lPayments))
+
+            ' A new lease from the list starts with no flat and no value, not the rent of the first
+            ' lease's flat just shown; the form is closed without saving it.
+            FindControl(Of Button)(lBinder, "btnNavFirst").PerformClick()
+            FindControl(Of Button)(lBinder, "btnNew").PerformClick()
+            Assert.Equal("", FindControl(Of Control)(lForm, "txtTheValue").Text)
+            lDriver.MessageAnswer = Function(pText) DialogResult.No
             lForm.Close()
         End Using
     End Sub

@@ -123,17 +123,23 @@ Public Class DocumentTests
             lDestinations.Close()
 
             Dim lWater As Object = SharedLibraryData.DLookUp("SELECT ID FROM RCON0AGN WHERE NameA = 'Water Co'")
-            For Each lValue As String In New String() {"150", "275.5", "99"}
+            Dim lOpen As New List(Of Boolean)
+            For Each lValue As String In New String() {"150", "275.5", "99", "10"}
                 Dim lVoucher As New frmSpend(True)
                 lVoucher.Show() : Application.DoEvents()
                 FindControl(Of eComboBox)(lVoucher, "cboAgent").Value = lWater
                 FindControl(Of eTextBox)(lVoucher, "txtTheValue").Value = lValue
                 ' The third voucher lacks its invoice number and stays open.
                 If lValue <> "99" Then FindControl(Of eTextBox)(lVoucher, "txtVoucherNo").Value = "INV-" & lValue
+                ' The fourth is given the taken number 1 and stays open too.
+                If lValue = "10" Then FindControl(Of eTextBox)(lVoucher, "txtBillNo").Value = "1"
                 Click(lVoucher, "btnOK")
+                lOpen.Add(lVoucher.Visible)
                 If lVoucher.Visible Then Click(lVoucher, "btnCancel")
             Next
+            Assert.Equal(New Boolean() {False, False, True, True}, lOpen.ToArray())
             Assert.Contains("You should enter invoice No.", lDriver.Messages)
+            Assert.Contains("There is a pay voucher or a receipt with number: 1 for the agent Water Co, Please enter another number", lDriver.Messages)
             Assert.Equal(New String() {"1|150|Water Co|INV-150", "2|275.5|Water Co|INV-275.5"}, Rows("SELECT BillNo, TheValue, FromAgentName, VoucherNo FROM RDAT0RCV WHERE IsRCV = 0 ORDER BY BillNo"))
             Assert.Equal("One hundred fifty", SharedLibraryData.DLookUp("SELECT TheValueText FROM RDAT0RCV WHERE IsRCV = 0 AND BillNo = 1"))
 
@@ -153,6 +159,14 @@ Public Class DocumentTests
             Assert.Equal(5, FindControl(Of eDataGrid)(lBalance, "dgResults").GridBinder.DataTable.Rows.Count)
             Assert.Equal(New String() {"600", "425.5", "174.5", "Debit"}, New String() {"lblTotalDebit", "lblTotalCredit", "lblTotalBalance", "lblTotalBalanceDescription"}.Select(Function(n) FindControl(Of Control)(lBalance, n).Text).ToArray())
             lSpend.Close() : lBalance.Close()
+
+            ' The card the program shows modally for a new destination stays open on a missing name
+            ' and on a taken number, and closes with OK once saved.
+            lOpen.Clear()
+            Assert.Equal(DialogResult.OK, ShowCardInTurn(New frmSpendDestinations(True), "Water Co", "1", "3", lOpen))
+            Assert.Equal(New Boolean() {True, True, True}, lOpen.ToArray())
+            Assert.Equal(New String() {"Please enter name", "There is already a spend destination with this number"}, lDriver.Messages.Skip(lDriver.Messages.Count - 2).ToArray())
+            Assert.Equal(New String() {"1|Water Co", "2|Power Co", "3|Water Co"}, Rows("SELECT Code, NameA FROM RCON0AGN WHERE IsSpendDestination <> 0 ORDER BY Code"))
         End Using
     End Sub
 
@@ -197,6 +211,16 @@ Public Class DocumentTests
             Next
             Assert.Contains("You should select the agent whom delivered the warning", lDriver.Messages)
             Assert.Equal(New String() {lContract.ToString() & "|Dear Sami, flat Flat 1"}, Rows("SELECT W.RDAT0CNT_ID, W.Subject FROM RDAT0WRN AS W INNER JOIN RCON0WRN AS T ON T.ID = W.RCON0WRN_ID WHERE T.NameA = 'Noise'"))
+
+            ' A contract without a warning type leaves the grey placeholder, which is no subject.
+            Dim lNoType As New frmWarnings(True)
+            lNoType.Show() : Application.DoEvents()
+            FindControl(Of eGUIDBox)(lNoType, "gidRDAT0CNT_ID").Value = lContract
+            Click(lNoType, "btnOK")
+            Assert.True(lNoType.Visible)
+            Click(lNoType, "btnCancel")
+            Assert.Contains("You should select warning subject", lDriver.Messages)
+            Assert.Empty(Rows("SELECT ID FROM RDAT0WRN WHERE Subject IS NULL"))
 
             Dim lAll As New frmWarnings(False)
             lAll.Show() : Application.DoEvents()
@@ -294,6 +318,36 @@ Public Class DocumentTests
         Dim lText As String = File.ReadAllText(lFile)
         Assert.Contains("Note D-1 to Sami on Flat 1, contract C-7 of 1200", lText)
         Assert.Contains("Room Blue, keys 3, again Sami", lText)
+
+        ' A document saved on the agent and the flat, then switched to the contract, keeps only the
+        ' contract; the documents, the last one too, can be deleted, and so can a type whose
+        ' template file is gone.
+        Using lDriver As New DialogDriver
+            Dim lDocuments As New frmDocuments(CType(SharedLibraryData.DLookUp("SELECT ID FROM RCON0DTP WHERE NameA = 'Note'"), Guid))
+            lDocuments.Show() : Application.DoEvents()
+            Dim lBinder As DataBinder = FindControl(Of DataBinder)(lDocuments, "dbMain")
+            Click(lBinder, "btnNew")
+            FindControl(Of eTextBox)(lDocuments, "txtCode").Value = "D-2"
+            FindControl(Of RadioButton)(lDocuments, "rdoSpecifyAgent").Checked = True
+            FindControl(Of RealtyBrowser)(lDocuments, "rbBuilding").BuildingID = SharedLibraryData.DLookUp("SELECT ID FROM RCON0BLD WHERE NameA = 'Flat 1'")
+            FindControl(Of eComboBox)(lDocuments, "cboAgent").Value = SharedLibraryData.DLookUp("SELECT ID FROM RCON0AGN WHERE NameA = 'Sami'")
+            Click(lBinder, "btnCommit")
+            FindControl(Of RadioButton)(lDocuments, "rdoSpecifyContract").Checked = True
+            FindControl(Of RealtyBrowser)(lDocuments, "rbContract").ContractID = lContract
+            Click(lBinder, "btnCommit")
+            Assert.Equal(New String() {"D-2||" & lContract.ToString()}, Rows("SELECT Code, RCON0BLD_ID, RDAT0CNT_ID FROM RDAT0DCT WHERE Code = 'D-2'"))
+            Click(lBinder, "btnDelete")
+            Click(lBinder, "btnDelete")
+            Assert.Empty(Rows("SELECT ID FROM RDAT0DCT"))
+            lDocuments.Close()
+
+            File.Delete(lTemplate)
+            Dim lTypes As New frmDocumentTypes
+            lTypes.Show() : Application.DoEvents()
+            Click(FindControl(Of DataBinder)(lTypes, "dbMain"), "btnDelete")
+            Assert.Single(Rows("SELECT ID FROM RCON0DTP"))
+            lTypes.Close()
+        End Using
     End Sub
 
 End Class

@@ -114,8 +114,18 @@ Public Class PeopleTests
             Press(lAgents, "btnUndo")
             lAgents.Close()
             Assert.False(lAgents.Visible)
+
+            ' A new card shown modally, as a contract opens it: OK without a name, then with a
+            ' taken code and name, keeps it open; corrected, OK saves and closes it (a card left
+            ' open is cancelled).
+            Dim lOpen As New List(Of Boolean)
+            lDriver.Messages.Clear()
+            Assert.Equal(DialogResult.OK, ShowCardInTurn(New frmAgents(Guid.Empty), "Karim Haddad", 1, 3, lOpen))
+            Assert.Equal(New Boolean() {True, True, True}, lOpen.ToArray())
+            Assert.Equal(New String() {"Please enter agent name", "There is already an agent with the same code and name"}, lDriver.Messages.ToArray())
         End Using
         Assert.Equal("Lina Saleh", DLookUp("SELECT NameA FROM RCON0AGN WHERE Code = 2 AND IsOwner = 0"))
+        Assert.Equal("Karim Haddad", DLookUp("SELECT NameA FROM RCON0AGN WHERE Code = 3 AND IsOwner = 0"))
     End Sub
 
     <Fact>
@@ -152,8 +162,17 @@ Public Class PeopleTests
             lBinder.MoveTo(SharedLibrary.DataBinder.MoveToEnum.MT_NEXT, True)
             Press(lOwners, "btnDelete")
             lOwners.Close()
+
+            ' A new card shown modally, as a contract opens it: OK without a name, then with a
+            ' taken code and name, keeps it open; corrected, OK saves and closes it (a card left
+            ' open is cancelled).
+            Dim lOpen As New List(Of Boolean)
+            lDriver.Messages.Clear()
+            Assert.Equal(DialogResult.OK, ShowCardInTurn(New frmOwners(Guid.Empty), "Samir Khoury", 1, 2, lOpen))
+            Assert.Equal(New Boolean() {True, True, True}, lOpen.ToArray())
+            Assert.Equal(New String() {"Enter landlord name", "Code must be unique, there is already a landlord having this code"}, lDriver.Messages.ToArray())
         End Using
-        Assert.Equal(New String() {"Samir Khoury"}, Rows("SELECT NameA FROM RCON0AGN WHERE IsOwner <> 0"))
+        Assert.Equal(New String() {"1|Samir Khoury", "2|Samir Khoury"}, Rows("SELECT Code, NameA FROM RCON0AGN WHERE IsOwner <> 0 ORDER BY Code"))
     End Sub
 
     <Fact>

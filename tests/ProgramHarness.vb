@@ -33,6 +33,48 @@ Public Module ProgramHarness
         Return lFileName
     End Function
 
+    Public Sub Later(ByVal pAction As Action)
+        Dim lTimer As New Timer With {.Interval = 50}
+        AddHandler lTimer.Tick, Sub()
+                                    lTimer.Stop()
+                                    pAction()
+                                End Sub
+        lTimer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Runs each try in a tick of its own, as a person's clicks come, recording whether the form
+    ''' was still open before it; a closed form ends the tries.
+    ''' </summary>
+    Public Sub InTurn(ByVal pForm As Form, ByVal pOpen As List(Of Boolean), ByVal ParamArray pTries() As Action)
+        Later(Sub()
+                  pOpen.Add(pForm.Visible)
+                  If Not pForm.Visible Then Return
+                  pTries(0)()
+                  If pTries.Length > 1 Then InTurn(pForm, pOpen, pTries.Skip(1).ToArray())
+              End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Shows a new card modally, as a contract or the menu opens it, and presses OK in turn: with
+    ''' no name, with pName and the taken code pTakenCode, then with pFreeCode; a card still open
+    ''' after that is cancelled. pOpen tells whether the card was open before each try.
+    ''' </summary>
+    Public Function ShowCardInTurn(ByVal pCard As Form, ByVal pName As String, ByVal pTakenCode As Object, ByVal pFreeCode As Object, ByVal pOpen As List(Of Boolean)) As DialogResult
+        InTurn(pCard, pOpen, Sub() Press(pCard, "btnOK"),
+               Sub()
+                   Enter(pCard, "txtNameA", pName)
+                   Enter(pCard, "txtCode", pTakenCode)
+                   Press(pCard, "btnOK")
+               End Sub,
+               Sub()
+                   Enter(pCard, "txtCode", pFreeCode)
+                   Press(pCard, "btnOK")
+               End Sub,
+               Sub() Press(pCard, "btnCancel"))
+        Return pCard.ShowDialog()
+    End Function
+
     ''' <summary>
     ''' Answers every dialog that shows while it is alive. Message boxes are recorded and answered
     ''' with MessageAnswer (OK/Yes by default); any other form is handed to FormAnswer once, which

@@ -186,6 +186,10 @@ Public Class RealtyTests
             Member(Of Button)(lBinder, "btnCommit").PerformClick()
             Assert.Equal({"Please enter floors count"}, lDriver.Messages)
             Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE NameA = 'Tower B'"))
+            ' A count that is no number is refused too.
+            lFloors.Text = "1-2"
+            Member(Of Button)(lBinder, "btnCommit").PerformClick()
+            Assert.Equal(0, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE NameA = 'Tower B'"))
             lFloors.Text = "1"
             Member(Of Button)(lBinder, "btnCommit").PerformClick()
             Assert.Equal("2", Lookup("SELECT Code FROM RCON0BLD WHERE NameA = 'Tower B'"))
@@ -239,6 +243,21 @@ Public Class RealtyTests
             lDriver.MessageAnswer = Function(pText) If(pText = "Do you want to save changes ?", DialogResult.No, DialogResult.Yes)
             lFlats.Close()
             Assert.False(lFlats.Visible)
+
+            ' Realties > New Flat: a taken code is refused by the database and the card stays
+            ' open; another code saves and closes it.
+            Dim lCard As New frmBuildings(BuildingTypeEnum.Flat, OpenBuildingsFormModesEnum.CardAddNew)
+            lCard.Show()
+            FindControl(Of SharedLibrary.eComboBox)(lCard, "cboParentBuilding").Value = lTowerA
+            FindControl(Of SharedLibrary.eComboBox)(lCard, "cboFloor").Value = lFloor1
+            FindControl(Of SharedLibrary.eTextBox)(lCard, "txtCode").Value = "1"
+            FillCard(lCard, Nothing)
+            Assert.Equal("There is already a Realty eith the same code and name", lDriver.Messages.Last())
+            Assert.True(lCard.Visible)
+            FindControl(Of SharedLibrary.eTextBox)(lCard, "txtCode").Value = "2"
+            Press(lCard, "btnOK")
+            Assert.False(lCard.Visible)
+            Assert.Equal(2, Lookup("SELECT COUNT(*) FROM RCON0BLD WHERE BType = 2"))
         End Using
     End Sub
 
@@ -316,6 +335,11 @@ Public Class RealtyTests
             lLands.Show()
             lPictures = FindControl(Of PictureManager)(lLands, "PictureManager1")
             Assert.Equal({"Field", "120", "1"}, {FindControl(Of SharedLibrary.eTextBox)(lLands, "txtNameA").Text, CStr(lPictures.Image.Width), CStr(CInt(lPictures.ViewMode))})
+            ' Only its name edited and saved: the picture just read is not written again.
+            Enter(lLands, "txtNameA", "North Field")
+            Press(lLands, "btnCommit")
+            Assert.Equal({lFile, 1, 1}, DlookupTable("SELECT PicturePath, PictureStorageType, ViewMode FROM RCON0PPR").Rows(0).ItemArray)
+            Assert.True(IsVoid(Lookup("SELECT PictureData FROM RCON0PPR")))
             PressButton(lPictures, "tbbActualSize")
             PressButton(lPictures, "tbbBrowse")
             lLands.Close()

@@ -156,6 +156,10 @@ Public Class ReportTests
         Assert.Equal(FindControl(Of Control)(lLookup, "lblPaid").Text, Text(lViewer, "ReportFooter", "PaidTotal"))
         Assert.Equal(FindControl(Of Control)(lLookup, "lblUnPaid").Text, Text(lViewer, "ReportFooter", "UnPaidTotal"))
         Assert.Contains("2,600", Text(lViewer, "ReportFooter", "PaidTotal"))
+        ' A search that finds nothing shows zero totals, not those of the search before.
+        Enter(lLookup, "txtFromDate", #1/1/2030#)
+        Click(lLookup, "btnShow")
+        Assert.Equal({FormatCurrency(0), FormatCurrency(0), FormatCurrency(0)}, {"lblPaid", "lblUnPaid", "lblTotal"}.Select(Function(n) FindControl(Of Control)(lLookup, n).Text).ToArray())
 
         lViewer = Press(New frmLookupSales, "btnShow", "btnPreview")
         Dim lSale As DataRow = Table(lViewer, 0).Rows(0)
@@ -204,6 +208,27 @@ Public Class ReportTests
         lViewer = Press(lForm, "btnPreviewCards")
         Assert.Equal(New Object() {"Owner Version", "Agent Version", "Owner Version", "Agent Version"}, Table(lViewer, 0).Rows.Cast(Of DataRow).Select(Function(r) r("ReportTitle")).ToArray())
         Assert.Equal("Owner One", Table(lViewer, 0).Rows(0)("OwnerName"))
+        ' One row ticked in a grid sorted by a click on the Print header, which puts the ticked row
+        ' last, then by the payment type (a column Mono's grid does not lay out, so its view is
+        ' sorted as a click on its header sorts it): the cards are that receipt's alone.
+        Dim lGrid As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgResults")
+        Dim lHeader As Drawing.Rectangle = lGrid.GetCellBounds(0, 0)
+        GridClick(lGrid, lHeader.X + 5, lHeader.Y - 5)
+        SelectAll(lForm, "_mnuUnSelectAll")
+        Tick(lGrid, 1)
+        lViewer = Press(lForm, "btnPreviewCards")
+        Assert.Equal(New Object() {"Rent 1", "Rent 1"}, Table(lViewer, 0).Rows.Cast(Of DataRow).Select(Function(r) r("Description")).ToArray())
+        lViewer.Close()
+        lGrid.GridBinder.DataView.Sort = "PaymentType_Value"
+        lViewer = Press(lForm, "btnPreviewCards")
+        Assert.Equal(New Object() {"Rent 1", "Rent 1"}, Table(lViewer, 0).Rows.Cast(Of DataRow).Select(Function(r) r("Description")).ToArray())
+        ' A deleted row not yet saved: no cards until the change is saved or undone.
+        Dim lViewers As Integer = Application.OpenForms.OfType(Of frmReportViewer)().Count()
+        Click(lForm, "btnDelete")
+        Click(lForm, "btnPreviewCards")
+        Assert.Equal(New String() {"You must save or undo changes before print preview"}, gDriver.Messages.ToArray())
+        Assert.Equal(lViewers, Application.OpenForms.OfType(Of frmReportViewer)().Count())
+        gDriver.Messages.Clear()
 
         lForm = New frmAllReceive_Spend(frmAllReceive_Spend.OpenModesEnum.Spend)
         Click(lForm, "btnShow")
@@ -224,8 +249,29 @@ Public Class ReportTests
         Assert.True(Report(lViewer).ReportDefinition.Sections("Section9").SectionFormat.EnableSuppress)
     End Sub
 
-    Private Sub SelectAll(ByVal pForm As frmAllReceive_Spend)
-        CType(pForm.GetType().GetField("_mnuSelectAll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pForm), MenuItem).PerformClick()
+    Private Sub SelectAll(ByVal pForm As frmAllReceive_Spend, Optional ByVal pMenu As String = "_mnuSelectAll")
+        CType(pForm.GetType().GetField(pMenu, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pForm), MenuItem).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' A press of the mouse at a point of the grid, run through the grid's own handling as Mono's
+    ''' grid gets it from X.
+    ''' </summary>
+    Private Shared Sub GridClick(ByVal pGrid As DataGrid, ByVal pX As Integer, ByVal pY As Integer)
+        For Each lMethod As String In New String() {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGrid).GetMethod(lMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Type() {GetType(MouseEventArgs)}, Nothing).Invoke(pGrid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, pX, pY, 0)})
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Ticks a row's print box as on Mono's grid: a click on the row's value, one on the box to make
+    ''' it current, two more through its grey state to ticked, and a click on another row to commit.
+    ''' </summary>
+    Private Shared Sub Tick(ByVal pGrid As DataGrid, ByVal pRow As Integer)
+        For Each lCell As Drawing.Rectangle In {3, 0, 0, 0}.Select(Function(c) pGrid.GetCellBounds(pRow, c)).Concat({pGrid.GetCellBounds(1 - pRow, 3)})
+            GridClick(pGrid, lCell.X + lCell.Width \ 2, lCell.Y + lCell.Height \ 2)
+        Next
     End Sub
 
     <Fact>
@@ -255,6 +301,9 @@ Public Class ReportTests
         lViewer.Show(frmReportViewer.ReportTypeEnum.Contracts, cContracts, Nothing)
         Assert.IsType(Of crpContractsReport_English)(Report(lViewer))
         Assert.Equal("Contracts Report", lViewer.Text)
+        ' A free receipt's card, from its own form's preview.
+        lViewer = Press(New frmReceiveSpend(frmReceiveSpend.OpenModeEnum.NormalFreeReceive, frmReceiveSpend.ReceiptType.Free), "btnPreview")
+        Assert.Equal("Receive Receipt", Text(lViewer, "Details", "Title"))
 
         SetArabic(True)
         MRConstants.ReportHeaderVisible = True
@@ -273,12 +322,23 @@ Public Class ReportTests
         Assert.False(lHeader.ReportDefinition.Sections(0).ReportObjects("TextLine2").ObjectFormat.EnableSuppress)
         Assert.True(lHeader.ReportDefinition.Sections(0).ReportObjects("TextLine3").ObjectFormat.EnableSuppress)
         Assert.True(Report(lViewer).ReportDefinition.Sections(1).ReportObjects("ReportHeader").Height > 0)
+        ' With every text line blank, the first is suppressed too.
+        Execute("UPDATE RCON0RHT SET TextLine1 = NULL, TextLine2 = NULL")
+        lViewer = New frmReportViewer
+        lViewer.Show(frmReportViewer.ReportTypeEnum.Contracts, cContracts, Nothing)
+        Assert.True(Report(lViewer).OpenSubreport("ReportHeader").ReportDefinition.Sections(0).ReportObjects("TextLine1").ObjectFormat.EnableSuppress)
 
         lViewer = New frmReportViewer
         lViewer.Show(frmReportViewer.ReportTypeEnum.Contracts, cContracts & " WHERE ContractNo = 'none'", Nothing)
         Assert.Equal(New String() {"لا يوجد معلومات للعرض في التقرير"}, gDriver.Messages.ToArray())
         ' The viewer that gave up is disposed, so it no longer follows the language (a hidden form's
         ' layout threw and stopped the language change).
+        Assert.True(lViewer.IsDisposed)
+
+        ' A report whose query fails is not shown, and its viewer is disposed.
+        lViewer = New frmReportViewer
+        lViewer.Show(frmReportViewer.ReportTypeEnum.Contracts, "SELECT * FROM NoSuchTable", Nothing)
+        Assert.False(lViewer.Visible)
         Assert.True(lViewer.IsDisposed)
     End Sub
 
