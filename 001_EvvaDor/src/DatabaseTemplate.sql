@@ -33,7 +33,7 @@ CREATE TABLE RCON0IDT (ID GUID NOT NULL PRIMARY KEY, NameA TEXT(255) COLLATE NOC
 -- Warning types (frmWarningTypes, frmWarnings).
 CREATE TABLE RCON0WRN (ID GUID NOT NULL PRIMARY KEY, NameA TEXT(255) COLLATE NOCASE UNIQUE, Subject LONGTEXT);
 
--- Document types (frmDocumentTypes, frmDocuments reads FieldCaption1..10 in this order, frmMain.6).
+-- Document types (frmDocumentTypes, frmDocuments reads FieldCaption1..10 in this order, frmMain.MenuHandlers).
 CREATE TABLE RCON0DTP (
     ID GUID NOT NULL PRIMARY KEY,
     NameA TEXT(255) COLLATE NOCASE UNIQUE,

@@ -5,7 +5,7 @@ Partial Public Class frmMain
 
 	''' <summary>
 	''' Builds the designer's controls and menus, then the title, menu captions and the
-	''' debug-only menu items (Initializer). The public constructor in frmMain.5 calls this first.
+	''' debug-only menu items (Initializer). The public constructor in frmMain.Startup calls this first.
 	''' </summary>
 	Public Sub New()
 		MyBase.New()
