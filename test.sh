@@ -12,7 +12,7 @@ if [ -n "$missing" ]; then
     DEBIAN_FRONTEND=noninteractive $sudo apt-get install -y -qq $missing >/dev/null
 fi
 
-dotnet build 001_EvvaDor/src/EvvaDor.vbproj -nologo -v q
+dotnet build EvvaDor/src/EvvaDor.vbproj -nologo -v q
 dotnet build tests/EvvaDor.Tests.vbproj -nologo -v q
 
 packages_root=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')

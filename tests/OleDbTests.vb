@@ -16,7 +16,7 @@ Public Class OleDbTests
     Private ReadOnly gDate As New Date(2024, 3, 25, 14, 5, 0)
 
     Public Sub New()
-        Dim lScript As String = Path.Combine(Path.GetDirectoryName(GetType(OleDbTests).Assembly.Location), "..", "..", "..", "..", "001_EvvaDor", "src", "DatabaseTemplate.sql")
+        Dim lScript As String = Path.Combine(Path.GetDirectoryName(GetType(OleDbTests).Assembly.Location), "..", "..", "..", "..", "EvvaDor", "src", "DatabaseTemplate.sql")
         Dim lStart As New Diagnostics.ProcessStartInfo("sqlite3", "-bail """ & gFileName & """")
         lStart.UseShellExecute = False
         lStart.RedirectStandardInput = True

@@ -25,7 +25,7 @@ Public Module ProgramHarness
         lStart.UseShellExecute = False
         lStart.RedirectStandardInput = True
         Using lShell As Process = Process.Start(lStart)
-            lShell.StandardInput.Write(File.ReadAllText(Path.Combine(SourceFolder, "001_EvvaDor", "src", "DatabaseTemplate.sql")))
+            lShell.StandardInput.Write(File.ReadAllText(Path.Combine(SourceFolder, "EvvaDor", "src", "DatabaseTemplate.sql")))
             lShell.StandardInput.Close()
             lShell.WaitForExit()
             Assert.Equal(0, lShell.ExitCode)
