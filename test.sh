@@ -34,6 +34,7 @@ tests=$!
 while kill -0 $tests 2>/dev/null && [ ! -s tests/results/results.xml ]; do sleep 1; done
 for i in $(seq 20); do kill -0 $tests 2>/dev/null && sleep 1; done
 kill -9 $tests 2>/dev/null || true
+{ wait $tests; } 2>/dev/null || true
 kill $xvfb 2>/dev/null || true
 python3 - <<'PY'
 import sys, xml.etree.ElementTree as ET
