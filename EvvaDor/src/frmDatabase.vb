@@ -488,12 +488,8 @@ Public Class frmDatabase
             Dim SourceFileName As String = txtImportedDatabaseFileName.Text
 
             Try
-                ' SourceConnection opens the new file and DestinationConnection the imported one.
-                ' The calls below pass DestinationConnection as the side read from and
-                ' SourceConnection as the side written to, so data flows from the imported file
-                ' into the new one.
-                SourceConnection = EstablishConnection(DestinationFileName)
-                DestinationConnection = EstablishConnection(SourceFileName)
+                DestinationConnection = EstablishConnection(DestinationFileName)
+                SourceConnection = EstablishConnection(SourceFileName)
                 Dim I As Integer
 
                 ' Grows the panel and the form by 50 to reveal the progress label and bar under
@@ -501,31 +497,31 @@ Public Class frmDatabase
                 pnlImportData.Height += 50
                 Me.Height += 50
                 Application.DoEvents()
-                Dim DatabaseSignature As DatabaseSignaturesEnum = GetDatabaseSignature(DestinationConnection)
-                PrepareTablesList(DatabaseSignature, DestinationConnection, SourceConnection)
+                Dim DatabaseSignature As DatabaseSignaturesEnum = GetDatabaseSignature(SourceConnection)
+                PrepareTablesList(DatabaseSignature, SourceConnection, DestinationConnection)
                 ' Rows are deleted from the new file before copying, in reverse list order, so
                 ' child rows go before the rows they refer to.
-                DeleteDestinationDatabaseData(SourceConnection)
+                DeleteDestinationDatabaseData(DestinationConnection)
 
-                Dim KayCount As Integer = gCopyTablesList.Count()
-                For I = 0 To KayCount - 1
+                Dim TablesCount As Integer = gCopyTablesList.Count()
+                For I = 0 To TablesCount - 1
                     ' A failed table stops the import and returns False. Tables already copied
                     ' stay in the new file.
-                    If Not CopyTableData(DestinationConnection, SourceConnection, gCopyTablesList(I)) Then
+                    If Not CopyTableData(SourceConnection, DestinationConnection, gCopyTablesList(I)) Then
                         Return False
                     End If
                     ' Each table adds CInt(100 / count), capped at 100: with 25 tables the bar
                     ' steps by 4 to 100, with 30 tables it steps by 3 and ends at 90.
-                    pbrImportData.Value = Math.Min(pbrImportData.Value + CInt(100 / KayCount), 100)
+                    pbrImportData.Value = Math.Min(pbrImportData.Value + CInt(100 / TablesCount), 100)
                 Next
 
                 ' Only embedded sources lack RCON0LVL, so only they need level rows built from the
                 ' building columns.
                 If DatabaseSignature = DatabaseSignaturesEnum.EmbeddedFloorsHandling Then
-                    ManageFloorIssues(DestinationConnection, SourceConnection)
+                    ManageFloorIssues(SourceConnection, DestinationConnection)
                 End If
 
-                UpgradeDatabase(DestinationConnection, SourceConnection)
+                UpgradeDatabase(SourceConnection, DestinationConnection)
 
                 MsgBoxEx("نجحت عملية استيراد المعطيات", "Import data is successful", MsgBoxStyle.Information)
 
@@ -534,8 +530,8 @@ Public Class frmDatabase
                 ErrorMessage(ex, True)
             End Try
         Finally
-            CloseConnection(DestinationConnection)
             CloseConnection(SourceConnection)
+            CloseConnection(DestinationConnection)
             ' The main connection captured on entry is put back, whatever the copy steps left in
             ' SharedLibraryResourcesManager.OleMainConnection.
             SharedLibraryResourcesManager.OleMainConnection = CurrentMainConnection
