@@ -31,8 +31,8 @@ Public Module mdlDatabaseUpgrade
         Dim FullCyvabex As Boolean
         Dim FullSoldevia As Boolean
         Dim ColumnsAffected As Integer
-        Dim BuildingTypeIDOld As String
-        Dim BuildingTypeID As String
+        Dim ResidencyIDTypeID As String
+        Dim CivilIDTypeID As String
 
         If (SourceVersion >= 2.5F) And (SourceVersion <= 5.1F) Then
 
@@ -102,19 +102,19 @@ Public Module mdlDatabaseUpgrade
 
         If (SourceVersion >= 3) And (SourceVersion < 5.4) Then
 
-            BuildingTypeIDOld = PrepareValue(New Guid("{D39BDCE3-20BA-412C-BF0B-B6246076923A}"))
-            BuildingTypeID = PrepareValue(New Guid("{5018A5DB-02B7-4557-AD5D-8B43414B53FA}"))
+            ResidencyIDTypeID = PrepareValue(New Guid("{D39BDCE3-20BA-412C-BF0B-B6246076923A}"))
+            CivilIDTypeID = PrepareValue(New Guid("{5018A5DB-02B7-4557-AD5D-8B43414B53FA}"))
 
             ' A fixed ID counts only if it still has the expected Arabic name and Type, so a
             ' record that was renamed or retyped is left alone. This lookup uses the default
             ' connection.
             FullCyvabex = (CInt(DLookUp("SELECT COUNT(*) FROM RCON0IDT" & _
-                                   " WHERE ID = " & BuildingTypeIDOld & _
+                                   " WHERE ID = " & ResidencyIDTypeID & _
                                    " AND RCON0IDT.NameA = " & PrepareValue("الإقامة") & _
                                    " AND RCON0IDT.Type = 2")) = 1)
 
             FullSoldevia = (CInt(DLookUp("SELECT COUNT(*) FROM RCON0IDT" & _
-                                         " WHERE ID = " & BuildingTypeID & _
+                                         " WHERE ID = " & CivilIDTypeID & _
                                          " AND RCON0IDT.NameA = " & PrepareValue("البطاقة المدنية") & _
                                          " AND RCON0IDT.Type = 1")) = 1)
 
@@ -124,16 +124,16 @@ Public Module mdlDatabaseUpgrade
                 ColumnsAffected = RunSql(pDestinationConnection, _
                                          "UPDATE RCON0AGN" & _
                                             " SET ResidencyNo = ID_No" & _
-                                            " WHERE RCON0IDT_ID = " & BuildingTypeIDOld)
+                                            " WHERE RCON0IDT_ID = " & ResidencyIDTypeID)
 
                 ColumnsAffected = RunSql(pDestinationConnection, _
                                          "UPDATE RCON0AGN" & _
                                             " SET ID_No = NULL, RCON0IDT_ID = NULL" & _
-                                            " WHERE RCON0IDT_ID = " & BuildingTypeIDOld)
+                                            " WHERE RCON0IDT_ID = " & ResidencyIDTypeID)
 
                 ColumnsAffected = RunSql(pDestinationConnection, _
                                          "DELETE FROM RCON0IDT" & _
-                                            " WHERE ID = " & BuildingTypeIDOld)
+                                            " WHERE ID = " & ResidencyIDTypeID)
             End If
 
             ' Clearing RCON0IDT_ID here keeps these agents' ID_No in place, because the final step
@@ -142,11 +142,11 @@ Public Module mdlDatabaseUpgrade
                 ColumnsAffected = RunSql(pDestinationConnection, _
                                          "UPDATE RCON0AGN" & _
                                             " SET RCON0IDT_ID = NULL" & _
-                                            " WHERE RCON0IDT_ID = " & BuildingTypeID)
+                                            " WHERE RCON0IDT_ID = " & CivilIDTypeID)
 
                 ColumnsAffected = RunSql(pDestinationConnection, _
                                          "DELETE FROM RCON0IDT" & _
-                                            " WHERE ID = " & BuildingTypeID)
+                                            " WHERE ID = " & CivilIDTypeID)
             End If
 
             ' This must run last. Any agent still linked to an ID type has its number moved to
