@@ -1204,11 +1204,11 @@ Public Class frmBuildingsTree
             Dim mBuildingID As Guid = CType(tvwMain.SelectedNode, BuildingTreeNode).ID
 
             ' Open contracts are those with IsClosed = 0.
-            Dim mBuildingStates As DataTable = DlookupTable("SELECT ID FROM RDAT0CNT WHERE IsClosed = 0 AND RCON0BLD_ID = " & PrepareValue(mBuildingID))
+            Dim mBuildingContracts As DataTable = DlookupTable("SELECT ID FROM RDAT0CNT WHERE IsClosed = 0 AND RCON0BLD_ID = " & PrepareValue(mBuildingID))
 
             ' In not-hired mode, a property with any open contract is refused and the user is told
             ' the contract number.
-            If gOnlyNotHired AndAlso Not (mBuildingStates Is Nothing) AndAlso mBuildingStates.Rows.Count <> 0 Then
+            If gOnlyNotHired AndAlso Not (mBuildingContracts Is Nothing) AndAlso mBuildingContracts.Rows.Count <> 0 Then
                 Dim mContractNo As Integer = CInt(DLookUpRow("SELECT ContractNo FROM RDAT0CNT WHERE RCON0BLD_ID = " & PrepareValue(mBuildingID, SharedLibraryData.ConditionTargetEnum.ctMDB))("ContractNo"))
                 MsgBoxEx(SwitchStrings("العقار", "The Realty:") & " ( " & tvwMain.SelectedNode.Text & " ) " & SwitchStrings("له عقد مفتوح يحمل الرقم", "has an open contract with number") & " " & mContractNo, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
                 tvwMain.Focus()
@@ -1218,9 +1218,9 @@ Public Class frmBuildingsTree
             If gContractMode Then
                 ' Contract mode needs at least one contract that is either Type 0 and open, or
                 ' Type 1 whatever its state.
-                mBuildingStates = DlookupTable("SELECT ID FROM RDAT0CNT WHERE ((Type = 0 AND IsClosed = 0) OR Type = 1) AND RCON0BLD_ID = " & PrepareValue(mBuildingID))
+                mBuildingContracts = DlookupTable("SELECT ID FROM RDAT0CNT WHERE ((Type = 0 AND IsClosed = 0) OR Type = 1) AND RCON0BLD_ID = " & PrepareValue(mBuildingID))
 
-                If mBuildingStates Is Nothing OrElse mBuildingStates.Rows.Count = 0 Then
+                If mBuildingContracts Is Nothing OrElse mBuildingContracts.Rows.Count = 0 Then
                     MsgBoxEx(SwitchStrings("العقار", "The Realty:") & " ( " & tvwMain.SelectedNode.Text & " ) " & SwitchStrings("ليس له عقود مفتوحة", "has no open contracts"), MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
                     tvwMain.Focus()
                     Return False
