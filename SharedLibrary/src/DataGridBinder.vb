@@ -283,14 +283,14 @@ Public Class DataGridBinder
     ''' </summary>
     Private Sub AssignOleDataCommand(ByVal pDestOleCommand As OleDbCommand, ByVal pSourceOleCommand As OleDbCommand)
         Dim iPar As Integer
-        Dim iVia As Integer = pSourceOleCommand.Parameters.Count - 1
+        Dim iLastParameter As Integer = pSourceOleCommand.Parameters.Count - 1
         Dim oNewParameter As OleDb.OleDbParameter
         Dim oSourceParameter As OleDb.OleDbParameter
         With pDestOleCommand
             .Connection = pSourceOleCommand.Connection
             .CommandText = pSourceOleCommand.CommandText
             .Parameters.Clear()
-            For iPar = 0 To iVia Step 1
+            For iPar = 0 To iLastParameter Step 1
                 oSourceParameter = pSourceOleCommand.Parameters.Item(iPar)
                 oNewParameter = New OleDbParameter(oSourceParameter.ParameterName, oSourceParameter.OleDbType, oSourceParameter.Size, oSourceParameter.Direction, oSourceParameter.IsNullable, oSourceParameter.Precision, oSourceParameter.Scale, oSourceParameter.SourceColumn, oSourceParameter.SourceVersion, oSourceParameter.Value)
                 .Parameters.Add(oNewParameter)
