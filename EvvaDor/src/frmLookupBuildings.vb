@@ -21,7 +21,7 @@ Partial Class frmLookupBuildings
         Execute()
     End Sub
 
-    Private Sub frmLookupOpendeContracts_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmLookupBuildings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The result grid is lookup-only: rows cannot be added, edited or deleted.
         With dgResults.GridBinder.DataView
             .AllowDelete = False

@@ -91,7 +91,7 @@ Public Class frmLookupPayments
         gSelectStatment = AddCondition(gBaseSelectStatment, GetCriteria)
     End Sub
 
-    Private Sub frmLookupMeritingCard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmLookupPayments_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         dgResults.GridBinder.InitializeControl()
         gResultsView = dgResults.GridBinder.DataView
         ' With AllowNew off, the read-only results grid shows no blank new-row line.

@@ -70,7 +70,7 @@ Partial Public Class frmMain
         ShowBuildingsForm()
     End Sub
 
-    Private Sub mnuShposForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuShopsForm.Click
+    Private Sub mnuShopsForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuShopsForm.Click
         ShowShopsForm()
     End Sub
 

@@ -170,9 +170,9 @@ Partial Public Class frmMain
 		OpenGeneralInfoForm()
 	End Sub
 
-	Private Sub mnuTest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuChangeLanguage.Click
+	Private Sub mnuChangeLanguage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuChangeLanguage.Click
 
-		' Flips IsArabic. This handler is bound to mnuChangeLanguage despite its name.
+		' Flips IsArabic.
 		If SharedLibrary.SLConstants.IsArabic Then
 			SharedLibrary.SLConstants.IsArabic = False
 		Else

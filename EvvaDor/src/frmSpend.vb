@@ -322,7 +322,7 @@ Public Class frmSpend
     ''' <summary>
     ''' DefaultButton2 makes No the default, so pressing Enter keeps the voucher.
     ''' </summary>
-    Private Sub dbReceive_BeforeDeleteRow(ByVal Row As System.Data.DataRowView, ByRef Cancel As Boolean) Handles dbSpend.BeforeDeleteRow
+    Private Sub dbSpend_BeforeDeleteRow(ByVal Row As System.Data.DataRowView, ByRef Cancel As Boolean) Handles dbSpend.BeforeDeleteRow
         If MsgBoxEx("هل تريد بالتأكيد حذف هذا السند؟", "Do you want to delete this voucher certainly?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then
             Cancel = True
         End If

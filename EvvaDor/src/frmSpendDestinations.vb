@@ -176,7 +176,7 @@ Public Class frmSpendDestinations
         Me.Close()
     End Sub
 
-    Private Sub frmAgents_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmSpendDestinations_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If gCardMode Then
             If gCancelClose Then e.Cancel = True
             ' The flag is cleared after one use so that the next close attempt goes through.

@@ -345,7 +345,7 @@ Public Class eRichTextBox
 #Region "Control's Events"
 
 #Region "KeyDown"
-    Private Sub eTextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub eRichTextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
             gKeyDownPreviously = True
 
@@ -376,7 +376,7 @@ Public Class eRichTextBox
 #End Region
 
 #Region "MouseDown"
-    Private Sub eTextBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub eRichTextBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         Try
             ' With SelectAllOnEnter, each left click selects the whole text instead of just
             ' placing the caret.
@@ -390,7 +390,7 @@ Public Class eRichTextBox
 #End Region
 
 #Region "Enter"
-    Private Sub eTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
+    Private Sub eRichTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
         Try
             ' While stuck after a cancelled update, the earlier original value is kept. Escape,
             ' UndoAll and IsDirty then still compare against the text from before the failed edit.
@@ -416,13 +416,13 @@ Public Class eRichTextBox
 #End Region
 
 #Region "Leave"
-    Private Sub eTextBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub eRichTextBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
         ManageSelection()
     End Sub
 #End Region
 
 #Region "KeyPress"
-    Private Sub eTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub eRichTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         Dim gBadCharPressed As Boolean
         Select Case gTextStyle
             Case TextStyleEnum.Numeric
@@ -458,7 +458,7 @@ Public Class eRichTextBox
 #End Region
 
 #Region "TextChanged"
-    Private Sub eTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.TextChanged
+    Private Sub eRichTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.TextChanged
         ' Changed fires for every text change, including changes made from code. Set
         ' RaiseChangedEvent to False around programmatic updates to silence it.
         If gRaiseChangedEvent Then
@@ -469,7 +469,7 @@ Public Class eRichTextBox
 #End Region
 
 #Region "Validating"
-    Private Sub eTextBox_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Validating
+    Private Sub eRichTextBox_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Validating
         If IsDirty() Then
             Dim gCancelUpdate As Boolean = BeforeUpdateControlEventRaiser()
             e.Cancel = gCancelUpdate
@@ -486,7 +486,7 @@ Public Class eRichTextBox
 #End Region
 
 #Region "Validated"
-    Private Sub eTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Validated
+    Private Sub eRichTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Validated
         If gBeforeUpdateEventPassed Then
             AfterUpdateControlEventRaiser()
             gBeforeUpdateEventPassed = False

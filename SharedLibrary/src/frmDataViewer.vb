@@ -80,7 +80,7 @@ Public Class frmDataViewer
     ''' <summary>
     ''' Escape closes the dialog.
     ''' </summary>
-    Private Sub frmDataWatcher_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmDataViewer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         With e
             Select Case .KeyCode
                 Case Keys.Escape : Me.Close()
