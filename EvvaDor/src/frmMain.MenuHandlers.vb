@@ -230,7 +230,7 @@ Partial Public Class frmMain
 		mnuBuyReceive.PerformClick()
 	End Sub
 
-	Private Sub ShowRepairDatabaseBug1MenuItem()
+	Private Sub ShowRepairDatabaseMenuItem()
 		mnuRepairDatabase.Visible = True
 	End Sub
 
@@ -243,12 +243,12 @@ Partial Public Class frmMain
 			Case Keys.F12
 				' F12 only reveals the repair item. Nothing in this form hides it again, so it
 				' stays visible for the rest of the session.
-				ShowRepairDatabaseBug1MenuItem()
+				ShowRepairDatabaseMenuItem()
 		End Select
 	End Sub
 
 	Private Sub mnuRepairDatabase_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepairDatabase.Click
-		mdlRepairDatabaseBug1.Repair()
+		mdlRepairReceiptAgentNames.Repair()
 		MsgBoxEx("تم تصحيح أخطاء البيانات", MsgBoxStyle.Information)
 	End Sub
 

@@ -1,4 +1,4 @@
-Friend Module mdlRepairDatabaseBug1
+Friend Module mdlRepairReceiptAgentNames
 
     ''' <summary>
     ''' Fills FromAgentName on every receipt where it is NULL, using the agent's Arabic name
@@ -6,7 +6,7 @@ Friend Module mdlRepairDatabaseBug1
     ''' receipts already updated keep their new names.
     ''' </summary>
     Public Sub Repair()
-        Const SELECTBugyBills As String = "SELECT ID, RCON0AGN_ID " & _
+        Const SELECTReceiptsWithoutAgentName As String = "SELECT ID, RCON0AGN_ID " & _
                                                   "FROM RDAT0RCV " & _
                                                   "WHERE FromAgentName IS NULL"
 
@@ -20,21 +20,21 @@ Friend Module mdlRepairDatabaseBug1
 
         Dim AgentID As Guid
         Dim AgentName As String
-        Dim BugyBills As DataTable
+        Dim ReceiptsWithoutAgentName As DataTable
         Dim RowIndex As Integer
-        Dim BugyBillsRows As DataRowCollection
+        Dim ReceiptsWithoutAgentNameRows As DataRowCollection
         Dim LastRowIndex As Integer
         Dim sql As String
 
 
         Try
-            BugyBills = SharedLibrary.SharedLibraryData.DlookupTable(SELECTBugyBills)
-            BugyBillsRows = BugyBills.Rows
-            LastRowIndex = BugyBillsRows.Count - 1
+            ReceiptsWithoutAgentName = SharedLibrary.SharedLibraryData.DlookupTable(SELECTReceiptsWithoutAgentName)
+            ReceiptsWithoutAgentNameRows = ReceiptsWithoutAgentName.Rows
+            LastRowIndex = ReceiptsWithoutAgentNameRows.Count - 1
             For RowIndex = 0 To LastRowIndex
                 ' A NULL RCON0AGN_ID becomes Guid.Empty, so PrepareValue always receives a Guid.
                 AgentID = _
-                                         SharedLibrary.SharedLibraryData.nz(BugyBillsRows(RowIndex)("RCON0AGN_ID"), Guid.Empty)
+                                         SharedLibrary.SharedLibraryData.nz(ReceiptsWithoutAgentNameRows(RowIndex)("RCON0AGN_ID"), Guid.Empty)
                 AgentName = _
                                        CStr(SharedLibrary.SharedLibraryData.DLookUp(SELECTAgentName & _
                                                       SharedLibrary.SharedLibraryData.PrepareValue(AgentID)))
@@ -42,7 +42,7 @@ Friend Module mdlRepairDatabaseBug1
                 ' The placeholders are replaced as text. @ID is replaced before @FromAgentName so
                 ' that an agent name containing "@ID" is not altered by the second replacement.
                 sql = UPDATEReceiveBills.Replace("@ID", _
-                                                                       SharedLibrary.SharedLibraryData.PrepareValue(BugyBillsRows(RowIndex)("ID")))
+                                                                       SharedLibrary.SharedLibraryData.PrepareValue(ReceiptsWithoutAgentNameRows(RowIndex)("ID")))
 
 
                 sql = sql.Replace("@FromAgentName", _
@@ -58,7 +58,7 @@ Friend Module mdlRepairDatabaseBug1
 
     Private Structure SQLStatments
 
-        Public Const SELECTBugyBills As String = "SELECT ID, RCON0AGN_ID " & _
+        Public Const SELECTReceiptsWithoutAgentName As String = "SELECT ID, RCON0AGN_ID " & _
                                              "FROM RDAT0RCV " & _
                                              "WHERE FromAgentName IS NULL"
 
