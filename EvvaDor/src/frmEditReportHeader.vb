@@ -274,7 +274,7 @@ Public Class frmEditReportHeader
 
                 .TextAlign = FlipAlignment(CType(nz(pRow.Item("TextAlignment")), HorizontalAlignment))
                 .Text = nvString(pRow.Item("TextValue"))
-                .ForeColor = System.Drawing.Color.FromArgb(CType(nvInteger(pRow.Item("ForeColor"), 0), Integer))
+                .ForeColor = System.Drawing.Color.FromArgb(nvInteger(pRow.Item("ForeColor"), 0))
             End With
 
         Catch ex As Exception : ErrorMessage(ex, True)

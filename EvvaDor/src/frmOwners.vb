@@ -147,7 +147,7 @@ Public Class frmOwners
             If gCardMode Then
                 ' In card mode the next code comes from the database, counting owners only. For
                 ' example, with owner codes 3 and 7 the new code is 8.
-                pNewRow("Code") = CInt(mdlShared.GetMaxPlusOne("RCON0AGN", "Code", "IsOwner <> 0", False))
+                pNewRow("Code") = mdlShared.GetMaxPlusOne("RCON0AGN", "Code", "IsOwner <> 0", False)
                 Exit Sub
             End If
             ' Otherwise the code comes from the rows already loaded. An empty table yields no

@@ -636,7 +636,7 @@ Public Class frmReceiveSpend
             ' CInt(True) is -1 in VB, so receipts get their bill number from rows with "IsRCV =
             ' -1" and spends from rows with "IsRCV = 0". Receipts and spends therefore keep
             ' separate number sequences.
-            pNewRow("BillNo") = CInt(GetMaxPlusOne("RDAT0RCV", "BillNo", "IsRCV = " & CInt(Me.IsReceive()), False))
+            pNewRow("BillNo") = GetMaxPlusOne("RDAT0RCV", "BillNo", "IsRCV = " & CInt(Me.IsReceive()), False)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try

@@ -851,7 +851,7 @@ Public Class frmReportViewer
             CType(.Item("txtRealty"), TextObject).Text = CType(mContractRow.Item("RealtyName"), String)
             CType(.Item("txtContractValue"), TextObject).Text = CStr(mContractRow.Item("ContractValue"))
             ' The contract value is also printed in words by NumberToText.
-            CType(.Item("txtContractValueAsText"), TextObject).Text = CStr(NumberToText(mContractRow.Item("ContractValue")))
+            CType(.Item("txtContractValueAsText"), TextObject).Text = NumberToText(mContractRow.Item("ContractValue"))
             CType(.Item("txtContractNo"), TextObject).Text = CStr(mContractRow.Item("ContractNo"))
             CType(.Item("txtOwnerName"), TextObject).Text = CStr(mContractRow.Item("OwnerName"))
         End With

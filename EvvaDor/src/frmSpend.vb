@@ -238,7 +238,7 @@ Public Class frmSpend
     Private Sub GenerateNewBillNo(ByVal pNewRow As DataRowView)
         Try
             If gOpenMode <> OpenModeEnum.Normal Then
-                pNewRow("BillNo") = CType(GetMaxPlusOne("RDAT0RCV", "BillNo", "IsRCV = 0 ", False), Integer)
+                pNewRow("BillNo") = GetMaxPlusOne("RDAT0RCV", "BillNo", "IsRCV = 0 ", False)
             Else
                 pNewRow("BillNo") = 1 + CType(nvInteger(dbSpend.DataTable.Compute("MAX(BillNo)", ""), 0), Integer)
             End If

@@ -100,7 +100,7 @@ Public Class frmSpendDestinations
             If gCardMode Then
                 ' In card mode the maximum code comes from the database rows rather than the
                 ' binder's table. This takes into account payees that are not loaded here.
-                pNewRow.Item("Code") = CInt(GetMaxPlusOne("RCON0AGN", "Code", "IsSpendDestination <> 0", False))
+                pNewRow.Item("Code") = GetMaxPlusOne("RCON0AGN", "Code", "IsSpendDestination <> 0", False)
             Else
                 ' This uses the loaded rows only. For example, codes 3 and 7 give 8, and with the
                 ' fallback of 0 an empty table gives 1.

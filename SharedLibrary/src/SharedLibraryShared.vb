@@ -2212,7 +2212,7 @@ Public Module SharedLibraryShared
             NoToAppend = 0
             Return " " & GetForm(Unit, CInt(IIf(N = 1, NoType.Single, NoType.Double))) & " " & OT(N, S)
 
-        ElseIf CDec(No2) > 1 Then
+        ElseIf No2 > 1 Then
             Dim Noo As NoType
             ' The plural is used only when the last two digits are 3 to 10. So 5 and 103 take the
             ' plural, while 15, 100 and 250 take the single form.
@@ -2224,7 +2224,7 @@ Public Module SharedLibraryShared
             End If
             Return " " & GetForm(Unit, Noo)
 
-        ElseIf CDec(No2) = 0 Then
+        ElseIf No2 = 0 Then
             ' Zero takes the single form. A value between 0 and 1 falls through every branch and
             ' gets no unit.
             Return " " & GetForm(Unit, NoType.Single)
