@@ -32,10 +32,10 @@ Public Class frmOwners
                     If DataOperation = SharedLibrary.SharedLibraryData.DataOperationsEnum.Delete Then
                         ' On delete, a foreign-key error means the owner is still referenced by at
                         ' least one property.
-                        MsgBoxEx(SharedLibrary.SharedLibraryShared.SwitchStrings("المالك", "You cannot delete the landlord") & " (" & txtNameA.Text & ") " & SharedLibrary.SharedLibraryShared.SwitchStrings("يملك عقاراً أو أكثر لذا لا يمكن حذفه", "because he has one or more realties"), 48)
+                        MsgBoxEx(SharedLibrary.SharedLibraryShared.SwitchStrings("المالك", "You cannot delete the landlord") & " (" & txtNameA.Text & ") " & SharedLibrary.SharedLibraryShared.SwitchStrings("يملك عقاراً أو أكثر لذا لا يمكن حذفه", "because he has one or more realties"), MsgBoxStyle.Exclamation)
                     End If
                 Case SharedLibrary.DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation
-                    MsgBoxEx("رقم المالك يجب أن لا يتكرر, هناك مالك يحمل هذا الرقم", "Code must be unique, there is already a landlord having this code", 48)
+                    MsgBoxEx("رقم المالك يجب أن لا يتكرر, هناك مالك يحمل هذا الرقم", "Code must be unique, there is already a landlord having this code", MsgBoxStyle.Exclamation)
                     txtCode.Focus()
             End Select
         Catch ex As Exception

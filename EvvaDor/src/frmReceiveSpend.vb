@@ -297,7 +297,7 @@ Public Class frmReceiveSpend
         If Not dbMain.IsDirty Then
             LookupReceive(Filter, KeyValue)
         Else
-            MsgBoxEx("ينبغي حفظ معلومات الوصل أولاً", "You should save receipt first", 48)
+            MsgBoxEx("ينبغي حفظ معلومات الوصل أولاً", "You should save receipt first", MsgBoxStyle.Exclamation)
         End If
     End Sub
     Private Sub dbReceive_BeforeUpdateRow(ByVal CurrentRow As System.Data.DataRowView, ByRef Cancel As Boolean)
@@ -309,7 +309,7 @@ Public Class frmReceiveSpend
             ' The report reads the receipt back from the database by gidID. A row that was never
             ' added, or that holds unsaved edits, has to be committed first.
             If dbMain.CurrentRowView.Row.RowState = DataRowState.Detached Or dbMain.IsDirty Then
-                If MsgBoxEx("ينبغي حفظ معلومات الوصل أولاً" & ControlChars.CrLf & "هل تريد الحفظ الآن؟", "You should save receipt first" & ControlChars.CrLf & "Do you want to save it now?", 49) = MsgBoxResult.Cancel Then
+                If MsgBoxEx("ينبغي حفظ معلومات الوصل أولاً" & ControlChars.CrLf & "هل تريد الحفظ الآن؟", "You should save receipt first" & ControlChars.CrLf & "Do you want to save it now?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation) = MsgBoxResult.Cancel Then
                     Return
                 Else 'User chose to show report
                     ' A failed commit, for example one rejected by ValidateEntries in
@@ -323,7 +323,7 @@ Public Class frmReceiveSpend
         End Try
     End Sub
     Private Sub dbReceive_BeforeDeleteRow(ByVal Row As System.Data.DataRowView, ByRef Cancel As Boolean) Handles dbMain.BeforeDeleteRow
-        If MsgBoxEx("هل تريد بالتأكيد حذف هذا الوصل؟", "Are you sure you want to delete this receipt?", 308) = MsgBoxResult.No Then
+        If MsgBoxEx("هل تريد بالتأكيد حذف هذا الوصل؟", "Are you sure you want to delete this receipt?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then
             Cancel = True
         End If
     End Sub
@@ -503,7 +503,7 @@ Public Class frmReceiveSpend
     ''' </summary>
     Private Sub CancelPayment()
         Try
-            Dim lResult As MsgBoxResult = MsgBoxEx("هل تريد بالتأكيد إلغاء الدفعة من هذا الوصل؟", "Do you want cancel the payment from this receipt?", 52)
+            Dim lResult As MsgBoxResult = MsgBoxEx("هل تريد بالتأكيد إلغاء الدفعة من هذا الوصل؟", "Do you want cancel the payment from this receipt?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation)
             If lResult = MsgBoxResult.Yes Then
                 gidRDAT0PAY_ID.Value = Nothing
                 SetPaymentInfo(Nothing)
@@ -620,7 +620,7 @@ Public Class frmReceiveSpend
             ' A uniqueness violation is reported as a duplicate bill number for this agent, and
             ' the focus returns to txtBillNo.
             If DataExceptionServer.GetExceptionType(DataException) = DataExceptionServer.DataExceptionTypesEnum.UniqueConstraintViolation Then
-                MsgBoxEx(SwitchStrings("هناك وصل إيجار/ بيع أو سند صرف آخر يحمل الرقم ", "There is already a receipt or voucher with number: ") & txtBillNo.Text & SwitchStrings(" للعميل ", " for agent: ") & cboAgent.Text & SwitchStrings(", الرجاء اختيار رقم أخر للسند", ", please use another number"), 48)
+                MsgBoxEx(SwitchStrings("هناك وصل إيجار/ بيع أو سند صرف آخر يحمل الرقم ", "There is already a receipt or voucher with number: ") & txtBillNo.Text & SwitchStrings(" للعميل ", " for agent: ") & cboAgent.Text & SwitchStrings(", الرجاء اختيار رقم أخر للسند", ", please use another number"), MsgBoxStyle.Exclamation)
                 txtBillNo.Focus() 'Focus on the receive No.
             End If
             ' DialogResult is reset to None for every data error, so an OK-triggered close leaves
@@ -652,7 +652,7 @@ Public Class frmReceiveSpend
     Private Sub dbReceive_BeforeCommit(ByRef Cancel As Boolean)
         Try
             If IsVoid(gidRDAT0PAY_ID.Value) And gHasPayment Then
-                If MsgBoxEx("هذا الوصل غير مرتبط بدفعة هل تريد بالتأكيد حفظه؟", "This receipt is not associated with a payment, do you want to save it anyway?", 36) = MsgBoxResult.No Then
+                If MsgBoxEx("هذا الوصل غير مرتبط بدفعة هل تريد بالتأكيد حفظه؟", "This receipt is not associated with a payment, do you want to save it anyway?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
                     Cancel = True
                 End If
             End If
@@ -711,36 +711,36 @@ Public Class frmReceiveSpend
         ValidateEntries = True
         Try
             If txtBillNo.Text = "" Then
-                MsgBoxEx("يجب إدخال رقم الوصل", "You should enter receipt No.", 48)
+                MsgBoxEx("يجب إدخال رقم الوصل", "You should enter receipt No.", MsgBoxStyle.Exclamation)
                 txtBillNo.Focus()
                 ValidateEntries = False
                 Exit Function
             End If
             If txtBillDate.Text = "" Then
-                MsgBoxEx("يحب إدخال تاريخ الوصل", "You should enter receipt date", 48)
+                MsgBoxEx("يحب إدخال تاريخ الوصل", "You should enter receipt date", MsgBoxStyle.Exclamation)
                 txtBillDate.Focus()
                 ValidateEntries = False
                 Exit Function
             End If
             If cboAgent.Text = "" Then
-                MsgBoxEx("يجب تحديد العميل", "You must select the agent", 48)
+                MsgBoxEx("يجب تحديد العميل", "You must select the agent", MsgBoxStyle.Exclamation)
                 cboAgent.Focus()
                 ValidateEntries = False
                 Exit Function
             End If
             If txtFromAgentName.Text = "" Then
-                MsgBoxEx("يجب تحديد العميل", "You must select the agent", 48)
+                MsgBoxEx("يجب تحديد العميل", "You must select the agent", MsgBoxStyle.Exclamation)
                 txtFromAgentName.Focus()
                 ValidateEntries = False
                 Exit Function
             End If
             If IsVoid(gidRDAT0PAY_ID.Value) And IsReceive() And Not IsFree() Then
-                MsgBoxEx("الرجاء تحديد الدفعة", "Please specify a payment", 48)
+                MsgBoxEx("الرجاء تحديد الدفعة", "Please specify a payment", MsgBoxStyle.Exclamation)
                 ValidateEntries = False
                 Exit Function
             End If
             If txtTheValue.Text = "" Then
-                MsgBoxEx("يجب إدخال قيمة الوصل", "You must enter receipt value", 48)
+                MsgBoxEx("يجب إدخال قيمة الوصل", "You must enter receipt value", MsgBoxStyle.Exclamation)
                 txtTheValue.Focus()
                 ValidateEntries = False
                 Exit Function
@@ -748,20 +748,20 @@ Public Class frmReceiveSpend
             ' rdbCheck.OptionValue is 2, the same as PaymentTypesEnum.Check.
             If CType(grpPaymentType.Value, Integer) = rdbCheck.OptionValue Then
                 If txtCheckNo.Text = "" Then
-                    MsgBoxEx("الدفع من خلال شيك, لذا يجب إدخال رقم الشيك", "You should enter check No.", 48)
+                    MsgBoxEx("الدفع من خلال شيك, لذا يجب إدخال رقم الشيك", "You should enter check No.", MsgBoxStyle.Exclamation)
                     txtCheckNo.Focus()
                     ValidateEntries = False
                     Exit Function
                 End If
                 If txtCheckDate.Text = "" OrElse Not IsDate(txtCheckDate.Text) Then
                     txtCheckDate.Focus()
-                    MsgBoxEx("الدفع من خلال شيك, لذا يجب تحديد تاريخ الشيك", "You should enter check date", 48)
+                    MsgBoxEx("الدفع من خلال شيك, لذا يجب تحديد تاريخ الشيك", "You should enter check date", MsgBoxStyle.Exclamation)
                     ValidateEntries = False
                     Exit Function
                 End If
                 If txtBankName.Text = "" Then
                     txtBankName.Focus()
-                    MsgBoxEx("الدفع من خلال شيك, أدخل اسم البنك", "Enter bank name", 48)
+                    MsgBoxEx("الدفع من خلال شيك, أدخل اسم البنك", "Enter bank name", MsgBoxStyle.Exclamation)
                     ValidateEntries = False
                     Exit Function
                 End If
@@ -779,13 +779,13 @@ Public Class frmReceiveSpend
             ValidateAgent = True
             If cboAgent.Items.Count > 0 Then
                 If IsNothing(cboAgent.SelectedValue) Then
-                    MsgBoxEx("اختر أحد العملاء لترى الدفعات التابعة له", "Select an agent to display his payments", 48)
+                    MsgBoxEx("اختر أحد العملاء لترى الدفعات التابعة له", "Select an agent to display his payments", MsgBoxStyle.Exclamation)
                     cboAgent.Focus()
                     ValidateAgent = False
                     Exit Function
                 End If
             Else
-                MsgBoxEx("لا يوجد عملاء معرفين, يمكنك تعريف عملاء من شاشة العملاء", "There is no defined agents you must enter new agent in agents screen", 64)
+                MsgBoxEx("لا يوجد عملاء معرفين, يمكنك تعريف عملاء من شاشة العملاء", "There is no defined agents you must enter new agent in agents screen", MsgBoxStyle.Information)
                 ValidateAgent = False
                 Exit Function
             End If
