@@ -657,7 +657,7 @@ Partial Public Class eComboBox
             If e.KeyCode = Keys.Enter And gTreatEnterAsTab Then
                 'Indicate that the user chose to treat Enter key as the Tab key.
                 ' WM_KEYDOWN with VK_TAB
-                lMessage = Message.Create(Me.Handle, &H100, New IntPtr(9), New IntPtr(0))
+                lMessage = Message.Create(Me.Handle, SharedLibraryAPI.WM_KeyDown, New IntPtr(Windows.Forms.Keys.Tab), New IntPtr(0))
                 ' PreProcessMessage runs the form's Tab navigation, so focus moves as if Tab had
                 ' been pressed.
                 Me.PreProcessMessage(lMessage)
@@ -1128,7 +1128,7 @@ Partial Public Class eComboBox
             lParams.LowWord = CShort(pRightMargin)
             lParams.HighWord = CShort(pLeftMargin)
             ' EM_SETMARGINS, EC_LEFTMARGIN Or EC_RIGHTMARGIN
-            SharedLibraryAPI.SendMessageByval(ghTextBox, &HD3, 3, lParams)
+            SharedLibraryAPI.SendMessageByval(ghTextBox, SharedLibraryAPI.EM_SETMARGINS, SharedLibraryAPI.EC_LEFTMARGIN Or SharedLibraryAPI.EC_RIGHTMARGIN, lParams)
         Catch ex As Exception
             SharedLibraryShared.ErrorMessage(ex, True)
         End Try

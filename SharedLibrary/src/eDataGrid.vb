@@ -1765,11 +1765,11 @@ Public Class eDataGrid
     Sub ScrollColumns(ByVal pScrollLeft As Boolean)
         Dim pScrollPosition As DWORD
         If pScrollLeft Then
-            PostMessage(Me.HorizScrollBar.Handle.ToInt32, 513, 0, 0)
+            PostMessage(Me.HorizScrollBar.Handle.ToInt32, WM_LBUTTONDOWN, 0, 0)
         Else
             pScrollPosition.HighWord = CShort(Me.HorizScrollBar.Width - 2)
             pScrollPosition.LowWord = 0
-            PostMessage(Me.HorizScrollBar.Handle.ToInt32, 513, 0, pScrollPosition)
+            PostMessage(Me.HorizScrollBar.Handle.ToInt32, WM_LBUTTONDOWN, 0, pScrollPosition)
         End If
     End Sub
 

@@ -365,7 +365,7 @@ Public Class eRichTextBox
                         ' Builds a WM_KEYDOWN (&H100) message for the Tab key (wParam 9, Keys.Tab)
                         ' and passes it through the control's preprocessing. The form then moves
                         ' focus to the next control as if Tab had been pressed.
-                        gMessage = Message.Create(Me.Handle, &H100, New IntPtr(9), New IntPtr(0))
+                        gMessage = Message.Create(Me.Handle, WM_KeyDown, New IntPtr(Windows.Forms.Keys.Tab), New IntPtr(0))
                         PreProcessMessage(gMessage)
                     End If
             End Select
@@ -876,7 +876,7 @@ Public Class eRichTextBox
                 lMargins.HighWord = pLeftMargin
             End If
 
-            SendMessageByval(Handle.ToInt32, EM_SETMARGINS, 3, lMargins)
+            SendMessageByval(Handle.ToInt32, EM_SETMARGINS, EC_LEFTMARGIN Or EC_RIGHTMARGIN, lMargins)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try

@@ -373,7 +373,7 @@ Public Class eTextBox
                         ' Sends a WM_KEYDOWN (&H100) for Tab through PreProcessMessage, so the
                         ' form's dialog key handling moves focus to the next control. Multiline
                         ' boxes keep Enter as a new line.
-                        PreProcessMessage(vMsg.Create(Handle, &H100, New IntPtr(Windows.Forms.Keys.Tab), New IntPtr(0)))
+                        PreProcessMessage(vMsg.Create(Handle, SharedLibraryAPI.WM_KeyDown, New IntPtr(Windows.Forms.Keys.Tab), New IntPtr(0)))
                     End If
                     If Not IsNothing(gCalendarContainer) Then
                         If gCalendarContainer.Visible Then
@@ -387,7 +387,7 @@ Public Class eTextBox
                             MyBase.Select(0, 0)
                             ' While the calendar is dropped, navigation keys go to it as
                             ' WM_KEYDOWN (256). Select(0, 0) first clears the text selection.
-                            SharedLibraryAPI.PostMessage(mcMain.Handle.ToInt32, 256, e.KeyCode, 0)
+                            SharedLibraryAPI.PostMessage(mcMain.Handle.ToInt32, SharedLibraryAPI.WM_KeyDown, e.KeyCode, 0)
                         End If
                         ' Alt+Up or Alt+Down toggles the drop-down, like a combo box.
                         If e.Alt And (e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down) Then ManageCalendarDropping(vbUseDefault)
@@ -748,7 +748,7 @@ Public Class eTextBox
             ' once: the low word is the left margin and the high word the right. In right-to-left
             ' mode the words are swapped, so SetMargins(16, 0) puts 16 in the low word for
             ' left-to-right and in the high word for right-to-left.
-            SharedLibraryAPI.SendMessageByval(Me.Handle.ToInt32, &HD3, &H3, vPutMargins.ToInt32)
+            SharedLibraryAPI.SendMessageByval(Me.Handle.ToInt32, SharedLibraryAPI.EM_SETMARGINS, SharedLibraryAPI.EC_LEFTMARGIN Or SharedLibraryAPI.EC_RIGHTMARGIN, vPutMargins.ToInt32)
         Catch ex As Exception
             SharedLibraryShared.ErrorMessage(ex, True)
         End Try
