@@ -191,7 +191,7 @@ Public Class frmBuildingsTree
             ' constructor. Closed skips saving for the same mode.
             If Not gCardMode Then
                 SuspendLayout()
-                LoadFormSettings(Me, "SOFTWARE\VelsaTro\EvvaDor 2")
+                LoadFormSettings(Me, MRConstants.RegistryRootKey)
                 ResumeLayout(True)
             End If
             If RightToLeft = Windows.Forms.RightToLeft.Yes Then MakeControlRTL(tvwMain, True)
@@ -241,7 +241,7 @@ Public Class frmBuildingsTree
     End Sub
 
     Private Sub frmBuildingsTree_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
-        If Not gCardMode Then SaveFormSettings(Me, "SOFTWARE\VelsaTro\EvvaDor 2")
+        If Not gCardMode Then SaveFormSettings(Me, MRConstants.RegistryRootKey)
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -581,7 +581,7 @@ Public Class frmBuildingsTree
                     Dim mContractID As Object = GetLastContractID(pActiveTreeNode.ID)
                     If Not IsVoid(mContractID) Then
                         Dim mContractRow As DataRow = DLookUpRow("SELECT Type FROM RDAT0CNT WHERE ID = " & PrepareValue(mContractID))
-                        If CInt(mContractRow.Item("Type")) = 0 Then
+                        If CInt(mContractRow.Item("Type")) = ContractTypesEnum.Rent Then
                             mActionType = ActionEnum.Show
                             mFormType = FormEnum.OpenRentContracts
                         Else

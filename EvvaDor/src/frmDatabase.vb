@@ -436,8 +436,8 @@ Public Class frmDatabase
     ''' </summary>
     Private Function PrepareNewDatabaseFileName(ByVal pFileName As String) As String
         Try
-            If UCase(Microsoft.VisualBasic.Right(pFileName, 4)) <> ".rdf".ToUpper Then
-                Return pFileName & ".rdf"
+            If UCase(Microsoft.VisualBasic.Right(pFileName, 4)) <> MRConstants.DatabaseFileExtension.ToUpper Then
+                Return pFileName & MRConstants.DatabaseFileExtension
             Else
                 Return pFileName
             End If
@@ -1013,7 +1013,7 @@ Public Class frmDatabase
     ''' of 0 or less adds no suffix.
     ''' </summary>
     Private Shared Function GenerateNewDatabaseFileName(ByVal pPrefix As String, Optional ByVal pDistictNumber As Integer = 0) As String
-        Return pPrefix & "_" & Date.Now.ToString("dd_MM_yyyy") & CStr(IIf(pDistictNumber > 0, "_" & CStr(pDistictNumber), "")) & ".rdf"
+        Return pPrefix & "_" & Date.Now.ToString("dd_MM_yyyy") & CStr(IIf(pDistictNumber > 0, "_" & CStr(pDistictNumber), "")) & MRConstants.DatabaseFileExtension
     End Function
 
     Private Sub lblNewDatabase_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblNewDatabase.LinkClicked
