@@ -30,10 +30,8 @@ Public Class frmAboutEvvaDor_DallaFen
             DatabaseVersion = nvString(DLookUp("SELECT Version FROM RCON0VER"), "غير معروف")
         End If
 
-        Dim AboutInfo As AboutInfo = New AboutInfo( _
+        Return New AboutInfo( _
             GetApplicationVersion(), DatabaseVersion)
-
-        Return AboutInfo
     End Function
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _

@@ -43,8 +43,7 @@ Public Class frmAboutEvvaDor_Syria
             ' empty text rather than the fallback string.
             lDatabaseVersion = SharedLibrary.SharedLibraryData.nvString(SharedLibrary.SharedLibraryData.DLookUp("SELECT Version FROM RCON0VER"), "غير معروف")
         End If
-        Dim lInfo As New AboutInfo(mdlShared.GetApplicationVersion, lDatabaseVersion)
-        Return lInfo
+        Return New AboutInfo(mdlShared.GetApplicationVersion, lDatabaseVersion)
     End Function
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

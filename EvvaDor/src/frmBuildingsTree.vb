@@ -65,8 +65,7 @@ Public Class frmBuildingsTree
             Dim mBuildingTree As New frmBuildingsTree(pBuildingID, pOnlyNotHired, pIsBuildingSelectionAllowed, pIsUnitsSelectionAllowed, pContractMode)
             Dim mBuildingID As Guid = mBuildingTree.ShowDialog
             If Not IsVoid(mBuildingID) Then
-                Dim mDta As DataRow = GetBuildingInfo(mBuildingID)
-                Return mDta
+                Return GetBuildingInfo(mBuildingID)
             End If
         Catch ex As Exception
             ErrorMessage(ex, True)

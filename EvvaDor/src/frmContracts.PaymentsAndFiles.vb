@@ -176,9 +176,7 @@ Partial Public Class frmContracts
     Public Function ShowPaymentsDistributionForm() As frmPaymentsDistribution.PaymentsDistributionInfo
         Try
             Dim vPaymentsDistributionForm As New frmPaymentsDistribution(txtFromDate.Text, txtToDate.Text)
-            Dim vPaymentsDisributionInfo As frmPaymentsDistribution.PaymentsDistributionInfo = _
-                            vPaymentsDistributionForm.ShowDialog(Me.txtFromDate.Text, Me.txtToDate.Text)
-            Return vPaymentsDisributionInfo
+            Return vPaymentsDistributionForm.ShowDialog(Me.txtFromDate.Text, Me.txtToDate.Text)
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try

@@ -376,11 +376,8 @@ Partial Public Class frmContracts
             ' A void ID returns Nothing, as does any exception after it is reported.
             If Not IsVoid(pBuildingID) Then
 
-                Dim row As DataRow = DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & _
+                Return DLookUpRow("SELECT * FROM RCON0BLD WHERE ID = " & _
                                   PrepareValue(pBuildingID, ConditionTargetEnum.ctMDB))
-
-
-                Return row
 
 
             End If

@@ -468,8 +468,7 @@ Public Class frmEditReportHeader
     End Sub
     Private Function GetFontSize() As Single
         ' A selected list item is preferred over text typed into the box.
-        Dim lFontSizeString As String = CStr(IIf(IsNothing(cboFontSize.SelectedItem), cboFontSize.Text, cboFontSize.SelectedItem))
-        Return ValidateFontSize(lFontSizeString)
+        Return ValidateFontSize(CStr(IIf(IsNothing(cboFontSize.SelectedItem), cboFontSize.Text, cboFontSize.SelectedItem)))
     End Function
     Private Function GetFontName() As String
         ' Returns Nothing when no list item is selected, so typed font names are never read here.

@@ -389,9 +389,7 @@ Partial Public Class frmGenerateReceive
 
     Private Function ValidateEntries() As Boolean
 
-        Dim lValid As Boolean = True
-
-        Return lValid
+        Return True
 
     End Function
 

@@ -105,8 +105,7 @@ Partial Public Class frmMain
                 If MsgBoxEx(SwitchStrings("قاعدة البيانات للقراءة فقط", "Database file is marked as readonly") & vbNewLine & _
                 SwitchStrings("هذا يعني أنك لن تستطيع إضافة أو حذف أو تعديل البيانات", "This means that you cannot modify, delete or add new data") & vbNewLine & _
                 SwitchStrings("هل تريد جعلها للقراءة والكتابة؟", "Do yo want to make it writable?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation) = MsgBoxResult.Yes Then
-                    Dim wResult As Boolean = SetDatabaseFileToReadWrite(pDatabaseFileName)
-                    If Not wResult Then
+                    If Not SetDatabaseFileToReadWrite(pDatabaseFileName) Then
                         MsgBoxEx(SwitchStrings("قاعدة البيانات", "Database file:") & vbNewLine & vbNewLine & pDatabaseFileName & vbNewLine & vbNewLine & _
                         SwitchStrings("موجودة على القرص الليزري", "Located on CD") & vbNewLine & _
                         SwitchStrings("لا يمكن جعلها للقراءة والكتابة", "It cannot be made writable"), MsgBoxStyle.Exclamation)
