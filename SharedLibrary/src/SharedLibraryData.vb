@@ -871,7 +871,6 @@ Public Module SharedLibraryData
     ''' <returns>Updated Select statment with new clause value</returns>
     Public Function UpdateSqlClause(ByVal pSelectStatment As String, ByVal pNewClause As String, ByVal pSqlClause As SqlClauseEnum) As String
         Dim lOldClause As String
-        Dim lNewSelectStatment As String
         Dim lNextClausePos As Integer
 
         Try
@@ -882,9 +881,7 @@ Public Module SharedLibraryData
                 lNextClausePos = GetNextSqlClausePos(pSelectStatment, pSqlClause)
 
                 If lNextClausePos = 0 Then lNextClausePos = pSelectStatment.Length + 1
-                lNewSelectStatment = pSelectStatment.Insert(lNextClausePos - 1, " " & SqlClauseToString(pSqlClause) & " " & pNewClause & " ")
-
-                Return lNewSelectStatment
+                Return pSelectStatment.Insert(lNextClausePos - 1, " " & SqlClauseToString(pSqlClause) & " " & pNewClause & " ")
             ElseIf lOldClause <> "" Then
                 Return Replace(pSelectStatment, lOldClause, pNewClause, 1, -1, CompareMethod.Text)
             Else
@@ -1693,14 +1690,12 @@ Public Module SharedLibraryData
 
     Public Function RunSql(ByVal pConnection As OleDb.OleDbConnection, ByVal pSql As String) As Integer
         Dim lCommand As OleDb.OleDbCommand
-        Dim lRecordsAffectedCount As Integer
 
         Try
             OpenConnection(pConnection)
 
             lCommand = New OleDbCommand(pSql, pConnection)
-            lRecordsAffectedCount = lCommand.ExecuteNonQuery
-            Return lRecordsAffectedCount
+            Return lCommand.ExecuteNonQuery
         Catch ex As Exception
             SharedLibraryShared.ErrorMessage(ex, True)
         End Try

@@ -1189,8 +1189,7 @@ Public Module SharedLibraryShared
         ''' The keys must match the property names ArabicString and EnglishString.
         ''' </summary>
         Overloads Overrides Function CreateInstance(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal propertyValues As System.Collections.IDictionary) As Object
-            Dim d As New DualStrings(CStr(propertyValues("ArabicString")), CStr(propertyValues("EnglishString")))
-            Return d
+            Return New DualStrings(CStr(propertyValues("ArabicString")), CStr(propertyValues("EnglishString")))
         End Function
 
         Overloads Overrides Function GetCreateInstanceSupported(ByVal context As System.ComponentModel.ITypeDescriptorContext) As Boolean
@@ -1290,14 +1289,12 @@ Public Module SharedLibraryShared
         End Function
 
         Public Overloads Overrides Function Equals(ByVal pObject As Object) As Boolean
-            Dim lResult As Boolean
             If Not (TypeOf pObject Is DualStrings) Then Return False
             Dim lObject As DualStrings
             lObject = CType(pObject, DualStrings)
             ' Under the same VB rule, Nothing and "" count as equal parts.
             If lObject.ArabicString <> gArabicString OrElse lObject.EnglishString <> gEnglishString Then Return False
-            lResult = True
-            Return lResult
+            Return True
 
         End Function
     End Structure
@@ -1447,11 +1444,8 @@ Public Module SharedLibraryShared
     ''' </summary>
     Public Function GetMessageBoxHandle(ByVal pMessageTitle As String) As Integer
         Const MSGBOX_CLASS As String = "#32770"
-        Dim lHandle As Integer
 
-        lHandle = FindWindow(MSGBOX_CLASS, pMessageTitle)
-
-        GetMessageBoxHandle = lHandle
+        GetMessageBoxHandle = FindWindow(MSGBOX_CLASS, pMessageTitle)
     End Function
 
     ''' <summary>
@@ -1604,9 +1598,7 @@ Public Module SharedLibraryShared
     End Sub
 
     Public Function GetApplicationPath() As String
-        Dim lApplication As String
-        lApplication = System.IO.Path.GetDirectoryName(Application.ExecutablePath)
-        Return PathAddBackSlash(lApplication)
+        Return PathAddBackSlash(System.IO.Path.GetDirectoryName(Application.ExecutablePath))
     End Function
 
     ''' <summary>

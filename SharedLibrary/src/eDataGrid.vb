@@ -1122,10 +1122,7 @@ Public Class eDataGrid
             MsgBoxStyle.MsgBoxRtlReading
         End If
 
-        Dim pResponse As MsgBoxResult
-        pResponse = MsgBox(pMessage & vbCrLf & pPrompt, pButtons, pTitle)
-
-        Return pResponse
+        Return MsgBox(pMessage & vbCrLf & pPrompt, pButtons, pTitle)
     End Function
 
     ''' <summary>
