@@ -13,17 +13,9 @@ Public Class ControlsTests
         ConnectAsAdministrator()
     End Sub
 
-    ''' <summary>
-    ''' Runs the grid's own handling of a mouse press or a key, as Mono's grid gets them from X.
-    ''' </summary>
-    Private Shared Sub Send(ByVal pGrid As DataGrid, ByVal pMethod As String, ByVal pArgs As EventArgs)
-        GetType(DataGrid).GetMethod(pMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Type() {pArgs.GetType()}, Nothing).Invoke(pGrid, New Object() {pArgs})
-    End Sub
-
     Private Shared Sub Click(ByVal pGrid As DataGrid, ByVal pRow As Integer)
         Dim lCell As Drawing.Rectangle = pGrid.GetCellBounds(pRow, 1)
-        Send(pGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, lCell.X + 5, lCell.Y + 5, 0))
-        Send(pGrid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, lCell.X + 5, lCell.Y + 5, 0))
+        GridClick(pGrid, lCell.X + 5, lCell.Y + 5)
     End Sub
 
     <Fact>
@@ -64,8 +56,8 @@ Public Class ControlsTests
             ' A click on the first row, then the Down key twice.
             lMove = Sub(pGrid)
                         Click(pGrid, 0)
-                        Send(pGrid, "ProcessGridKey", New KeyEventArgs(Keys.Down))
-                        Send(pGrid, "ProcessGridKey", New KeyEventArgs(Keys.Down))
+                        SendToGrid(pGrid, "ProcessGridKey", New KeyEventArgs(Keys.Down))
+                        SendToGrid(pGrid, "ProcessGridKey", New KeyEventArgs(Keys.Down))
                     End Sub
             lMoved = Nothing
             FindControl(Of Button)(lAgents, "btnSearch").PerformClick()

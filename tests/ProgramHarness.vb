@@ -76,6 +76,21 @@ Public Module ProgramHarness
     End Function
 
     ''' <summary>
+    ''' Runs the grid's own handling of a mouse press or a key, as Mono's grid gets them from X.
+    ''' </summary>
+    Public Sub SendToGrid(ByVal pGrid As DataGrid, ByVal pMethod As String, ByVal pArgs As EventArgs)
+        GetType(DataGrid).GetMethod(pMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Type() {pArgs.GetType()}, Nothing).Invoke(pGrid, New Object() {pArgs})
+    End Sub
+
+    ''' <summary>
+    ''' A press and release of the left button at a point of the grid.
+    ''' </summary>
+    Public Sub GridClick(ByVal pGrid As DataGrid, ByVal pX As Integer, ByVal pY As Integer)
+        SendToGrid(pGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, pX, pY, 0))
+        SendToGrid(pGrid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, pX, pY, 0))
+    End Sub
+
+    ''' <summary>
     ''' Answers every dialog that shows while it is alive. Message boxes are recorded and answered
     ''' with MessageAnswer (OK/Yes by default); any other form is handed to FormAnswer once, which
     ''' returns True when it has dealt with the form.

@@ -213,7 +213,7 @@ Public Class ReportTests
         ' sorted as a click on its header sorts it): the cards are that receipt's alone.
         Dim lGrid As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgResults")
         Dim lHeader As Drawing.Rectangle = lGrid.GetCellBounds(0, 0)
-        GridClick(lGrid, lHeader.X + 5, lHeader.Y - 5)
+        GridClick(lGrid, lHeader.X + 5, lHeader.Y - 5) : Application.DoEvents()
         SelectAll(lForm, "_mnuUnSelectAll")
         Tick(lGrid, 1)
         lViewer = Press(lForm, "btnPreviewCards")
@@ -254,23 +254,12 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>
-    ''' A press of the mouse at a point of the grid, run through the grid's own handling as Mono's
-    ''' grid gets it from X.
-    ''' </summary>
-    Private Shared Sub GridClick(ByVal pGrid As DataGrid, ByVal pX As Integer, ByVal pY As Integer)
-        For Each lMethod As String In New String() {"OnMouseDown", "OnMouseUp"}
-            GetType(DataGrid).GetMethod(lMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Type() {GetType(MouseEventArgs)}, Nothing).Invoke(pGrid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, pX, pY, 0)})
-        Next
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>
     ''' Ticks a row's print box as on Mono's grid: a click on the row's value, one on the box to make
     ''' it current, two more through its grey state to ticked, and a click on another row to commit.
     ''' </summary>
     Private Shared Sub Tick(ByVal pGrid As DataGrid, ByVal pRow As Integer)
         For Each lCell As Drawing.Rectangle In {3, 0, 0, 0}.Select(Function(c) pGrid.GetCellBounds(pRow, c)).Concat({pGrid.GetCellBounds(1 - pRow, 3)})
-            GridClick(pGrid, lCell.X + lCell.Width \ 2, lCell.Y + lCell.Height \ 2)
+            GridClick(pGrid, lCell.X + lCell.Width \ 2, lCell.Y + lCell.Height \ 2) : Application.DoEvents()
         Next
     End Sub
 
