@@ -186,7 +186,7 @@ Public Class frmAllReceive_Spend
             Dim vView As DataView = Me.dgResults.GridBinder.DataTable.DefaultView
             vTable.Columns.Add(cSelectionColumnName, GetType(Boolean))
             If Me.gOpenMode <> OpenModesEnum.Spend Then
-                AddValueColumnToDataTable(vTable, "PaymentType", "PaymentType_Value", New RealAndVisibleValues() {New RealAndVisibleValues(CByte(1), "نقداً", "Cash"), New RealAndVisibleValues(CByte(2), "شيك", "Check")})
+                AddPaymentTypeValueColumn(vTable)
             End If
             vCardsView.Sort = vView.Sort
             Dim vTickedIDs As New ArrayList
@@ -546,7 +546,7 @@ Public Class frmAllReceive_Spend
             If Me.gOpenMode <> OpenModesEnum.Spend Then
                 ' Shows PaymentType 1 as cash and 2 as check in a text column; its column style is
                 ' added once, and later reloads exit early.
-                AddValueColumnToDataTable(Me.dgResults.GridBinder.DataTable, "PaymentType", "PaymentType_Value", New RealAndVisibleValues() {New RealAndVisibleValues(CByte(1), "نقداً", "Cash"), New RealAndVisibleValues(CByte(2), "شيك", "Check")})
+                AddPaymentTypeValueColumn(Me.dgResults.GridBinder.DataTable)
                 If dgResults.TableStyle.GridColumnStyles.Contains("PaymentType_Value") Then Exit Sub
                 Dim vColumn As New DataGridTextBoxColumn
                 vColumn.MappingName = "PaymentType_Value"
@@ -557,6 +557,13 @@ Public Class frmAllReceive_Spend
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds (or refills) PaymentType_Value, the text of PaymentType: 1 is cash and 2 check.
+    ''' </summary>
+    Private Sub AddPaymentTypeValueColumn(ByVal pTable As DataTable)
+        AddValueColumnToDataTable(pTable, "PaymentType", "PaymentType_Value", New RealAndVisibleValues() {New RealAndVisibleValues(CByte(1), "نقداً", "Cash"), New RealAndVisibleValues(CByte(2), "شيك", "Check")})
     End Sub
 
     Private ReadOnly Property IsReceiveCard() As Boolean
