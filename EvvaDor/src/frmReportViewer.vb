@@ -204,18 +204,7 @@ Public Class frmReportViewer
 
     Public Overloads Sub Show(ByVal pSelectStatment As String, ByVal pAccStatmentParams As AccountStatmentParamsStructure)
         Try
-            Select Case OpenAccountStatmentReport(pSelectStatment, pAccStatmentParams)
-                Case OpenReportReturnEnum.Succeded
-                    Me.Show()
-
-                Case OpenReportReturnEnum.NoData
-                    MsgBoxEx("لا يوجد معلومات للعرض في التقرير", "There is no data in report", MsgBoxStyle.Information)
-                    Me.Dispose()
-
-                Case OpenReportReturnEnum.Failed
-                    Me.Dispose()
-
-            End Select
+            ManageOpenReportResult(OpenAccountStatmentReport(pSelectStatment, pAccStatmentParams))
         Catch ex As Exception
             ErrorMessage(ex, True)
 
