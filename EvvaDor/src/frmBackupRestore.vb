@@ -892,7 +892,7 @@ Public Class frmBackupRestore
 
                 If Not EraseDiskette() Then Return False
 
-                SpanContentSize = Math.Min(cDisketteSize, DatabaseFileSize - FileBytesRead + 1)
+                SpanContentSize = Math.Min(cDisketteSize, DatabaseFileSize - FileBytesRead)
                 SetStatus("كتابة الجزء رقم " & SpanOrdinal & "...")
 
                 ' Only the first diskette gets the description file, so its span is made smaller
@@ -905,7 +905,7 @@ Public Class frmBackupRestore
                 ReDim SpanContent(SpanContentSize - 1)
                 DatabaseFile.Read(SpanContent, 0, SpanContentSize)
 
-                FileBytesRead += cDisketteSize - 1
+                FileBytesRead += cDisketteSize
 
                 SpanFileName = FormatBackupSpanName(pBackupName, BackupID, SpanOrdinal, SpanCount)
 
@@ -972,11 +972,11 @@ Public Class frmBackupRestore
 
                     ' Only the first .mrb file found is examined, so each diskette is expected to
                     ' hold exactly one span.
-                    If FileInfo.SpanOrdinal = pSpanNo Then
+                    If FileInfo.SpanOrdinal = pSpanNo AndAlso (pSpanNo = 1 OrElse FileInfo.ID = pPreviousSpanInfo.ID) Then
                         Return FileInfo
                     End If
 
-                    If Message("القرص المرن هو القرص رقم " & _
+                    If FileInfo.SpanOrdinal <> pSpanNo AndAlso Message("القرص المرن هو القرص رقم " & _
                                    FileInfo.SpanOrdinal & " من النسخة الاحتياطية " & _
                                    FileInfo.BackupName & _
                                    " الرجاء إدخال القرص رقم " & pSpanNo) Then
@@ -1144,9 +1144,8 @@ Public Class frmBackupRestore
         Try
             Dim ShellLine As String = _
             GetCompressionUtilityFileName() & " e """ & pCompressedFileName & """ -y -o""" & pDestinationPath & """"
-            ' Shell waits at most 18000 ms (18 seconds). The extracted file is used right after,
-            ' so extraction must finish within that time.
-            Shell(ShellLine, AppWinStyle.Hide, True, 18000)
+            ' Shell waits until the tool ends, because the extracted file is used right after.
+            Shell(ShellLine, AppWinStyle.Hide, True)
         Catch ex As Exception
             ErrorMessage(ex)
         End Try
@@ -1160,8 +1159,8 @@ Public Class frmBackupRestore
             Dim ShellLine As String = _
             GetCompressionUtilityFileName() & " a " & CompressionFileType & " """ & pDestinationFileName & """ """ & pDatabaseFileName & """"
 
-            ' Shell waits at most 18000 ms. The compressed file is split right after this returns.
-            Shell(ShellLine, AppWinStyle.Hide, True, 18000)
+            ' Shell waits until the tool ends. The compressed file is split right after this returns.
+            Shell(ShellLine, AppWinStyle.Hide, True)
         Catch ex As Exception
             ErrorMessage(ex)
         End Try
