@@ -110,6 +110,7 @@ Public Class AdminTests
                                     For Each lRow As DataRowView In CType(FindControl(Of DataGrid)(lUsers, "dgPrivilege").DataSource, DataView)
                                         If CInt(lRow("Form")) = mdlShared.FormEnum.Buildings Then lRow("ShowAllowed") = False
                                         If CInt(lRow("Form")) = mdlShared.FormEnum.Agents Then lRow("AdditionAllowed") = False
+                                        If CInt(lRow("Form")) = mdlShared.FormEnum.ClosedRentContracts Then lRow("ShowAllowed") = False
                                     Next
                                     Assert.True(FindControl(Of SharedLibrary.DataBinder)(lUsers, "dbMain").CommitChanges())
                                 End Sub)
@@ -127,6 +128,9 @@ Public Class AdminTests
                                        Dim lAgents As SharedLibrary.DataBinder = FindControl(Of SharedLibrary.DataBinder)(Child(Of frmAgents)(pMain), "dbAgents")
                                        Assert.False(lAgents.IsAdditionAllowed)
                                        Assert.True(lAgents.IsUpdatingAllowed AndAlso lAgents.IsDeletingAllowed)
+                                       ' Open sale contracts go by their own right, not by closed rent contracts'.
+                                       MenuItem(pMain, "mnuOpenedBuyContracts").PerformClick()
+                                       Assert.True(Child(Of frmContracts)(pMain).Visible)
                                        ' The menu item is off; a form asked for anyway refuses to show.
                                        MenuItem(pMain, "mnuBuildingsForm").PerformClick()
                                        Assert.Contains("The current user doesn't have the permission to open the form", gMessages)

@@ -24,7 +24,7 @@ Partial Public Class frmContracts
 
     ''' <summary>
     ''' End date is required only when pValidateToDateExistance is set. Whenever an end date is
-    ''' entered, it must be strictly after the start date, so equal dates are rejected.
+    ''' entered, it must be a date strictly after the start date, so equal dates are rejected.
     ''' </summary>
     Private Function ValidateFromToDate(ByVal pValidateToDateExistance As Boolean) As Boolean
         Try
@@ -49,15 +49,15 @@ Partial Public Class frmContracts
                     txtToDate.Focus()
                     Return False
                 End If
+            End If
 
+            If txtToDate.Text <> "" Then
                 If Not IsDate(txtToDate.Text) Then
                     MsgBoxEx("القيمة المحددة كتاريخ لنهاية العقد لا تمثل تاريخاً", "Invalid date", MsgBoxStyle.Exclamation)
                     txtToDate.Focus()
                     Return False
                 End If
-            End If
 
-            If txtToDate.Text <> "" Then
                 If CDate(txtToDate.Text) <= CDate(txtFromDate.Text) Then
                     MsgBoxEx("تاريخ نهاية العقد يجب أن يكون أكبر من تاريخ بدايته", "End date must bigger than start date", MsgBoxStyle.Exclamation)
                     txtToDate.Focus()
@@ -542,7 +542,7 @@ Partial Public Class frmContracts
                 Case OpenModesEnum.OnlyOpenedContracts
                     Select Case gContractType
                         Case ContractTypesEnum.Rent : Return FormEnum.OpenRentContracts
-                        Case ContractTypesEnum.Sell : Return FormEnum.ClosedRentContracts
+                        Case ContractTypesEnum.Sell : Return FormEnum.OpenBuyContracts
                     End Select
             End Select
             Return FormEnum.Contracts
