@@ -375,6 +375,21 @@ Public Class ContractTests
     End Sub
 
     <Fact>
+    Public Sub NewSale_RefusesAnEndDateThatIsNoDateThoughItNeedsNone()
+        Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AddNewContract, mdlShared.ContractTypesEnum.Sell)
+        Using lDriver As New DialogDriver
+            lForm.Show()
+            FillContract(lForm, Flat3, "50000", "")
+            FindControl(Of Control)(lForm, "txtToDate").Focus()
+            FindControl(Of Control)(lForm, "txtToDate").Text = "abc"
+            FindControl(Of Button)(lForm, "btnCommit").PerformClick()
+            Assert.Equal("Invalid date", lDriver.Messages.Last())
+            lForm.Close()
+        End Using
+        Assert.Empty(Column("SELECT ID FROM RDAT0CNT"))
+    End Sub
+
+    <Fact>
     Public Sub SellContractFile_ComesFromTheSellTemplateOnceTheFolderExists()
         AddContract("7", 1, Agent2, Flat3, 0)
         Execute("UPDATE RDAT0CNT SET TheValue = 3000")
@@ -443,6 +458,26 @@ Public Class ContractTests
             Assert.True(lForm.IsDisposed)
         End Using
         Assert.Equal({"2|250.5|True|"}, Column("SELECT BillNo || '|' || TheValue || '|' || CASE IsPaid WHEN 0 THEN 'False' ELSE 'True' END || '|' || ifnull(RDAT0PAY_ID, '') FROM RDAT0RCV WHERE RCON0AGN_ID = '{00000000-0000-0000-0000-0000000000a1}'"))
+    End Sub
+
+    <Fact>
+    Public Sub SpendLookup_TakesABuildingsUnitsOnRequestWithinTheOtherCriteria()
+        Dim lTower As New Guid(DLookUp("SELECT ID FROM RCON0BLD WHERE NameA = 'Tower A'").ToString())
+        For Each lSpend As Object() In {New Object() {1, lTower}, New Object() {2, Flat1}, New Object() {3, Flat3}}
+            Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, RCON0BLD_ID, TheValue) VALUES (?, 0, ?, ?, 100)", Guid.NewGuid(), lSpend(0), lSpend(1))
+        Next
+        Using New DialogDriver
+            Dim lLookup As New frmLookupReceive_Spend(frmLookupReceive_Spend.OpenModesEnum.Spend)
+            lLookup.Show()
+            FindControl(Of RealtyBrowser)(lLookup, "rbMain").BuildingID = lTower
+            Dim lUnits As CheckBox = FindControl(Of CheckBox)(lLookup, "chkIncludeChildBuildings")
+            Assert.True(lUnits.Enabled)
+            lUnits.Checked = True
+            SetValue(lLookup, "txtToNo", "2")
+            FindControl(Of Button)(lLookup, "btnShow").PerformClick()
+            Assert.Equal({"1", "2"}, FindControl(Of SharedLibrary.eDataGrid)(lLookup, "dgResults").GridBinder.DataTable.Rows.Cast(Of DataRow).Select(Function(r) r("BillNo").ToString()).OrderBy(Function(n) n).ToArray())
+            lLookup.Close()
+        End Using
     End Sub
 
     <Fact>

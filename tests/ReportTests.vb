@@ -161,11 +161,16 @@ Public Class ReportTests
         Click(lLookup, "btnShow")
         Assert.Equal({FormatCurrency(0), FormatCurrency(0), FormatCurrency(0)}, {"lblPaid", "lblUnPaid", "lblTotal"}.Select(Function(n) FindControl(Of Control)(lLookup, n).Text).ToArray())
 
-        lViewer = Press(New frmLookupSales, "btnShow", "btnPreview")
+        Dim lSales As New frmLookupSales
+        lViewer = Press(lSales, "btnShow", "btnPreview")
         Dim lSale As DataRow = Table(lViewer, 0).Rows(0)
         Assert.Equal("S-1", lSale("ContractNo"))
         Assert.Equal(2000.0, CDbl(lSale("PaidTotal")))
         Assert.Equal(3000.0, CDbl(lSale("Remaining")))
+        ' A preview after new criteria, without Show, reports by them.
+        Enter(lSales, "txtFromDate", #1/1/2030#)
+        Click(lSales, "btnPreview")
+        Assert.Equal("There is no data in report", gDriver.Messages.Last())
     End Sub
 
     <Fact>

@@ -182,9 +182,10 @@ Public Class frmLookupReceive_Spend
                     ' is disabled, so a stale tick cannot add this condition.
                     If gBuildingType = BuildingTypeEnum.Building And chkIncludeChildBuildings.Checked Then
                         ' Adds the rows whose building's parent is the chosen building, joined
-                        ' with OR.
+                        ' with OR to the building condition alone, so the other criteria apply to
+                        ' both.
                         Dim ChildCriteria As String = " RCON0BLD_ID IN (SELECT ID FROM RCON0BLD WHERE (RCON0BLD_ID = " & PrepareValue(gidRCON0BLD_ID.Value, DataTypeEnum.dtGUID) & "))"
-                        GatherConditions(AndCriteria, ChildCriteria, pLogicalOperator:=LogicalOperators.opOR)
+                        AndCriteria = AndCriteria.Replace(BuildingCondition, EncloseCondition(BuildingCondition & " OR" & ChildCriteria))
                     End If
 
                     gSelectStatment = AddCondition(gBaseSelectStatment, AndCriteria)
@@ -255,8 +256,9 @@ Public Class frmLookupReceive_Spend
     End Sub
 
     Private Sub rbMain_BuildingChanged(ByVal sender As Object) Handles rbMain.BuildingChanged
-        ' Copies the browser's building into the hidden GUID box, whose ValueChanged updates the
-        ' child-buildings check box.
+        ' Copies the browser's building and its type, then the building into the hidden GUID box,
+        ' whose ValueChanged updates the child-buildings check box.
+        gBuildingType = rbMain.BuildingType
         gidRCON0BLD_ID.Value = rbMain.BuildingID
     End Sub
 End Class

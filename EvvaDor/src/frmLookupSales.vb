@@ -127,7 +127,7 @@ Public Class frmLookupSales
             gSelectStatment = AddCondition(gBaseSelectStatment, GetCriteria)
             Dim lfrmReportViewer As New frmReportViewer
             lfrmReportViewer.MdiParent = MainForm
-            lfrmReportViewer.Show(frmReportViewer.ReportTypeEnum.Sales, dgResults.DBRSelectStatment, New frmReportViewer.FromDateToDate(txtFromDate.Text, txtToDate.Text))
+            lfrmReportViewer.Show(frmReportViewer.ReportTypeEnum.Sales, gSelectStatment, New frmReportViewer.FromDateToDate(txtFromDate.Text, txtToDate.Text))
         Catch ex As Exception
             ErrorMessage(ex, True)
         End Try
