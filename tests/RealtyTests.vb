@@ -434,12 +434,18 @@ Public Class RealtyTests
             Click(lTree, "mnuAddLevelBelow")
             lTreeView.SelectedNode = Node(lTreeView, "Tower A", "Tower A 2")
             Click(lTree, "mnuAddLevelAbove")
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "Tower A 0")
+            Click(lTree, "mnuAddLevelAbove")
+            lTreeView.SelectedNode = Node(lTreeView, "Tower A", "Mezzanine Tower A 2")
+            Click(lTree, "mnuAddLevelBelow")
         End Using
         ' Tower A: the new floor below floor 1 takes the ground level and pushes the ground floor
-        ' down; the one above floor 2 goes on top. Tower B keeps its levels.
-        Assert.Equal("-1:Tower A 0 0:Mezzanine Tower A 1 1:Tower A 1 2:Tower A 2 3:Mezzanine Tower A 2", Levels(lTowerA))
+        ' down; the one above floor 2 goes on top. The one above the basement floor takes its
+        ' level and pushes it down, and the one below the top floor takes its level and pushes it
+        ' up. Tower B keeps its levels.
+        Assert.Equal("-2:Tower A 0 -1:Mezzanine Tower A 0 0:Mezzanine Tower A 1 1:Tower A 1 2:Tower A 2 3:Mezzanine Mezzanine Tower A 2 4:Mezzanine Tower A 2", Levels(lTowerA))
         Assert.Equal("0:Tower B 0 1:Tower B 1 2:Tower B 2", Levels(lTowerB))
-        Assert.Equal({"Mezzanine Tower A 2", "Tower A 2", "Tower A 1", "Mezzanine Tower A 1", "Tower A 0"}, Node(lTreeView, "Tower A").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        Assert.Equal({"Mezzanine Tower A 2", "Mezzanine Mezzanine Tower A 2", "Tower A 2", "Tower A 1", "Mezzanine Tower A 1", "Mezzanine Tower A 0", "Tower A 0"}, Node(lTreeView, "Tower A").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
         lTree.Close()
     End Sub
 

@@ -1408,11 +1408,14 @@ Public Class frmBuildingsTree
                 Exit Sub
             End If
 
-            ' A missing Lvl counts as 0.
+            ' A missing Lvl counts as 0. InsertNewLevel moves up the floors at and above a
+            ' positive level and moves down the others at and below it. Where that would move
+            ' the neighbour on the new floor's side and not the selected floor (above a basement
+            ' floor, or below a floor higher than 1), the new floor takes the selected floor's level.
             Dim mLevel As Integer = nvInteger(DLookUp("SELECT Lvl FROM RCON0LVL WHERE ID = " & PrepareValue(mSelectedFloor.ID, SharedLibraryData.ConditionTargetEnum.ctMDB)), 0)
-            If pInsertAbove Then
+            If pInsertAbove And mLevel >= 0 Then
                 mLevel += 1
-            Else
+            ElseIf Not pInsertAbove And mLevel <= 1 Then
                 mLevel -= 1
             End If
 
