@@ -61,4 +61,16 @@ Public Class ConditionTests
         Assert.Equal("SELECT * FROM RDAT0PAY  WHERE Code = 2 ORDER BY PayNo", UpdateSqlClause(lStatement, "Code = 2", SqlClauseEnum.scWhere))
     End Sub
 
+    <Fact>
+    Public Sub TextHelpers_MeasureWholeWordsCheckContentsAndFillEveryRow()
+        Dim lMatch As SharedLibraryShared.PosLen = SharedLibraryShared.FindWholeWordEx("a bc, bc", "bc")
+        Assert.Equal({3, 2}, {lMatch.Position, lMatch.Length})
+        lMatch = SharedLibraryShared.FindWholeWordEx("a bc", "bc")
+        Assert.Equal({3, 2}, {lMatch.Position, lMatch.Length})
+        Assert.True(SharedLibraryShared.IsStringOnlyContains("a b", {"a", "b"}))
+        Assert.False(SharedLibraryShared.IsStringOnlyContains("a b", {"a"}, 2))
+        Assert.Equal("1" & vbTab & "2" & vbNewLine, SharedLibraryShared.TabifyText({"1", "2"}, 2))
+        Assert.Equal(5, SharedLibraryShared.TabifyText({"1", "2", "3", "4", "5", "6", "7", "8", "9", "10"}, 2).Split({vbNewLine}, StringSplitOptions.RemoveEmptyEntries).Length)
+    End Sub
+
 End Class

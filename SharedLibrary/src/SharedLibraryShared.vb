@@ -288,7 +288,7 @@ Public Module SharedLibraryShared
         Dim lIndex As Integer
         Dim lReturnValue As String
 
-        lRows = CInt(UBound(pValues) / pColumns)
+        lRows = (UBound(pValues) + 1) \ pColumns
 
         For lCountY = 0 To lRows - 1
             For lCountX = 0 To pColumns - 1
@@ -428,14 +428,14 @@ Public Module SharedLibraryShared
                         'Otherwise means it is a character, we should point to the next loop in the search string with different starting position.
                         With FindWholeWordEx
                             .Position = lFoundAt
-                            .Length = lPostCharPos - lFoundAt
+                            .Length = Len(pSearchFor)
                         End With
                         Return FindWholeWordEx
                     End If
                     If lPostChar = "" Then
                         With FindWholeWordEx
                             .Position = lFoundAt
-                            .Length = Len(pSearchIn) - lFoundAt
+                            .Length = Len(pSearchFor)
                         End With
                         Return FindWholeWordEx
                     End If
@@ -514,11 +514,11 @@ Public Module SharedLibraryShared
         Dim lLast As Integer
 
         lLast = UBound(pContents)
-        pString = pString.Substring(pStartFrom)
+        pString = pString.Substring(pStartFrom - 1)
         If pLength = -1 Then pLength = pString.Length
-        pString = pString.Substring(1, pLength)
+        pString = pString.Substring(0, pLength)
         For lCurrentPosition = 0 To lLast
-            If FindWholeWord(pString, pContents(lCurrentPosition), , pStartFrom) < 1 Then Return False
+            If FindWholeWord(pString, pContents(lCurrentPosition)) < 1 Then Return False
         Next
 
         Return lReturnValue
@@ -1014,6 +1014,9 @@ Public Module SharedLibraryShared
             ExceptionLogFileName = lFileName
             ExceptionLog = New IO.StreamWriter(ExceptionLogFileName)
         Catch ex As Exception
+            ' The log that could not be opened takes no entries, so ErrorMessage does not come back
+            ' here.
+            ExceptionLog = IO.StreamWriter.Null
             ErrorMessage(ex)
         End Try
     End Sub
