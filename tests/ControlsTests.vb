@@ -67,4 +67,29 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CheckBox_AThreeStateBoxTakesFalseAsUncheckedAndGivesBackWhatItTook()
+        Dim lBox As New SharedLibrary.eCheckBox With {.ThreeState = True}
+        For Each lValue As Object In New Object() {True, False, Nothing}
+            lBox.Value = lValue
+            Assert.Equal(lValue, lBox.Value)
+        Next
+        Assert.Equal(CheckState.Indeterminate, lBox.CheckState)
+    End Sub
+
+    <Fact>
+    Public Sub ComboBox_CriteriaTakeTheOperatorPickedFromItsMenu()
+        Execute("INSERT INTO RCON0AGN (ID, Code, NameA, IsOwner, IsSpendDestination) VALUES (?, ?, ?, ?, ?)", Guid.NewGuid(), 4, "Adel", False, False)
+        Using lForm As New Form
+            Dim lCombo As New SharedLibrary.eComboBox With {.ValueMember = "Code", .DisplayMember = "NameA", .CriteriaColumnName = "Code", .CriteriaColumnDataType = SharedLibrary.SharedLibraryShared.DataTypeEnum.dtNumeric, .DropDownStyle = ComboBoxStyle.DropDownList, .DisplayCriteriaMenu = True}
+            lForm.Controls.Add(lCombo)
+            lForm.Show()
+            lCombo.RowSource = "SELECT Code, NameA FROM RCON0AGN"
+            lCombo.SelectedIndex = 0
+            ' The third item of the criteria menu is "greater than".
+            CType(GetType(SharedLibrary.eComboBox).GetProperty("cmCriteriaMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lCombo, Nothing), ContextMenu).MenuItems(2).PerformClick()
+            Assert.Equal("Code > 4", lCombo.GetCriteria(ConditionTargetEnum.ctMDB))
+        End Using
+    End Sub
+
 End Class

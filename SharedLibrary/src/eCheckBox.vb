@@ -156,7 +156,7 @@ Public Class eCheckBox : Inherits System.Windows.Forms.CheckBox : Implements IEC
     <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Overloads Property Value() As Object Implements IEControl.Value
         Get
-            ' Returns a CheckState (0, 1 or 2), while SetValue expects Nothing, True or False.
+            ' Nothing for Indeterminate, else True or False, as SetValue takes them.
             Return Me.GetValue()
         End Get
         Set(ByVal Value As Object)
@@ -234,17 +234,18 @@ Public Class eCheckBox : Inherits System.Windows.Forms.CheckBox : Implements IEC
         Try
             pValue = SharedLibraryData.nz(pValue, Nothing)
             ' Nothing gives Indeterminate only for a three-state box. Any value other than
-            ' Nothing, True or False leaves the state as it was.
-            Select Case pValue
-                Case Nothing
+            ' Nothing, True or False leaves the state as it was. Nothing is tested with Is, as
+            ' False = Nothing holds under late binding.
+            Select Case True
+                Case pValue Is Nothing
                     If Me.ThreeState Then
                         Me.CheckState = CheckState.Indeterminate
                     Else
                         Me.CheckState = CheckState.Unchecked
                     End If
-                Case False
+                Case pValue = False
                     Me.CheckState = CheckState.Unchecked
-                Case True
+                Case pValue = True
                     Me.CheckState = CheckState.Checked
             End Select
             ' Raised after every call, even when the state did not change.
@@ -255,7 +256,8 @@ Public Class eCheckBox : Inherits System.Windows.Forms.CheckBox : Implements IEC
     End Sub
 
     Private Function GetValue() As Object
-        Return Me.CheckState
+        If Me.CheckState = CheckState.Indeterminate Then Return Nothing
+        Return ThreeStateToBoolean(Me.CheckState)
     End Function
 
     Private Function ThreeStateToBoolean(ByVal pCheckState As CheckState, Optional ByVal pIndeterminateAs As Boolean = False) As Boolean

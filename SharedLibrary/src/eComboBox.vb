@@ -1632,7 +1632,7 @@ Partial Public Class eComboBox
                 End If
                 ' IIf evaluates both arguments, so Value and GetText both run whichever one is
                 ' used.
-                lCriteria = SharedLibraryData.AssembleCondition(gCriteriaColumnName, IIf(Not gCriteriaUsesText, Value, Me.GetText()), SharedLibraryData.ComparisonOperatorEnum.EqualTo, SharedLibraryData.WildcardsEnum.None, _
+                lCriteria = SharedLibraryData.AssembleCondition(gCriteriaColumnName, IIf(Not gCriteriaUsesText, Value, Me.GetText()), SharedLibraryData.CComparisonOperator(gCriteriaOperator), SharedLibraryData.GetWildCard(gCriteriaOperator), _
                                                 lDataTypeConvertion, pCriteriaTarget, gCriteriaColumnDataType)
             End If
             RaiseEvent CriteriaRequested(Me, lCriteria)
