@@ -63,25 +63,28 @@ Public Class eDataGrid
             ' column handler do not raise these events again.
             If Not gIsRowChangedByUser Then
                 gIsRowChangedByUser = True
-                Select Case e.Action
-                    Case DataRowAction.Change
-                        ae = New SharedLibraryData.AfterUpdateRowEventArgs(e.Row)
-                        RaiseEvent AfterUpdateRow(sender, ae)
+                Try
+                    Select Case e.Action
+                        Case DataRowAction.Change
+                            ae = New SharedLibraryData.AfterUpdateRowEventArgs(e.Row)
+                            RaiseEvent AfterUpdateRow(sender, ae)
 
-                    Case DataRowAction.Delete
-                        de = New SharedLibraryData.AfterDeleteRowEventArgs(e.Row)
-                        RaiseEvent AfterDeleteRow(sender, de)
+                        Case DataRowAction.Delete
+                            de = New SharedLibraryData.AfterDeleteRowEventArgs(e.Row)
+                            RaiseEvent AfterDeleteRow(sender, de)
 
-                    Case DataRowAction.Add
-                        inse = New SharedLibraryData.AfterInsertRowEventArgs(gDataView.Item(gDataView.Count - 1))
-                        RaiseEvent AfterInsertRow(sender, inse)
+                        Case DataRowAction.Add
+                            inse = New SharedLibraryData.AfterInsertRowEventArgs(gDataView.Item(gDataView.Count - 1))
+                            RaiseEvent AfterInsertRow(sender, inse)
 
-                End Select
-
-                gIsRowChangedByUser = False
+                    End Select
+                Finally
+                    gIsRowChangedByUser = False
+                End Try
             End If
 
         Catch ex As Exception
+            ErrorMessage(ex, True)
         Finally
         End Try
     End Sub
@@ -156,75 +159,77 @@ Public Class eDataGrid
         ' it again.
         If gRaiseColumnChangeEvents And Not gIsRowChangedByUser Then
             gIsRowChangedByUser = True
-            gIsColumnUpdateConceled = False
+            Try
+                gIsColumnUpdateConceled = False
 
-            Dim de As BeforeUpdateColumnEventArgs
-            Dim InvalidationType As InvalidationTypeEnum
-            ' With AutoValidation off every value starts as Valid, and only subscribers can reject
-            ' it.
-            If gAutoValidation Then
-                InvalidationType = GetColumnInvalidationType(e.Row, e.Column)
-            Else
-                InvalidationType = InvalidationTypeEnum.Valid
-            End If
-            de = New BeforeUpdateColumnEventArgs( _
-            e.Row, e.Column, e.ProposedValue, InvalidationType, _
-            InvalidationType <> InvalidationTypeEnum.Valid And gShowErrorIconOnColumns)
-
-            RaiseEvent BeforeUpdateColumn(Me, de)
-            ' An icon request or a message from a subscriber becomes a column error even when
-            ' validation found nothing wrong.
-            If de.ShowErrorIcon Or de.Message <> "" Then
-                ' A column error needs a non-valid type, so a bare icon request with no message is
-                ' recorded as JustInvalid.
-                If de.InvalidationType = InvalidationTypeEnum.Valid And _
-                de.Message = "" Then
-                    de.InvalidationType = InvalidationTypeEnum.JustInvalid
-                End If
-                SetColumnError(e.Row, e.Column, de.InvalidationType, Me.RightToLeft = RightToLeft.Yes, de.Message)
-            ElseIf Not de.ShowErrorIcon Then
-                e.Row.SetColumnError(e.Column, "")
-            End If
-
-            If de.Cancel Then
-
-                Dim InvalidationMessage As String
-                If de.Message = "" Then
-                    InvalidationMessage = GetInvalidationMessageBoxMessage(Me.RightToLeft = RightToLeft.Yes, True)
+                Dim de As BeforeUpdateColumnEventArgs
+                Dim InvalidationType As InvalidationTypeEnum
+                ' With AutoValidation off every value starts as Valid, and only subscribers can reject
+                ' it.
+                If gAutoValidation Then
+                    InvalidationType = GetColumnInvalidationType(e.Row, e.Column)
                 Else
-                    InvalidationMessage = de.Message
+                    InvalidationType = InvalidationTypeEnum.Valid
+                End If
+                de = New BeforeUpdateColumnEventArgs( _
+                e.Row, e.Column, e.ProposedValue, InvalidationType, _
+                InvalidationType <> InvalidationTypeEnum.Valid And gShowErrorIconOnColumns)
+
+                RaiseEvent BeforeUpdateColumn(Me, de)
+                ' An icon request or a message from a subscriber becomes a column error even when
+                ' validation found nothing wrong.
+                If de.ShowErrorIcon Or de.Message <> "" Then
+                    ' A column error needs a non-valid type, so a bare icon request with no message is
+                    ' recorded as JustInvalid.
+                    If de.InvalidationType = InvalidationTypeEnum.Valid And _
+                    de.Message = "" Then
+                        de.InvalidationType = InvalidationTypeEnum.JustInvalid
+                    End If
+                    SetColumnError(e.Row, e.Column, de.InvalidationType, Me.RightToLeft = RightToLeft.Yes, de.Message)
+                ElseIf Not de.ShowErrorIcon Then
+                    e.Row.SetColumnError(e.Column, "")
                 End If
 
+                If de.Cancel Then
 
-                Dim Prompt As String
-                Prompt = GetInvalidationMessageBoxPrompt(Me.RightToLeft = RightToLeft.Yes, True)
+                    Dim InvalidationMessage As String
+                    If de.Message = "" Then
+                        InvalidationMessage = GetInvalidationMessageBoxMessage(Me.RightToLeft = RightToLeft.Yes, True)
+                    Else
+                        InvalidationMessage = de.Message
+                    End If
 
-                Dim Caption As String
-                Caption = GetInvalidationMessageBoxTitle(Me.RightToLeft = RightToLeft.Yes, True)
 
-                ' For example, with no subscriber message the box shows the default field message,
-                ' a line break, then the question asking whether to correct the value.
-                InvalidationMessage = _
-                InvalidationMessage & Microsoft.VisualBasic.vbCrLf & _
-                Prompt
+                    Dim Prompt As String
+                    Prompt = GetInvalidationMessageBoxPrompt(Me.RightToLeft = RightToLeft.Yes, True)
 
-                Dim pResponse As DialogResult
-                pResponse = MessageBox.Show(InvalidationMessage, Caption, MessageBoxButtons.YesNo, MessageBoxIcon.Warning, _
-                MessageBoxDefaultButton.Button1, MessageBoxOptions.RightAlign Or MessageBoxOptions.RtlReading)
+                    Dim Caption As String
+                    Caption = GetInvalidationMessageBoxTitle(Me.RightToLeft = RightToLeft.Yes, True)
 
-                ' Yes means the user wants to correct the value. CurrentCellChanged reads this
-                ' flag and moves focus back to the previous cell.
-                If pResponse = DialogResult.Yes Then
-                    gIsColumnUpdateConceled = True
+                    ' For example, with no subscriber message the box shows the default field message,
+                    ' a line break, then the question asking whether to correct the value.
+                    InvalidationMessage = _
+                    InvalidationMessage & Microsoft.VisualBasic.vbCrLf & _
+                    Prompt
+
+                    Dim pResponse As DialogResult
+                    pResponse = MessageBox.Show(InvalidationMessage, Caption, MessageBoxButtons.YesNo, MessageBoxIcon.Warning, _
+                    MessageBoxDefaultButton.Button1, MessageBoxOptions.RightAlign Or MessageBoxOptions.RtlReading)
+
+                    ' Yes means the user wants to correct the value. CurrentCellChanged reads this
+                    ' flag and moves focus back to the previous cell.
+                    If pResponse = DialogResult.Yes Then
+                        gIsColumnUpdateConceled = True
+                    End If
+
+                    ' The guard is cleared before the throw. If it stayed set, every later column and
+                    ' row event would be skipped.
+                    gIsRowChangedByUser = False
+                    Throw New Exception
                 End If
-
-                ' The guard is cleared before the throw. If it stayed set, every later column and
-                ' row event would be skipped.
+            Finally
                 gIsRowChangedByUser = False
-                Throw New Exception
-            End If
-
-            gIsRowChangedByUser = False
+            End Try
         End If
     End Sub
 
