@@ -60,7 +60,7 @@ Public Module ProgramHarness
     ''' no name, with pName and the taken code pTakenCode, then with pFreeCode; a card still open
     ''' after that is cancelled. pOpen tells whether the card was open before each try.
     ''' </summary>
-    Public Function ShowCardInTurn(ByVal pCard As Form, ByVal pName As String, ByVal pTakenCode As Object, ByVal pFreeCode As Object, ByVal pOpen As List(Of Boolean)) As DialogResult
+    Public Function ShowCardInTurn(ByVal pCard As SharedLibrary.eForm, ByVal pName As String, ByVal pTakenCode As Object, ByVal pFreeCode As Object, ByVal pOpen As List(Of Boolean)) As DialogResult
         InTurn(pCard, pOpen, Sub() Press(pCard, "btnOK"),
                Sub()
                    Enter(pCard, "txtNameA", pName)
