@@ -174,20 +174,18 @@ Public Class frmLookupReceive_Spend
                 ' building panel.
                 Dim BuildingCondition As String = AssembleCondition("RCON0BLD_ID", gidRCON0BLD_ID.Value, ComparisonOperatorEnum.EqualTo, _
                     WildcardsEnum.None, DataTypeConvertionEnum.tcNone, ConditionTargetEnum.ctMDB, DataTypeEnum.dtGUID)
+                ' The check box is only enabled for a building, and it is cleared whenever it
+                ' is disabled, so a stale tick cannot add this condition.
+                If gBuildingType = BuildingTypeEnum.Building And chkIncludeChildBuildings.Checked Then
+                    ' Adds the rows whose building's parent is the chosen building, joined with OR
+                    ' to the building condition in brackets, so the other criteria apply to both.
+                    Dim ChildCriteria As String = " RCON0BLD_ID IN (SELECT ID FROM RCON0BLD WHERE (RCON0BLD_ID = " & PrepareValue(gidRCON0BLD_ID.Value, DataTypeEnum.dtGUID) & "))"
+                    GatherConditions(BuildingCondition, ChildCriteria, pLogicalOperator:=LogicalOperators.opOR)
+                    BuildingCondition = EncloseCondition(BuildingCondition)
+                End If
                 GatherConditions(AndCriteria, BuildingCondition, pLogicalOperator:=LogicalOperators.opAND)
                 If AndCriteria <> "" Then
                     GatherConditions(AndCriteria, RCVCriteria, pLogicalOperator:=LogicalOperators.opAND)
-
-                    ' The check box is only enabled for a building, and it is cleared whenever it
-                    ' is disabled, so a stale tick cannot add this condition.
-                    If gBuildingType = BuildingTypeEnum.Building And chkIncludeChildBuildings.Checked Then
-                        ' Adds the rows whose building's parent is the chosen building, joined
-                        ' with OR to the building condition alone, so the other criteria apply to
-                        ' both.
-                        Dim ChildCriteria As String = " RCON0BLD_ID IN (SELECT ID FROM RCON0BLD WHERE (RCON0BLD_ID = " & PrepareValue(gidRCON0BLD_ID.Value, DataTypeEnum.dtGUID) & "))"
-                        AndCriteria = AndCriteria.Replace(BuildingCondition, EncloseCondition(BuildingCondition & " OR" & ChildCriteria))
-                    End If
-
                     gSelectStatment = AddCondition(gBaseSelectStatment, AndCriteria)
                 Else
                     ' With no user criteria the statement is still filtered by IsRCV, so one mode
