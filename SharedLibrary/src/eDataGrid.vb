@@ -222,9 +222,8 @@ Public Class eDataGrid
                         gIsColumnUpdateConceled = True
                     End If
 
-                    ' The guard is cleared before the throw. If it stayed set, every later column and
-                    ' row event would be skipped.
-                    gIsRowChangedByUser = False
+                    ' Finally clears the guard after the throw. If it stayed set, every later column
+                    ' and row event would be skipped.
                     Throw New Exception
                 End If
             Finally
