@@ -359,6 +359,31 @@ Public Class ContractTests
     End Sub
 
     <Fact>
+    Public Sub DeletePayments_KeepsOnlyTheOneWithAReceiptAndCountsTheRest()
+        Dim lContract As Guid = AddContract("1", 0, Agent1, Flat1, 3)
+        Execute("INSERT INTO RDAT0RCV (ID, IsRCV, BillNo, RDAT0PAY_ID) SELECT ?, -1, 1, ID FROM RDAT0PAY WHERE PayNo = 3", Guid.NewGuid())
+        Dim lForm As New frmContracts(frmContracts.OpenModesEnum.AllContracts, mdlShared.ContractTypesEnum.Rent)
+        Using lDriver As New DialogDriver
+            lForm.Show()
+            FindControl(Of TabControl)(lForm, "tcContracts").SelectedIndex = 1
+            Application.DoEvents()
+            Dim lGrid As SharedLibrary.eDataGrid = FindControl(Of SharedLibrary.eDataGrid)(lForm, "dgPayments")
+            Dim lCounts As New List(Of Integer)
+            AddHandler lGrid.BeforeDeleteRows, Sub(pSender As Object, pCount As Integer, ByRef pCancel As Boolean) lCounts.Add(pCount)
+            AddHandler lGrid.AfterDeleteRows, Sub(pSender, pCount) lCounts.Add(pCount)
+            For lRow As Integer = 0 To 2
+                lGrid.Select(lRow)
+            Next
+            FindControl(Of Button)(lForm, "btnDeletePayments").PerformClick()
+            FindControl(Of Button)(FindControl(Of SharedLibrary.DataBinder)(lForm, "dbContracts"), "btnCommit").PerformClick()
+            Assert.Contains("Payment number:  (3) has a receipt, delete it first", lDriver.Messages)
+            Assert.Equal({"3"}, Column("SELECT PayNo FROM RDAT0PAY WHERE RDAT0CNT_ID = '" & lContract.ToString("B") & "'"))
+            Assert.Equal({3, 2}, lCounts.ToArray())
+            lForm.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DemoLimit_RefusesASixthContract()
         For lNo As Integer = 1 To 5
             AddContract(CStr(lNo), lNo Mod 2, Agent1, Flat1, 0)

@@ -92,4 +92,35 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Helpers_JoinBothHalvesOfAWordAndTranslateEveryButton()
+        Dim lWord As New SharedLibrary.SharedLibraryShared.DWORD With {.HighWord = 1, .LowWord = Short.MinValue}
+        Assert.Equal(&H18000, lWord.ToInt32())
+        Assert.Equal("تجاهل", SharedLibrary.SharedLibraryShared.TranslateMessageBoxButtonText("&Ignore"))
+        Assert.Equal("تعليمات", SharedLibrary.SharedLibraryShared.TranslateMessageBoxButtonText("Help"))
+    End Sub
+
+    <Fact>
+    Public Sub Grid_SortedFromItsMenuTellsOfTheRowAddedAndReportsNoColumnForARowError()
+        Dim lTable As New DataTable
+        lTable.Columns.Add("N", GetType(Integer))
+        lTable.Rows.Add(1)
+        lTable.Rows.Add(5)
+        Using lForm As New Form
+            Dim lGrid As New SharedLibrary.eDataGrid With {.DataEventsEnabled = True}
+            lForm.Controls.Add(lGrid)
+            lForm.Show()
+            lGrid.SetDataSource(New DataView(lTable))
+            Dim lAdded As New List(Of Object)
+            AddHandler lGrid.AfterInsertRow, Sub(pSender, pArgs) lAdded.Add(pArgs.RowView("N"))
+            GetType(SharedLibrary.eDataGrid).GetField("gCurrentColumnName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(lGrid, "N")
+            CType(GetType(SharedLibrary.eDataGrid).GetProperty("mnuSortAsc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lGrid, Nothing), MenuItem).PerformClick()
+            Dim lRow As DataRow = lTable.Rows.Add(3)
+            Assert.Equal(New Object() {3}, lAdded.ToArray())
+
+            lRow.RowError = "Row error"
+            Assert.Null(lGrid.GetInvalidationReport(lRow, False))
+        End Using
+    End Sub
+
 End Class

@@ -50,8 +50,8 @@ Public Class eDataGrid
 #End Region
 
     ''' <summary>
-    ''' Raises the After events once a row change is committed. The Add case takes the last view
-    ''' item, because the view puts a newly added row there.
+    ''' Raises the After events once a row change is committed. The Add case looks the added row up
+    ''' in the view, because a sorted view puts it at its sorted place, not last.
     ''' </summary>
     Private Sub OnBaseDataTableRowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
         Try
@@ -74,7 +74,9 @@ Public Class eDataGrid
                             RaiseEvent AfterDeleteRow(sender, de)
 
                         Case DataRowAction.Add
-                            inse = New SharedLibraryData.AfterInsertRowEventArgs(gDataView.Item(gDataView.Count - 1))
+                            For Each pRowView As DataRowView In gDataView
+                                If pRowView.Row Is e.Row Then inse = New SharedLibraryData.AfterInsertRowEventArgs(pRowView)
+                            Next
                             RaiseEvent AfterInsertRow(sender, inse)
 
                     End Select
@@ -1274,7 +1276,7 @@ Public Class eDataGrid
 
     ''' <summary>
     ''' Builds one " - caption : error" line per column error. The final Substring drops the last
-    ''' two-character vbCrLf. A row without errors gives Nothing.
+    ''' two-character vbCrLf. A row without column errors gives Nothing.
     ''' </summary>
     Function GetInvalidationReport(ByVal pRow As DataRow, ByVal pIsArabic As Boolean) As String
         Dim pError As String
@@ -1291,7 +1293,7 @@ Public Class eDataGrid
                 End If
             Next
 
-            pReport = pReport.Substring(0, pReport.Length - 2)
+            If pReport <> "" Then pReport = pReport.Substring(0, pReport.Length - 2)
         End If
 
         Return pReport
@@ -1573,7 +1575,7 @@ Public Class eDataGrid
 
             pUBound = UBound(pSelectedRows)
 
-            RaiseEvent BeforeDeleteRows(Me, pUBound, pCancel)
+            RaiseEvent BeforeDeleteRows(Me, pUBound + 1, pCancel)
             If pCancel Then Return
 
             ' Deleting from the highest index down keeps the lower indexes in pSelectedRows on the
@@ -1582,6 +1584,7 @@ Public Class eDataGrid
                 pRowView = gDataView.Item(pSelectedRows(i))
                 pDeleteArgs.RowView = pRowView
                 pDeleteArgs.RecordIndex = pSelectedRows(i)
+                pDeleteArgs.Cancel = False
 
                 RaiseEvent BeforeDeleteRow(Me, pDeleteArgs)
 
@@ -1596,7 +1599,7 @@ Public Class eDataGrid
                 End If
             Next
 
-            RaiseEvent AfterDeleteRows(Me, pUBound - pDeletedCount)
+            RaiseEvent AfterDeleteRows(Me, pDeletedCount)
             EventChangedRaiser()
 
         Catch ex As Exception
