@@ -57,6 +57,7 @@ Public Class SharedRulesTests
         MRConstants.CurrencyFractionsCount = 3
         SharedLibrary.SLConstants.IsArabic = False
         Assert.Equal("One thousand two hundred fifty", mdlShared.NumberToText(1250))
+        Assert.Equal("One thousand ten", mdlShared.NumberToText(1010))
         Assert.Equal("Only two thousand one dinar and five hundred fils no more", mdlShared.NumberToText(2001.5, True))
         Assert.Equal("Only zero dinar no more", mdlShared.NumberToText(0, True))
         Assert.Equal("", mdlShared.NumberToText(DBNull.Value, True))
@@ -65,7 +66,11 @@ Public Class SharedRulesTests
         MRConstants.CurrencyName = "دينار"
         MRConstants.CurrencyFractionName = "فلس"
         Assert.Equal("واحد وعشرون", mdlShared.NumberToText(21))
+        Assert.Equal("ثمانية وعشرون", mdlShared.NumberToText(28))
         Assert.Equal("فقط ألفان وواحد دينار وخمسمئة فلس لا غير", mdlShared.NumberToText(2001.5, True))
+        ' The library's own affix, and a zero written as numbers, which has no words.
+        Assert.Equal("فقط خمسة دينار لاغير", SharedLibrary.SharedLibraryShared.Only(5, "دينار", SharedLibrary.SharedLibraryShared.Affix.فقط_لاغير))
+        Assert.Equal("", SharedLibrary.SharedLibraryShared.Only(0, Nothing, Nothing, SharedLibrary.SharedLibraryShared.FractionBehaviors.WriteNumbers, False, SharedLibrary.SharedLibraryShared.Affix.بلا))
     End Sub
 
     <Fact>

@@ -603,7 +603,7 @@ Public Module mdlShared
             If SharedLibrary.SharedLibraryData.IsVoid(pValue) OrElse Not IsNumeric(pValue) Then Return ""
             If Not pIsAmount Then Return SharedLibrary.SharedLibraryShared.Only(pValue).Trim()
 
-            ' Only is called without unit and affix, because with them it runs words together.
+            ' Only is called without unit and affix; the currency names and the affix are joined here.
             Dim lAmount As Decimal = Math.Round(CDec(pValue), MRConstants.CurrencyFractionsCount)
             Dim lWhole As Decimal = Decimal.Truncate(lAmount)
             Dim lFraction As Decimal = (lAmount - lWhole) * CDec(10 ^ MRConstants.CurrencyFractionsCount)

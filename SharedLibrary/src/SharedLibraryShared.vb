@@ -188,9 +188,9 @@ Public Module SharedLibraryShared
             ' gives &HFFFF0000. Example: HighWord 1 and LowWord 2 give 65538.
             iHighWord = HighWord * &H10000
 
-            ' LowWord is widened with sign extension before the Or, so only values 0 to 32767
-            ' leave the high word as computed.
-            Return (iHighWord Or LowWord) 'Return the complete DWORD value
+            ' LowWord is widened with sign extension, so it is masked to its 16 bits before the Or,
+            ' which leaves the high word as computed.
+            Return (iHighWord Or (LowWord And &HFFFF)) 'Return the complete DWORD value
         End Function
     End Structure
 
@@ -1350,6 +1350,10 @@ Public Module SharedLibraryShared
                     lTranslatedText = "إعادة المحاولة"
                 Case "ABORT"
                     lTranslatedText = "إحباط"
+                Case "IGNORE"
+                    lTranslatedText = "تجاهل"
+                Case "HELP"
+                    lTranslatedText = "تعليمات"
             End Select
 
             If Not pIsUseMnemonec Then
@@ -2179,7 +2183,7 @@ Public Module SharedLibraryShared
         If O = Affix.فقط Or O = Affix.فقط_لاغير Then strb.Insert(0, "فقط ")
 
         'This is added to add only to the beginning of the result string.
-        If O = Affix.لاغير Or O = Affix.فقط_لاغير Then strb.Append("لاغير ")
+        If O = Affix.لاغير Or O = Affix.فقط_لاغير Then strb.Append(" لاغير")
 
         'This is added to add to the remainder of the string, "laghair".
         Return RemoveBadChars(strb).ToString
@@ -2446,10 +2450,10 @@ Public Module SharedLibraryShared
 
         ElseIf No = 8 Then
             If S = SEX.Male Then
-                Str = SNo(No)(4)
+                Str = SNo(No)(0)
 
             Else
-                Str = SNo(No)(0)
+                Str = SNo(No)(4)
 
             End If
 
@@ -2647,10 +2651,11 @@ Public Module SharedLibraryShared
     End Function
 
     ''' <summary>
-    ''' Inserts the upper-case copy after the first character and then removes the original, so the
-    ''' builder must hold at least one character.
+    ''' Inserts the upper-case copy after the first character and then removes the original. An
+    ''' empty builder gives empty text.
     ''' </summary>
     Private Function CapitalizeFirst(ByVal strb As System.Text.StringBuilder) As String
+        If strb.Length = 0 Then Return ""
         strb.Insert(1, Char.ToUpper(strb.Chars(0)))
         strb.Remove(0, 1)
         Return strb.ToString
@@ -2673,7 +2678,7 @@ Public Module SharedLibraryShared
             LastTwo = No
 
         ElseIf No = 10 Then
-            Str.Append(SNoE(1)(1))
+            Str.Append(" " & SNoE(1)(1))
 
         ElseIf No >= 11 And No <= 19 Then
 
@@ -2915,8 +2920,7 @@ Public Module SharedLibraryShared
     End Function
 
     ''' <summary>
-    ''' Collapses doubled spaces and drops one leading space. The builder must not be empty, because
-    ''' Chars(0) is read.
+    ''' Collapses doubled spaces and drops one leading space. An empty builder is returned as it is.
     ''' </summary>
     Private Function RemoveBadChars(ByVal strb As System.Text.StringBuilder) As System.Text.StringBuilder
         'This function is used to remove extra spaces.
@@ -2928,7 +2932,7 @@ Public Module SharedLibraryShared
             If lCount <= strb.Length - 2 AndAlso (strb.Chars(lCount) = " " And strb.Chars(lCount + 1) = " ") Then strb.Remove(lCount, 1)
         Next
         'This loop is to remove duplicate spaces.
-        If strb.Chars(0) = " " Then strb.Remove(0, 1)
+        If strb.Length > 0 AndAlso strb.Chars(0) = " " Then strb.Remove(0, 1)
 
         Return strb
 
