@@ -310,6 +310,7 @@ Public Class frmBackupRestore
         Try
             If Not ValidateEntries() Then Exit Sub
 
+            gStopBackup = False
             ModifyFormByBackupState(True)
 
             Dim Database As String
@@ -749,7 +750,7 @@ Public Class frmBackupRestore
             System.IO.File.Copy(pDatabaseFileName, TempDatabaseFileName)
 
             SetStatus("جاري ضغط القاعدة...")
-            CompressDatabase(TempDatabaseFileName, CompressedDatabaseFileName, pCompressionRatio)
+            Ready = CompressDatabase(TempDatabaseFileName, CompressedDatabaseFileName, pCompressionRatio)
 
             If pBackupName = "" Then pBackupName = FormatAutoBackupName()
             ' Separates the user's text from the marker. GetUserDescription keeps this new line.
@@ -759,7 +760,8 @@ Public Class frmBackupRestore
             ' extracted database in the temp folder, so the two must stay the same file.
             pBackupDescription &= DescriptionFile.FormatBackupDescription(pDatabaseFileName, TempDatabaseFileName, pBackupName)
 
-            Ready = DistributeDatabaseFileOnDiskettes(CompressedDatabaseFileName, pBackupName, pBackupDescription)
+            ' A failed compression or an abort leaves nothing to put on the diskettes.
+            If Ready And Not gStopBackup Then Ready = DistributeDatabaseFileOnDiskettes(CompressedDatabaseFileName, pBackupName, pBackupDescription)
 
             SetStatus("")
 
@@ -786,10 +788,10 @@ Public Class frmBackupRestore
     Public Function DistributeDatabaseFileOnDiskettes(ByVal pFileName As String, ByVal pBackupName As String, ByVal pBackupDescription As String) As Boolean
 
         Try
-            ' The description file is counted in whole 512-byte blocks. Example: a 700-character
-            ' description needs 2 blocks, so 1024 bytes are counted; an empty description counts
-            ' 0.
-            Dim DescriptionSize As Integer = IntegerDivision(Len(pBackupDescription), 512) * 512 'Descriptiom file block size = 512
+            ' The description file is counted in whole 512-byte blocks of its UTF-8 bytes. Example:
+            ' a 700-byte description needs 2 blocks, so 1024 bytes are counted; an empty
+            ' description counts 0.
+            Dim DescriptionSize As Integer = IntegerDivision(System.Text.Encoding.UTF8.GetByteCount(pBackupDescription), 512) * 512 'Descriptiom file block size = 512
             Dim DatabaseFileSize As Long = FileLen(pFileName) + DescriptionSize
             Dim BackupProcessOK As Boolean
 
@@ -813,11 +815,11 @@ Public Class frmBackupRestore
         Try
             SetStatus("طلب القرص...")
 
-            If Not EnsureDisketteExisting() Then Return False
+            If gStopBackup OrElse Not EnsureDisketteExisting() Then Return False
             ' Set before writing, because BackupProcessReport reads it to word the success
             ' message.
             gSpansCount = 1
-            If EraseDiskette() Then
+            If EraseDiskette() AndAlso Not gStopBackup Then
                 SetStatus("نسخ القاعدة إلى القرص...")
                 File.Copy(pFileName, FormatBackupSpanName(pBackupName, Guid.NewGuid, 1, 1), True)
             Else
@@ -827,7 +829,8 @@ Public Class frmBackupRestore
 
             DescriptionFile.WriteDescriptionFile()
 
-            Return True
+            ' An abort taken while the status showed is not reported as success.
+            Return Not gStopBackup
         Catch ex As Exception
             ErrorMessage(ex)
         End Try
@@ -868,7 +871,7 @@ Public Class frmBackupRestore
         Try
             DatabaseFile = File.OpenRead(pFileName)
 
-            Dim DescriptionSize As Integer = IntegerDivision(Len(pBackupDescription), 512) * 512 'Descriptiom file block size = 512
+            Dim DescriptionSize As Integer = IntegerDivision(System.Text.Encoding.UTF8.GetByteCount(pBackupDescription), 512) * 512 'Descriptiom file block size = 512
             Dim DatabaseFileSize As Integer = DatabaseFile.Length + DescriptionSize
             ' Rounded up. Example: 3,000,000 + 1024 = 3,001,024 bytes, divided by 1,457,664 is
             ' about 2.06, so 3 diskettes.
@@ -884,6 +887,7 @@ Public Class frmBackupRestore
                 SpanOrdinal += 1
 
                 SetStatus("طلب القرص رقم " & SpanOrdinal)
+                If gStopBackup Then Return False
 
                 If Not EnsureAnotherDisketteInDrive(PreviousDisketteSerialNo, SpanOrdinal) Then
                     BackupProcessFailiureMessage()
@@ -915,7 +919,7 @@ Public Class frmBackupRestore
                 SpanFile.Close()
             Loop While SpanOrdinal < SpanCount
 
-            Return True
+            Return Not gStopBackup
 
         Catch ioerror As System.IO.IOException
             BrokenDisketteMessage(False)
@@ -1152,7 +1156,10 @@ Public Class frmBackupRestore
 
     End Sub
 
-    Private Sub CompressDatabase(ByVal pDatabaseFileName As String, ByVal pDestinationFileName As String, Optional ByVal pCompressionRatio As CompressionRatiosEnum = CompressionRatiosEnum.Normal)
+    ''' <summary>
+    ''' Returns False when the tool cannot start or leaves an empty archive.
+    ''' </summary>
+    Private Function CompressDatabase(ByVal pDatabaseFileName As String, ByVal pDestinationFileName As String, Optional ByVal pCompressionRatio As CompressionRatiosEnum = CompressionRatiosEnum.Normal) As Boolean
         Try
             ' The enum's number (1 to 4) follows "-m". Example: Normal gives "-m2".
             Dim CompressionFileType As String = "-m" & pCompressionRatio
@@ -1161,10 +1168,11 @@ Public Class frmBackupRestore
 
             ' Shell waits until the tool ends. The compressed file is split right after this returns.
             Shell(ShellLine, AppWinStyle.Hide, True)
+            Return FileLen(pDestinationFileName) > 0
         Catch ex As Exception
             ErrorMessage(ex)
         End Try
-    End Sub
+    End Function
 
     Private Function GetCompressionUtilityFileName() As String
         ' The name is appended directly, so the application path must end with a separator.
