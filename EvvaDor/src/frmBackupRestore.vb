@@ -760,8 +760,9 @@ Public Class frmBackupRestore
             ' extracted database in the temp folder, so the two must stay the same file.
             pBackupDescription &= DescriptionFile.FormatBackupDescription(pDatabaseFileName, TempDatabaseFileName, pBackupName)
 
-            ' A failed compression or an abort leaves nothing to put on the diskettes.
-            If Ready And Not gStopBackup Then Ready = DistributeDatabaseFileOnDiskettes(CompressedDatabaseFileName, pBackupName, pBackupDescription)
+            ' A failed compression leaves nothing to put on the diskettes. An abort is read where
+            ' the diskettes are asked for.
+            If Ready Then Ready = DistributeDatabaseFileOnDiskettes(CompressedDatabaseFileName, pBackupName, pBackupDescription)
 
             SetStatus("")
 
