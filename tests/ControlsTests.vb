@@ -87,7 +87,7 @@ Public Class ControlsTests
             lCombo.RowSource = "SELECT Code, NameA FROM RCON0AGN"
             lCombo.SelectedIndex = 0
             ' The third item of the criteria menu is "greater than".
-            CType(GetType(SharedLibrary.eComboBox).GetProperty("cmCriteriaMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lCombo, Nothing), ContextMenu).MenuItems(2).PerformClick()
+            Member(Of ContextMenu)(lCombo, "cmCriteriaMenu").MenuItems(2).PerformClick()
             Assert.Equal("Code > 4", lCombo.GetCriteria(ConditionTargetEnum.ctMDB))
         End Using
     End Sub
@@ -114,7 +114,7 @@ Public Class ControlsTests
             Dim lAdded As New List(Of Object)
             AddHandler lGrid.AfterInsertRow, Sub(pSender, pArgs) lAdded.Add(pArgs.RowView("N"))
             GetType(SharedLibrary.eDataGrid).GetField("gCurrentColumnName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(lGrid, "N")
-            CType(GetType(SharedLibrary.eDataGrid).GetProperty("mnuSortAsc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lGrid, Nothing), MenuItem).PerformClick()
+            Member(Of MenuItem)(lGrid, "mnuSortAsc").PerformClick()
             Dim lRow As DataRow = lTable.Rows.Add(3)
             Assert.Equal(New Object() {3}, lAdded.ToArray())
 
